@@ -2,10 +2,6 @@ using System.Web;
 using System.Data.SqlClient;
 using System.Data.OleDb;
 using System.Web.UI.WebControls;
-using VELLENO.UserObjects;
-using VELLENO.UIControls;
-using VELLENO.CodeGeneration;
-using VELLENO.NetTier;
 
 namespace BuiltInGroupsExtension
 {

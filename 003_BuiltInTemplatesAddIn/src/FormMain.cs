@@ -420,7 +420,7 @@ namespace BuiltIn_Templates_AddIn
 				doNotTouch = false;
 			else
 			{
-				textBoxTableDescription.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(table, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Description, String.Empty, true);
+				textBoxTableDescription.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(table, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_Description, String.Empty, true);
 				checkedListBoxColumns.Items.Clear();
 				foreach (Column column in (ArrayList)table.Columns)
 					checkedListBoxColumns.Items.Add(column);
@@ -429,7 +429,7 @@ namespace BuiltIn_Templates_AddIn
 					Column column = checkedListBoxColumns.Items[index] as Column;
 					// A column with no Visible property defaults to "True", so it shows as
 					// checked. Only the exact string "True" counts as checked.
-					checkedListBoxColumns.SetItemChecked(index, BuiltInGroupsExtension.CommonClass.GetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Visible, "True", true) == "True");
+					checkedListBoxColumns.SetItemChecked(index, BuiltInGroupsExtension.CommonClass.GetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_DisplayInForm, "True", true) == "True");
 				}
 				// Cleared first, because the column handler returns early while the flag is set.
 				doNotTouch = false;
@@ -453,8 +453,8 @@ namespace BuiltIn_Templates_AddIn
 				doNotTouch = false;
 			else
 			{
-				textBoxColumnLabel.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Label, String.Empty, true);
-				textBoxColumnDescription.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Description, String.Empty, true);
+				textBoxColumnLabel.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_ColumnLabel, String.Empty, true);
+				textBoxColumnDescription.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_Description, String.Empty, true);
 				doNotTouch = false;
 			}
 		}
@@ -473,7 +473,7 @@ namespace BuiltIn_Templates_AddIn
 				doNotTouch = false;
 			else
 			{
-				BuiltInGroupsExtension.CommonClass.SetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Visible, e.NewValue == CheckState.Checked? "True" : "False", true);
+				BuiltInGroupsExtension.CommonClass.SetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_DisplayInForm, e.NewValue == CheckState.Checked? "True" : "False", true);
 				doNotTouch = false;
 			}
 		}
@@ -488,7 +488,7 @@ namespace BuiltIn_Templates_AddIn
 			Table table = comboBoxTables.SelectedItem as Table;
 			if (table == null)
 				return;
-			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(table, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Description, textBoxTableDescription.Text, true);
+			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(table, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_Description, textBoxTableDescription.Text, true);
 		}
 
 		/// <summary>
@@ -502,7 +502,7 @@ namespace BuiltIn_Templates_AddIn
 			Column column = checkedListBoxColumns.SelectedItem as Column;
 			if (column == null)
 				return;
-			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Label, textBoxColumnLabel.Text, true);
+			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_ColumnLabel, textBoxColumnLabel.Text, true);
 		}
 
 		private void textBoxColumnDescription_TextChanged(object sender, System.EventArgs e)
@@ -512,7 +512,7 @@ namespace BuiltIn_Templates_AddIn
 			Column column = checkedListBoxColumns.SelectedItem as Column;
 			if (column == null)
 				return;
-			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Description, textBoxColumnDescription.Text, true);
+			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_Description, textBoxColumnDescription.Text, true);
 		}
 
 		/// <summary>
@@ -533,8 +533,8 @@ namespace BuiltIn_Templates_AddIn
 				doNotTouch = false;
 			else
 			{
-				textBoxStoredProcedureDescription.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(application, storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Description, String.Empty, true);
-				textBoxStoredProcedureReturnValue.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(application, storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.ReturnValueDescription, String.Empty, true);
+				textBoxStoredProcedureDescription.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(application, storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_Description, String.Empty, true);
+				textBoxStoredProcedureReturnValue.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(application, storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_ReturnCodeValues, String.Empty, true);
 				// Only parameters whose direction is not Input are listed.
 				foreach (Parameter parameter in (ArrayList)storedProcedure.Parameters)
 					if (parameter.Direction != Olymars.SqlDbScan.ParameterDirection.Input)
@@ -562,7 +562,7 @@ namespace BuiltIn_Templates_AddIn
 				doNotTouch = false;
 			else
 			{
-				textBoxParameterDescription.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(application, parameter, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Description, String.Empty, true);
+				textBoxParameterDescription.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(application, parameter, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_Description, String.Empty, true);
 				doNotTouch = false;
 			}
 		}
@@ -578,7 +578,7 @@ namespace BuiltIn_Templates_AddIn
 			StoredProcedure storedProcedure = comboBoxStoredProcedures.SelectedItem as StoredProcedure;
 			if (storedProcedure == null)
 				return;
-			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Description, textBoxStoredProcedureDescription.Text, true);
+			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_Description, textBoxStoredProcedureDescription.Text, true);
 		}
 
 		private void textBoxStoredProcedureReturnValue_TextChanged(object sender, System.EventArgs e)
@@ -588,7 +588,7 @@ namespace BuiltIn_Templates_AddIn
 			StoredProcedure storedProcedure = comboBoxStoredProcedures.SelectedItem as StoredProcedure;
 			if (storedProcedure == null)
 				return;
-			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.ReturnValueDescription, textBoxStoredProcedureReturnValue.Text, true);
+			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_ReturnCodeValues, textBoxStoredProcedureReturnValue.Text, true);
 		}
 
 		/// <summary>
@@ -602,7 +602,7 @@ namespace BuiltIn_Templates_AddIn
 			Parameter parameter = listBoxParameters.SelectedItem as Parameter;
 			if (parameter == null)
 				return;
-			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(parameter, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Description, textBoxParameterDescription.Text, true);
+			BuiltInGroupsExtension.CommonClass.SetExtendedProperty(parameter, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_Description, textBoxParameterDescription.Text, true);
 		}
 
 		#region Olymars.IOlymarsAddIn Members
