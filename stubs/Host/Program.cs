@@ -13,6 +13,7 @@ namespace OlymarsHost
 		[STAThread]
 		static int Main(string[] args)
 		{
+			Environment.CurrentDirectory = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location);
 			if (args.Length == 3 && args[0] == "addin")
 			{
 				Olymars.SqlDbScan.Application application = new Olymars.SqlDbScan.Application(args[2]);
