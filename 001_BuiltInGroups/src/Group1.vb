@@ -58,19 +58,19 @@ Public Class Group1
                 Exit Sub
             End If
 
-            GetExtendedProperty(Table, ExtendedPropertyEnum.Ignore)
-            GetExtendedProperty(Table, ExtendedPropertyEnum.Alias)
-            GetExtendedProperty(Table, ExtendedPropertyEnum.Comment)
+            GetExtendedProperty(Table, ExtendedPropertyEnum.Olymars_Ignore)
+            GetExtendedProperty(Table, ExtendedPropertyEnum.Olymars_Alias)
+            GetExtendedProperty(Table, ExtendedPropertyEnum.Olymars_Description)
 
             Dim Column As Olymars.SqlDbScan.Column
             For Each Column In Table.Columns
-                GetExtendedProperty(Column, ExtendedPropertyEnum.Ignore)
-                GetExtendedProperty(Column, ExtendedPropertyEnum.DefaultLabel)
-                GetExtendedProperty(Column, ExtendedPropertyEnum.DefaultValue)
-                GetExtendedProperty(Column, ExtendedPropertyEnum.IsReadOnly)
+                GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_Ignore)
+                GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_ColumnLabel)
+                GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_DefaultValue)
+                GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_IsReadOnly)
                 If Column.IsForeignKey Then
-                    GetExtendedProperty(Column, ExtendedPropertyEnum.HookupValue)
-                    GetExtendedProperty(Column, ExtendedPropertyEnum.HookupSuggestedTextField)
+                    GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_HookupValue)
+                    GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_HookupSuggestedTextField)
                 End If
             Next
         Catch ex As Exception
@@ -101,7 +101,7 @@ Public Class Group1
     End Sub
 
     Public Function spI_Table_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.ProcedureCreate, False)
+        Return GetSqlObjectName(Table, SqlObjectType.SpInsert, False)
     End Function
     ''' <summary>
     ''' Writes the insert procedure. Computed and timestamp columns are left out of the parameters
@@ -135,7 +135,7 @@ Public Class Group1
                 LinkedServerNameIfAny = ""
             End If
 
-            GetReccurentSPSQLHeader(Table, SqlObjectType.ProcedureCreate)
+            GetReccurentSPSQLHeader(Table, SqlObjectType.SpInsert)
 
             Response.WriteLine("")
             Response.WriteLine(GetString(1, DynamicParameters_Language.ToString(), Table.Name))
@@ -339,7 +339,7 @@ Public Class Group1
     End Sub
 
     Public Function spU_Table_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.ProcedureUpdate, False)
+        Return GetSqlObjectName(Table, SqlObjectType.SpUpdate, False)
     End Function
     ''' <summary>
     ''' Writes the update procedure, which finds its row by the full primary key.
@@ -382,7 +382,7 @@ Public Class Group1
                 LinkedServerNameIfAny = ""
             End If
 
-            GetReccurentSPSQLHeader(Table, SqlObjectType.ProcedureUpdate)
+            GetReccurentSPSQLHeader(Table, SqlObjectType.SpUpdate)
 
             Response.WriteLine("")
             Response.WriteLine(GetString(3, DynamicParameters_Language.ToString(), Table.Name))
@@ -490,7 +490,7 @@ Public Class Group1
     End Sub
 
     Public Function spD_Table_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.ProcedureDelete, False)
+        Return GetSqlObjectName(Table, SqlObjectType.SpDelete, False)
     End Function
     ''' <summary>
     ''' Writes the delete procedure, filtered by key columns and by non-key foreign key columns.
@@ -524,7 +524,7 @@ Public Class Group1
                 LinkedServerNameIfAny = ""
             End If
 
-            GetReccurentSPSQLHeader(Table, SqlObjectType.ProcedureDelete)
+            GetReccurentSPSQLHeader(Table, SqlObjectType.SpDelete)
 
             Response.WriteLine("")
             Response.WriteLine(GetString(4, DynamicParameters_Language.ToString(), Table.Name))
@@ -609,7 +609,7 @@ Public Class Group1
     End Sub
 
     Public Function fnTable_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.FunctionFullView, False)
+        Return GetSqlObjectName(Table, SqlObjectType.FnSelect, False)
     End Function
     ''' <summary>
     ''' Writes the inline table function that returns all columns, filtered by optional key and
@@ -638,7 +638,7 @@ Public Class Group1
                 LinkedServerNameIfAny = ""
             End If
 
-            GetReccurentFunctionSQLHeader(Table, SqlObjectType.FunctionFullView)
+            GetReccurentFunctionSQLHeader(Table, SqlObjectType.FnSelect)
 
             Response.WriteLine("(")
 
@@ -732,7 +732,7 @@ Public Class Group1
     End Sub
 
     Public Function spS_Table_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.ProcedureSelect, False)
+        Return GetSqlObjectName(Table, SqlObjectType.SpSelect, False)
     End Function
     ''' <summary>
     ''' Writes the select procedure that reads through the table function and returns either plain
@@ -753,7 +753,7 @@ Public Class Group1
                 Exit Sub
             End If
 
-            GetReccurentSPSQLHeader(Table, SqlObjectType.ProcedureSelect)
+            GetReccurentSPSQLHeader(Table, SqlObjectType.SpSelect)
 
             Response.WriteLine("")
             Response.WriteLine(GetString(6, DynamicParameters_Language.ToString(), Table.Name))
@@ -832,7 +832,7 @@ Public Class Group1
             If Primaries.Length > 1 Then Primaries = Primaries.Substring(2)
 
             Response.WriteLine("")
-            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FunctionFullView, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
+            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FnSelect, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
             Response.WriteLine(Chr(9) + "End")
             Response.WriteLine("")
             Response.WriteLine("Else")
@@ -848,7 +848,7 @@ Public Class Group1
             Next
 
             Response.WriteLine("")
-            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FunctionFullView, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
+            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FnSelect, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
             Response.WriteLine("")
             ' XML AUTO names each element after the [Table_Records] alias. ELEMENTS writes columns
             ' as child elements, XMLDATA prepends an inline schema, and BINARY BASE64 returns
@@ -882,7 +882,7 @@ Public Class Group1
     End Sub
 
     Public Function fnTableDisplay_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.FunctionDisplayView, False)
+        Return GetSqlObjectName(Table, SqlObjectType.FnDisplay, False)
     End Function
     ''' <summary>
     ''' Writes the display function: key columns aliased [ID1]..[IDn] plus one column aliased
@@ -906,7 +906,7 @@ Public Class Group1
             ' This function is meant to be edited by hand, as Comment(False) tells the reader, so
             ' an existing one is never overwritten at run time. In design mode only a notice is
             ' shown and generation goes on, so the preview is still produced.
-            Dim FunctionName As String = GetSqlObjectName(Table, SqlObjectType.FunctionDisplayView, False)
+            Dim FunctionName As String = GetSqlObjectName(Table, SqlObjectType.FnDisplay, False)
             If Not Application.InlineTableValuedFunctions(FunctionName) Is Nothing Then
                 If Source.DesignMode Then
                     MessageBox.Show("This function already exists in the database. Therefore, no code has been generated when you will run the generator!", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -925,7 +925,7 @@ Public Class Group1
                 LinkedServerNameIfAny = ""
             End If
 
-            GetReccurentFunctionSQLHeader(Table, SqlObjectType.FunctionDisplayView)
+            GetReccurentFunctionSQLHeader(Table, SqlObjectType.FnDisplay)
             Response.WriteLine("(")
 
             Dim Column As Olymars.SqlDbScan.Column
@@ -1021,7 +1021,7 @@ Public Class Group1
     End Sub
 
     Public Function spS_TableDisplay_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.ProcedureDisplaySelect, False)
+        Return GetSqlObjectName(Table, SqlObjectType.SpDisplay, False)
     End Function
     ''' <summary>
     ''' Writes the lookup select over the display function, ordered by [Display].
@@ -1054,7 +1054,7 @@ Public Class Group1
                 End If
             End If
 
-            GetReccurentSPSQLHeader(Table, SqlObjectType.ProcedureDisplaySelect)
+            GetReccurentSPSQLHeader(Table, SqlObjectType.SpDisplay)
 
             Dim Column As Olymars.SqlDbScan.Column
             Dim Separator As String
@@ -1116,7 +1116,7 @@ Public Class Group1
             If Primaries.Length > 1 Then Primaries = Primaries.Substring(2)
 
             Response.WriteLine("")
-            Response.WriteLine("From [" + GetSqlObjectName(Table, SqlObjectType.FunctionDisplayView, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
+            Response.WriteLine("From [" + GetSqlObjectName(Table, SqlObjectType.FnDisplay, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
 
             Response.WriteLine("")
             Response.WriteLine("Order By")
@@ -1148,7 +1148,7 @@ Public Class Group1
     End Sub
 
     Public Function fnTableX_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.FunctionRelationView, False)
+        Return GetSqlObjectName(Table, SqlObjectType.FnFull, False)
     End Function
     ''' <summary>
     ''' Writes the relation function: the table joined to every table its foreign keys reference,
@@ -1184,7 +1184,7 @@ Public Class Group1
                 LinkedServerNameIfAny = ""
             End If
 
-            GetReccurentFunctionSQLHeader(Table, SqlObjectType.FunctionRelationView)
+            GetReccurentFunctionSQLHeader(Table, SqlObjectType.FnFull)
 
             Response.WriteLine("")
             Response.WriteLine("(")
@@ -1311,7 +1311,7 @@ Public Class Group1
     End Sub
 
     Public Function spS_TableX_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.ProcedureRelationSelect, False)
+        Return GetSqlObjectName(Table, SqlObjectType.SpFull, False)
     End Function
     ''' <summary>
     ''' Writes the relation select over fnTableX, returning plain rows or XML.
@@ -1337,7 +1337,7 @@ Public Class Group1
                 Exit Sub
             End If
 
-            GetReccurentSPSQLHeader(Table, SqlObjectType.ProcedureRelationSelect)
+            GetReccurentSPSQLHeader(Table, SqlObjectType.SpFull)
 
             Response.WriteLine("")
             Response.WriteLine("/*")
@@ -1429,7 +1429,7 @@ Public Class Group1
             Primaries = Primaries.Substring(2)
 
             Response.WriteLine("")
-            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FunctionRelationView, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
+            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FnFull, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
             Response.WriteLine(Chr(9) + "End")
 
             Response.WriteLine("")
@@ -1456,7 +1456,7 @@ Public Class Group1
             Next
 
             Response.WriteLine("")
-            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FunctionRelationView, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
+            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FnFull, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
             Response.WriteLine("")
             Response.WriteLine(Chr(9) + Chr(9) + "For XML Auto, Elements, XMLData, BINARY BASE64")
             Response.WriteLine(Chr(9) + "End")
@@ -1487,7 +1487,7 @@ Public Class Group1
     End Sub
 
     Public Function fnTableWithDisplay_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.FunctionDisplayWithFKView, False)
+        Return GetSqlObjectName(Table, SqlObjectType.FnSelectDisplay, False)
     End Function
     ''' <summary>
     ''' Writes a function that returns the table's columns and, after each foreign key column, the
@@ -1522,7 +1522,7 @@ Public Class Group1
                 LinkedServerNameIfAny = ""
             End If
 
-            GetReccurentFunctionSQLHeader(Table, SqlObjectType.FunctionDisplayWithFKView)
+            GetReccurentFunctionSQLHeader(Table, SqlObjectType.FnSelectDisplay)
 
             Response.WriteLine("(")
 
@@ -1616,9 +1616,9 @@ Public Class Group1
                     Next
 
                     If Column.AllowsNull Then
-                        Response.WriteLine(Separator + "Left Outer Join " + GetSqlObjectName(ObjTable, SqlObjectType.FunctionDisplayView, True) + "(" + parameters + ") [" + ObjTable.Name + Counter.ToString() + "] On [" + Column.Name + "] = [" + ObjTable.Name + Counter.ToString() + "].[ID" + id.ToString() + "]")
+                        Response.WriteLine(Separator + "Left Outer Join " + GetSqlObjectName(ObjTable, SqlObjectType.FnDisplay, True) + "(" + parameters + ") [" + ObjTable.Name + Counter.ToString() + "] On [" + Column.Name + "] = [" + ObjTable.Name + Counter.ToString() + "].[ID" + id.ToString() + "]")
                     Else
-                        Response.WriteLine(Separator + "Inner Join " + GetSqlObjectName(ObjTable, SqlObjectType.FunctionDisplayView, True) + "(" + parameters + ") [" + ObjTable.Name + Counter.ToString() + "] On [" + Column.Name + "] = [" + ObjTable.Name + Counter.ToString() + "].[ID" + id.ToString() + "]")
+                        Response.WriteLine(Separator + "Inner Join " + GetSqlObjectName(ObjTable, SqlObjectType.FnDisplay, True) + "(" + parameters + ") [" + ObjTable.Name + Counter.ToString() + "] On [" + Column.Name + "] = [" + ObjTable.Name + Counter.ToString() + "].[ID" + id.ToString() + "]")
                     End If
 
                     Counter += 1
@@ -1667,7 +1667,7 @@ Public Class Group1
     End Sub
 
     Public Function spTableWithDisplay_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return GetSqlObjectName(Table, SqlObjectType.ProcedureDisplayWithFKSelect, False)
+        Return GetSqlObjectName(Table, SqlObjectType.SpSelectDisplay, False)
     End Function
     ''' <summary>
     ''' Writes the select over fnTableWithDisplay, with the same plain-rows or XML switch as the
@@ -1694,7 +1694,7 @@ Public Class Group1
                 Exit Sub
             End If
 
-            GetReccurentSPSQLHeader(Table, SqlObjectType.ProcedureDisplayWithFKSelect)
+            GetReccurentSPSQLHeader(Table, SqlObjectType.SpSelectDisplay)
 
             Response.WriteLine("")
             Response.WriteLine(GetString(6, DynamicParameters_Language.ToString(), Table.Name))
@@ -1769,7 +1769,7 @@ Public Class Group1
             If Primaries.Length > 1 Then Primaries = Primaries.Substring(2)
 
             Response.WriteLine("")
-            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FunctionDisplayWithFKView, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
+            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FnSelectDisplay, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
             Response.WriteLine(Chr(9) + "End")
             Response.WriteLine("")
             Response.WriteLine("Else")
@@ -1788,7 +1788,7 @@ Public Class Group1
             Next
 
             Response.WriteLine("")
-            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FunctionDisplayWithFKView, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
+            Response.WriteLine(Chr(9) + Chr(9) + "From [" + GetSqlObjectName(Table, SqlObjectType.FnSelectDisplay, False) + "](" + Primaries + ") As [" + Table.Name + "_Records]")
             Response.WriteLine("")
             Response.WriteLine(Chr(9) + Chr(9) + "For XML Auto, Elements, XMLData, BINARY BASE64")
             Response.WriteLine(Chr(9) + "End")
@@ -1822,7 +1822,7 @@ Public Class Group1
 
 #Region "X Functions"
     Public Function spX_xRebuildIndexes_GetName() As String
-        Return GetSqlObjectName(Nothing, SqlObjectType.xRebuildIndexes, False)
+        Return GetSqlObjectName(Nothing, SqlObjectType.SpRebuildIndexes, False)
     End Function
     ''' <summary>
     ''' Writes one procedure that rebuilds the indexes of every scanned table. Tables flagged to be
@@ -1831,7 +1831,7 @@ Public Class Group1
     Public Sub spX_xRebuildIndexes()
         Try
             Source.CurrentTemplate.ExecutionStatusMessage = "The stored procedure was successfully generated."
-            GetReccurentSPSQLHeader(Nothing, SqlObjectType.xRebuildIndexes)
+            GetReccurentSPSQLHeader(Nothing, SqlObjectType.SpRebuildIndexes)
 
             Response.WriteLine("")
             Response.WriteLine("As")
@@ -1875,7 +1875,7 @@ Public Class Group1
     End Sub
 
     Public Function spD_xDeleteDatabase_GetName() As String
-        Return GetSqlObjectName(Nothing, SqlObjectType.xDeleteDatabase, False)
+        Return GetSqlObjectName(Nothing, SqlObjectType.SpDeleteDatabase, False)
     End Function
     ''' <summary>
     ''' Writes a procedure that empties every scanned table in the order computed by DeleteAll.
@@ -1883,7 +1883,7 @@ Public Class Group1
     Public Sub spD_xDeleteDatabase()
         Try
             Source.CurrentTemplate.ExecutionStatusMessage = "The stored procedure was successfully generated."
-            GetReccurentSPSQLHeader(Nothing, SqlObjectType.xDeleteDatabase)
+            GetReccurentSPSQLHeader(Nothing, SqlObjectType.SpDeleteDatabase)
             Response.WriteLine("")
             Response.WriteLine(GetString(10, DynamicParameters_Language.ToString()))
             Response.WriteLine("")

@@ -137,7 +137,7 @@ Partial Public Class Group3
                     Dim ResultedTable As SqlObjectType
                     FindRelatedTable(Application, StoredProcedure, ResultedTable)
 
-                    If ResultedTable <> SqlObjectType.None Then
+                    If ResultedTable <> SqlObjectType.SpNone Then
                         ' The generated line reads objTab.ToolBoxItems.Add "<first name>",
                         ' "<second name>," + DllPath, vsToolBoxItemFormatDotNETComponent. The
                         ' comma is kept inside the literal so the component data becomes
@@ -164,7 +164,7 @@ Partial Public Class Group3
                     Dim ResultedTable As SqlObjectType
                     FindRelatedTable(Application, StoredProcedure, ResultedTable)
 
-                    If ResultedTable <> SqlObjectType.None Then
+                    If ResultedTable <> SqlObjectType.SpNone Then
                         Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & _
                                            GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WebDataList, False) & _
                                            """, """ & _
@@ -186,7 +186,7 @@ Partial Public Class Group3
                     Dim ResultedTable As SqlObjectType
                     FindRelatedTable(Application, StoredProcedure, ResultedTable)
 
-                    If ResultedTable <> SqlObjectType.None Then
+                    If ResultedTable <> SqlObjectType.SpNone Then
                         Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & _
                                            GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WebDataGrid, False) & _
                                            """, """ & _
@@ -208,7 +208,7 @@ Partial Public Class Group3
                     Dim ResultedTable As SqlObjectType
                     FindRelatedTable(Application, StoredProcedure, ResultedTable)
 
-                    If ResultedTable <> SqlObjectType.None Then
+                    If ResultedTable <> SqlObjectType.SpNone Then
                         Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & _
                                            GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WebCheckBoxList, False) & _
                                            """, """ & _
@@ -230,7 +230,7 @@ Partial Public Class Group3
                     Dim ResultedTable As SqlObjectType
                     FindRelatedTable(Application, StoredProcedure, ResultedTable)
 
-                    If ResultedTable <> SqlObjectType.None Then
+                    If ResultedTable <> SqlObjectType.SpNone Then
                         Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & _
                                            GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WebListBox, False) & _
                                            """, """ & _
@@ -252,7 +252,7 @@ Partial Public Class Group3
                     Dim ResultedTable As SqlObjectType
                     FindRelatedTable(Application, storedProcedure, ResultedTable)
 
-                    If ResultedTable <> SqlObjectType.None Then
+                    If ResultedTable <> SqlObjectType.SpNone Then
                         Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & _
                                            GetWindowsWebCustomObjectName(Application, Source, storedProcedure, WindowsWebObject.WebDropDownList, False) & _
                                            """, """ & _

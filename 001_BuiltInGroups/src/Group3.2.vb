@@ -29,7 +29,7 @@ Partial Public Class Group3
 			Else
 				If Table.HasPrimaryKey Then
 
-					Dim RelatedStoredProcedureName As String = GetSqlObjectName(Table, SqlObjectType.StoredProcedure, False)
+					Dim RelatedStoredProcedureName As String = GetSqlObjectName(Table, SqlObjectType.SpSelect, False)
 					Dim RelatedStoredProcedure As Olymars.SqlDbScan.StoredProcedure = Application.StoredProcedures((RelatedStoredProcedureName))
 
 					' A missing select procedure is reported as Error, while a table without a
@@ -242,7 +242,7 @@ Partial Public Class Group3
 						Response.WriteLine("")
 
 						For Each col As Olymars.SqlDbScan.Column In Table.Columns
-							Dim strColumnDescription As String = GetExtendedProperty(col, ExtendedPropertyEnum.Description)
+							Dim strColumnDescription As String = GetExtendedProperty(col, ExtendedPropertyEnum.Olymars_Description)
 							' The description goes into an XML doc comment, so it is encoded
 							' first.
 							strColumnDescription = EncodeStringForXml(strColumnDescription)
@@ -285,7 +285,7 @@ Partial Public Class Group3
 						Response.WriteLine("		/// </summary>")
 						Dim PrimaryKeyList As String = ""
 						For Each col As Olymars.SqlDbScan.Column In Table.PrimaryKeys
-							Dim strColumnDescription As String = GetExtendedProperty(col, ExtendedPropertyEnum.Description)
+							Dim strColumnDescription As String = GetExtendedProperty(col, ExtendedPropertyEnum.Olymars_Description)
 							strColumnDescription = EncodeStringForXml(strColumnDescription)
 
 							Response.WriteLine("		/// <param name=""col_" & GetProperName(col.Name, False) & """>" & strColumnDescription & "</param>")

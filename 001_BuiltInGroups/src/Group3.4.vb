@@ -42,7 +42,7 @@ Partial Public Class Group3
         Dim Type As String ' Object's type
 
         ' Get the SqlObjectName of the corresponding stored procedure
-        SqlObjectName = CommonClass.GetSqlObjectName(Table, SqlObjectType.StoredProcedure, False)
+        SqlObjectName = CommonClass.GetSqlObjectName(Table, SqlObjectType.SpDisplay, False)
         ' Does the corresponding stored procedure exist? It is mandatory for this template
         StoredProcedure = Application.StoredProcedures(SqlObjectName)
         If StoredProcedure Is Nothing Then
@@ -70,19 +70,19 @@ Partial Public Class Group3
 
         ' Usually, ClassType is one of the built-in standard ones
         Select Case ClassType
-            Case WindowsWebObject.CheckedListBox
+            Case WindowsWebObject.WinCheckedListBox
                 NameSpaceName = CommonClass.GetNamespaceName(Application, Source, "Olymars/WindowsNamespaceName") & ".CheckedListBoxes"
                 Type = "Windows"
-            Case WindowsWebObject.ComboBox
+            Case WindowsWebObject.WinComboBox
                 NameSpaceName = CommonClass.GetNamespaceName(Application, Source, "Olymars/WindowsNamespaceName") & ".ComboBoxes"
                 Type = "Windows"
-            Case WindowsWebObject.DataGrid
+            Case WindowsWebObject.WinDataGrid
                 NameSpaceName = CommonClass.GetNamespaceName(Application, Source, "Olymars/WindowsNamespaceName") & ".DataGrids"
                 Type = "Windows"
             Case WindowsWebObject.WebDataGrid
                 NameSpaceName = CommonClass.GetNamespaceName(Application, Source, "Olymars/WebNamespaceName") & ".DataGrids"
                 Type = "Windows"
-            Case WindowsWebObject.ListBox
+            Case WindowsWebObject.WinListBox
                 NameSpaceName = CommonClass.GetNamespaceName(Application, Source, "Olymars/WindowsNamespaceName") & ".ListBoxes"
                 Type = "Windows"
             Case WindowsWebObject.WebListBox
@@ -151,7 +151,7 @@ Partial Public Class Group3
 
         If Type = "Windows" Then
             Response.WriteLine("		private bool bindingInProgress = false;")
-            If ClassType = WindowsWebObject.CheckedListBox Then
+            If ClassType = WindowsWebObject.WinCheckedListBox Then
                 Response.WriteLine("		private bool internalItemCheckStateUpdateInProgress = false;")
             End If
         End If
@@ -183,7 +183,7 @@ Partial Public Class Group3
             Response.WriteLine("		}")
             Response.WriteLine("")
 
-            If ClassType = WindowsWebObject.CheckedListBox Then
+            If ClassType = WindowsWebObject.WinCheckedListBox Then
                 Response.WriteLine("		/// <summary>")
                 Response.WriteLine("		/// Returns True if an internal item CheckState update operation is in progress.")
                 Response.WriteLine("		/// </summary>")
@@ -296,7 +296,7 @@ Partial Public Class Group3
             Response.WriteLine("")
 
             Select Case ClassType
-                Case WindowsWebObject.ListBox
+                Case WindowsWebObject.WinListBox
                     Response.WriteLine("		/// <summary>")
                     Response.WriteLine("		/// Returns an array of the currently selected records primary keys. This is only")
                     Response.WriteLine("		/// available when SelectionMode=MultiSimple or SelectionMode=MultiExtended")
@@ -324,7 +324,7 @@ Partial Public Class Group3
                     Response.WriteLine("		}")
                     Response.WriteLine("")
 
-                Case WindowsWebObject.CheckedListBox
+                Case WindowsWebObject.WinCheckedListBox
                     Response.WriteLine("		/// <summary>")
                     Response.WriteLine("		/// Returns an array of the currently checked records primary keys")
                     Response.WriteLine("		/// </summary>")
@@ -733,7 +733,7 @@ Partial Public Class Group3
         Response.WriteLine("		public void RefreshData() {")
         Response.WriteLine("")
 
-        If ClassType = WindowsWebObject.CheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
+        If ClassType = WindowsWebObject.WinCheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
             ' A key with no SqlTypes equivalent is mapped to System.Object. It has no Null
             ' member and no typed array to pass, so null is passed instead.
             If Table.PrimaryKeys(0).DotNetType.FullSqlTypesEquivalent = "System.Object" Then
@@ -766,7 +766,7 @@ Partial Public Class Group3
         Response.WriteLine("		public void RefreshData(int startRecord, int maxRecords) {")
         Response.WriteLine("")
 
-        If ClassType = WindowsWebObject.CheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
+        If ClassType = WindowsWebObject.WinCheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
             If Table.PrimaryKeys(0).DotNetType.FullSqlTypesEquivalent = "System.Object" Then
                 Response.WriteLine("			this.RefreshData(null, startRecord, maxRecords);")
             Else
@@ -783,7 +783,7 @@ Partial Public Class Group3
         Response.WriteLine("		}")
         Response.WriteLine("")
 
-        If ClassType = WindowsWebObject.CheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
+        If ClassType = WindowsWebObject.WinCheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
             Response.WriteLine("		/// <summary>")
             Response.WriteLine("		/// Load or reloads all the table content. You can specify which records you want to be checked by default.")
             Response.WriteLine("		/// In order to successfully call this method, you need to call first the Initialize method.")
@@ -846,7 +846,7 @@ Partial Public Class Group3
 
         End If
 
-        If ClassType = WindowsWebObject.CheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
+        If ClassType = WindowsWebObject.WinCheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
             Response.WriteLine("		/// <summary>")
             Response.WriteLine("		/// Load or reloads all the table content. You can specify which records you want to be checked by default.")
             Response.WriteLine("		/// In order to successfully call this method, you need to call first the Initialize method.")
@@ -860,7 +860,7 @@ Partial Public Class Group3
             Response.WriteLine("		/// <param name=""PK_" & PrimaryKeyName & """>Primary key of the record you want to be selected by default.</param>")
         End If
 
-        If ClassType = WindowsWebObject.CheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
+        If ClassType = WindowsWebObject.WinCheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
             Response.WriteLine("		public void RefreshData(" & Table.PrimaryKeys(0).DotNetType.FullSqlTypesEquivalent & "[] ArrayOf_PK_" & PrimaryKeyName & ") {")
             Response.WriteLine("")
             Response.WriteLine("			this.RefreshData(ArrayOf_PK_" & PrimaryKeyName & ", -1, -1);")
@@ -873,7 +873,7 @@ Partial Public Class Group3
         Response.WriteLine("		}")
         Response.WriteLine("")
 
-        If ClassType = WindowsWebObject.CheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
+        If ClassType = WindowsWebObject.WinCheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
             Response.WriteLine("		/// <summary>")
             Response.WriteLine("		/// Load or reloads all the table content. You can specify which records you want to be checked by default.")
             Response.WriteLine("		/// In order to successfully call this method, you need to call first the Initialize method.")
@@ -890,14 +890,14 @@ Partial Public Class Group3
         Response.WriteLine("		/// <param name=""startRecord"">The zero-based record number to start with.</param>")
         Response.WriteLine("		/// <param name=""maxRecords"">The maximum number of records to retrieve.</param>")
 
-        If ClassType = WindowsWebObject.CheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
+        If ClassType = WindowsWebObject.WinCheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
             Response.WriteLine("		public void RefreshData(" & Table.PrimaryKeys(0).DotNetType.FullSqlTypesEquivalent & "[] ArrayOf_PK_" & PrimaryKeyName & ", int startRecord, int maxRecords) {")
         Else
             Response.WriteLine("		public void RefreshData(" & Table.PrimaryKeys(0).DotNetType.FullSqlTypesEquivalent & " PK_" & PrimaryKeyName & ", int startRecord, int maxRecords) {")
         End If
         Response.WriteLine("")
 
-        If ClassType = WindowsWebObject.ListBox Then
+        If ClassType = WindowsWebObject.WinListBox Then
             ' These checks are emitted only for ListBox. For every other kind, an
             ' uninitialized control is caught by the default branch of the connection switch
             ' below.
@@ -986,7 +986,7 @@ Partial Public Class Group3
 
         Response.WriteLine("")
 
-        If ClassType = WindowsWebObject.CheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
+        If ClassType = WindowsWebObject.WinCheckedListBox Or ClassType = WindowsWebObject.WebCheckBoxList Then
             If Type = "Windows" Then
                 Response.WriteLine("				System.Data.DataView dataView = DS.Tables[""" & DataClassesStoredProcedureName & """].DefaultView;")
                 Response.WriteLine("")
@@ -1057,7 +1057,7 @@ Partial Public Class Group3
         Response.WriteLine("")
         Response.WriteLine("		}")
 
-        If ClassType = WindowsWebObject.CheckedListBox Then
+        If ClassType = WindowsWebObject.WinCheckedListBox Then
             Response.WriteLine("")
             Response.WriteLine("		/// <summary>")
             Response.WriteLine("		/// Sets all records to a given System.Windows.Forms.CheckState value.")
@@ -1229,7 +1229,7 @@ Partial Public Class Group3
         Response.WriteLine("		public bool RefreshCurrentRecord() {")
         Response.WriteLine("")
 
-        If ClassType = WindowsWebObject.ListBox Then
+        If ClassType = WindowsWebObject.WinListBox Then
             ' RefreshCurrentRecord on a ListBox requires SelectionMode One, so that
             ' SelectedIndex and SelectedValue identify one record.
             Response.WriteLine("			if (this.SelectionMode != System.Windows.Forms.SelectionMode.One) {")

@@ -9,7 +9,7 @@ Partial Public Class Group3
 
 #Region " 3.2. C# Web DropDownList Control"
 	Public Function CSWebFormDropDownList_GetName(ByVal Table As Table) As String
-		Return "Web\DropDownLists\CS\" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, WindowsWebObject.WebFormDropDownList, False) & ".cs"
+		Return "Web\DropDownLists\CS\" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, WindowsWebObject.WebDropDownList, False) & ".cs"
 	End Function
 
 	Public Sub CSWebFormDropDownList(ByVal Table As Table)
@@ -28,8 +28,8 @@ Partial Public Class Group3
 
 			' Images are copied before the control is created, so a failure in CopyImages means no
 			' control is generated for this table.
-			CopyImages(Me.Source, WindowsWebObject.WebFormDropDownList)
-			CreateControls(Table, WindowsWebObject.WebFormDropDownList)
+			CopyImages(Me.Source, WindowsWebObject.WebDropDownList)
+			CreateControls(Table, WindowsWebObject.WebDropDownList)
 
 		Catch e As Exception
 			' Any exception overrides the status with Error; the status message keeps only
@@ -59,7 +59,7 @@ Partial Public Class Group3
 
 #Region " 4.2. C# Web ListBox Control"
 	Public Function CSWebFormListBox_GetName(ByVal Table As Table) As String
-		Return "Web\ListBoxes\CS\" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, WindowsWebObject.WebFormListBox, False) & ".cs"
+		Return "Web\ListBoxes\CS\" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, WindowsWebObject.WebListBox, False) & ".cs"
 	End Function
 	
 	''' <summary>
@@ -75,8 +75,8 @@ Partial Public Class Group3
 				Return
 			End If
 
-			CopyImages(Me.Source, WindowsWebObject.WebFormListBox)
-			CreateControls(Table, WindowsWebObject.WebFormListBox)
+			CopyImages(Me.Source, WindowsWebObject.WebListBox)
+			CreateControls(Table, WindowsWebObject.WebListBox)
 
 		Catch e As Exception
 			Me.Source.CurrentTemplate.ExecutionStatusCode = GenerationStatus.Error
@@ -102,7 +102,7 @@ Partial Public Class Group3
 
 #Region " 5.2. C# Web CheckBoxList Control"
 	Public Function CSWebFormCheckBoxList_GetName(ByVal Table As Table) As String
-		Return "Web\CheckBoxLists\CS\" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, WindowsWebObject.WebFormCheckBoxList, False) & ".cs"
+		Return "Web\CheckBoxLists\CS\" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, WindowsWebObject.WebCheckBoxList, False) & ".cs"
 	End Function
 
 	''' <summary>
@@ -118,8 +118,8 @@ Partial Public Class Group3
 				Return
 			End If
 
-			CopyImages(Me.Source, WindowsWebObject.WebFormCheckBoxList)
-			CreateControls(Table, WindowsWebObject.WebFormCheckBoxList)
+			CopyImages(Me.Source, WindowsWebObject.WebCheckBoxList)
+			CreateControls(Table, WindowsWebObject.WebCheckBoxList)
 
 		Catch e As Exception
 			Me.Source.CurrentTemplate.ExecutionStatusCode = GenerationStatus.Error
@@ -149,7 +149,7 @@ Partial Public Class Group3
 	''' standard object name.
 	''' </summary>
 	Public Function CSWebFormDataGrid_GetName(ByVal Table As Table) As String
-		Return "Web\DataGrids\CS\" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, WindowsWebObject.WebFormDataGrid, False) & ".cs"
+		Return "Web\DataGrids\CS\" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, WindowsWebObject.WebDataGrid, False) & ".cs"
 	End Function
 	
 	''' <summary>
@@ -171,7 +171,7 @@ Partial Public Class Group3
 			
 			' The lookup uses the name GetSqlObjectName builds for the grid search procedure; it
 			' must match a procedure name in Application.StoredProcedures.
-			SqlObjectName = GetSqlObjectName(Table, SqlObjectType.GridSearchStoredProcedure, False)
+			SqlObjectName = GetSqlObjectName(Table, SqlObjectType.SpSelect, False)
 			Result = Me.Application.StoredProcedures(SqlObjectName)
 
 			' A missing procedure is reported as Error, not ErrorAndContinue, and the method
@@ -182,8 +182,8 @@ Partial Public Class Group3
 				Return
 			End If
 
-			CopyImages(Me.Source, WindowsWebObject.WebFormDataGrid)
-			CreateDataGridLike(Table, WindowsWebObject.WebFormDataGrid)
+			CopyImages(Me.Source, WindowsWebObject.WebDataGrid)
+			CreateDataGridLike(Table, WindowsWebObject.WebDataGrid)
 
 		Catch e As Exception
 			Me.Source.CurrentTemplate.ExecutionStatusCode = GenerationStatus.Error

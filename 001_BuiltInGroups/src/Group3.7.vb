@@ -25,7 +25,7 @@ Partial Public Class Group3
         Dim NamespaceName As String = Nothing
         ' The stored procedure is found by a name derived from the table. DataClassName names the
         ' Params class, the SPs class and the DataSet table read in RefreshData.
-        Dim SpName As String = CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False)
+        Dim SpName As String = CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False)
         Dim Proc As StoredProcedure = Me.Application.StoredProcedures(SpName)
         Dim DataClassName As String = CommonClass.GetDataClassStoredProcedureName(Me.Application, Me.Source, Proc, False)
         Dim TableClassName As String = CommonClass.GetProperName(Table.Name, False)
@@ -38,52 +38,52 @@ Partial Public Class Group3
         ' ControlType for exactly "Windows" or "Web".
         Select Case ClassType
 
-            Case CommonClass.WindowsWebObject.CheckedListBox
+            Case CommonClass.WindowsWebObject.WinCheckedListBox
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WindowsNamespaceName") & ".CheckedListBoxes"
                 ControlType = "Windows"
 
-            Case CommonClass.WindowsWebObject.ComboBox
+            Case CommonClass.WindowsWebObject.WinComboBox
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WindowsNamespaceName") & ".ComboBoxes"
                 ControlType = "Windows"
 
-            Case CommonClass.WindowsWebObject.DataGrid
+            Case CommonClass.WindowsWebObject.WinDataGrid
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WindowsNamespaceName") & ".DataGrids"
                 ControlType = "Windows"
 
-            Case CommonClass.WindowsWebObject.DataGridWeb
+            Case CommonClass.WindowsWebObject.WebDataGrid
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WebNamespaceName") & ".DataGrids"
                 ControlType = "Web"
 
-            Case CommonClass.WindowsWebObject.ListBox
+            Case CommonClass.WindowsWebObject.WinListBox
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WindowsNamespaceName") & ".ListBoxes"
                 ControlType = "Windows"
 
-            Case CommonClass.WindowsWebObject.ListBoxWeb
+            Case CommonClass.WindowsWebObject.WebListBox
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WebNamespaceName") & ".ListBoxes"
                 ControlType = "Web"
 
-            Case CommonClass.WindowsWebObject.CheckBoxList
+            Case CommonClass.WindowsWebObject.WebCheckBoxList
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WebNamespaceName") & ".CheckBoxLists"
                 ControlType = "Web"
 
-            Case CommonClass.WindowsWebObject.DataList
+            Case CommonClass.WindowsWebObject.WebDataList
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WebNamespaceName") & ".DataLists"
                 ControlType = "Web"
 
-            Case CommonClass.WindowsWebObject.DropDownList
+            Case CommonClass.WindowsWebObject.WebDropDownList
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WebNamespaceName") & ".DropDownLists"
                 ControlType = "Web"
 
-            Case CommonClass.WindowsWebObject.Repeater
+            Case CommonClass.WindowsWebObject.WebRepeater
 
                 NamespaceName = CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/WebNamespaceName") & ".Repeaters"
                 ControlType = "Web"
@@ -639,7 +639,7 @@ Partial Public Class Group3
         ' Only DataList and DataGridWeb get a DataKeyField, and it comes only from the first
         ' primary-key column, so a composite key is keyed on that column alone. A table without a
         ' primary key leaves DataKeyField unset.
-        If Table.PrimaryKeys.Count <> 0 And (ClassType = CommonClass.WindowsWebObject.DataList Or ClassType = CommonClass.WindowsWebObject.DataGridWeb) Then
+        If Table.PrimaryKeys.Count <> 0 And (ClassType = CommonClass.WindowsWebObject.WebDataList Or ClassType = CommonClass.WindowsWebObject.WebDataGrid) Then
 
             Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "this.DataKeyField = """ & Table.PrimaryKeys(0).Name & """;")
 

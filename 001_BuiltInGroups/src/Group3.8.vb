@@ -12,14 +12,14 @@ Partial Public Class Group3
 		' output.
 		CommonClass.CSComment(Application, Response, Source, 1, DynamicParameters_Language.ToString, DynamicParameters_DeveloperAlias)
 
-		Const WindowsWebType As CommonClass.WindowsWebObject = CommonClass.WindowsWebObject.DataGrid
+		Const WindowsWebType As CommonClass.WindowsWebObject = CommonClass.WindowsWebObject.WinDataGrid
 
 		Const extensions As String = "DataGrids"
 		Const ParentVersion As String = "Windows"
 
 		' TableName is the name of the table's selection stored procedure, not the table's own
 		' name, and it is the key looked up in Application.StoredProcedures.
-		Dim TableName As String = CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedureForSelection, False)
+		Dim TableName As String = CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False)
 		Dim Procedure As Olymars.SqlDbScan.StoredProcedure = Application.StoredProcedures(TableName)
 		Dim procName As String = CommonClass.GetDataClassStoredProcedureName(Application, Source, Procedure, False)
 		Dim tableProperName As String = CommonClass.GetProperName(Table.Name, False)
@@ -426,7 +426,7 @@ Partial Public Class Group3
 			' Every column is looked up by name, so the filled table must contain all of them.
 			' Double quotes in a caption are escaped for the C# literal: My "Id" becomes My
 			' \"Id\".
-			Response.WriteLine("			this.dataSet.Tables[""" & Table.Name & """].Columns[""" & columns.Name & """].Caption = """ & CommonClass.GetExtendedProperty(columns, CommonClass.ExtendedPropertyEnum.Caption).Replace("""", "\""") & """;")
+			Response.WriteLine("			this.dataSet.Tables[""" & Table.Name & """].Columns[""" & columns.Name & """].Caption = """ & CommonClass.GetExtendedProperty(columns, CommonClass.ExtendedPropertyEnum.Olymars_ColumnLabel).Replace("""", "\""") & """;")
 		Next
 		Response.WriteLine("")
 		' The flag is raised while DataSource is assigned so that handlers triggered by the

@@ -19,7 +19,7 @@ Partial Public Class Group3
     ''' </summary>
     Public Function CSWebFormRepeater_GetName(ByVal Table As Table) As String
 
-        Return "Web\Repeaters\CS\" & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, CommonClass.WindowsWebObject.Repeater, False) & ".cs"
+        Return "Web\Repeaters\CS\" & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, CommonClass.WindowsWebObject.WebRepeater, False) & ".cs"
 
     End Function
 
@@ -46,7 +46,7 @@ Partial Public Class Group3
 
             ' The table's Select stored procedure is required. Without it the template reports
             ' Error and writes nothing, and no images are copied.
-            _FindName = CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Select, False)
+            _FindName = CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False)
             _Proc = Me.Application.StoredProcedures(_FindName)
             If _Proc Is Nothing Then
                 Me.Source.CurrentTemplate.ExecutionStatusCode = GenerationStatus.Error
@@ -56,8 +56,8 @@ Partial Public Class Group3
 
             ' Images are copied only after both checks pass, so skipped tables leave no image
             ' files behind.
-            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.Repeater)
-            Me.CreateDataGridLike(Table, CommonClass.WindowsWebObject.Repeater)
+            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WebRepeater)
+            Me.CreateDataGridLike(Table, CommonClass.WindowsWebObject.WebRepeater)
 
         Catch ex As Exception
 
@@ -97,7 +97,7 @@ Partial Public Class Group3
     ''' </summary>
     Public Function CSWebFormDataList_GetName(ByVal Table As Table) As String
 
-        Return "Web\DataLists\CS\" & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, CommonClass.WindowsWebObject.DataList, False) & ".cs"
+        Return "Web\DataLists\CS\" & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, Table, CommonClass.WindowsWebObject.WebDataList, False) & ".cs"
 
     End Function
 
@@ -120,7 +120,7 @@ Partial Public Class Group3
 
             ' Same rule as the repeater: the Select procedure for the table must exist or nothing
             ' is generated.
-            _FindName = CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Select, False)
+            _FindName = CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False)
             _Proc = Me.Application.StoredProcedures(_FindName)
             If _Proc Is Nothing Then
                 Me.Source.CurrentTemplate.ExecutionStatusCode = GenerationStatus.Error
@@ -129,8 +129,8 @@ Partial Public Class Group3
             End If
 
             ' Images for data lists are copied only when generation goes ahead.
-            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.DataList)
-            Me.CreateDataGridLike(Table, CommonClass.WindowsWebObject.DataList)
+            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WebDataList)
+            Me.CreateDataGridLike(Table, CommonClass.WindowsWebObject.WebDataList)
 
         Catch ex As Exception
 
@@ -308,12 +308,12 @@ Partial Public Class Group3
                     ' FindRelatedTable setting it for the current procedure.
                     CommonClass.FindRelatedTable(Me.Application, _Proc, _Type)
 
-                    If _Type <> CommonClass.SqlObjectType.CustomStoredProcedure Then
+                    If _Type <> CommonClass.SqlObjectType.SpNone Then
 
                         ' The first name is the toolbox caption. The second, joined with "," and
                         ' DllPath, forms the "TypeName,path" string the toolbox uses to load the
                         ' component from the DLL.
-                        Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.DataGrid, False) & """, """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.DataGrid, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
+                        Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.WinDataGrid, False) & """, """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.WinDataGrid, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
 
                     End If
 
@@ -332,9 +332,9 @@ Partial Public Class Group3
 
                     CommonClass.FindRelatedTable(Me.Application, _Proc, _Type)
 
-                    If _Type <> CommonClass.SqlObjectType.CustomStoredProcedure Then
+                    If _Type <> CommonClass.SqlObjectType.SpNone Then
 
-                        Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.CheckedListBox, False) & """, """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.CheckedListBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
+                        Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.WinCheckedListBox, False) & """, """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.WinCheckedListBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
 
                     End If
 
@@ -353,9 +353,9 @@ Partial Public Class Group3
 
                     CommonClass.FindRelatedTable(Me.Application, _Proc, _Type)
 
-                    If _Type <> CommonClass.SqlObjectType.CustomStoredProcedure Then
+                    If _Type <> CommonClass.SqlObjectType.SpNone Then
 
-                        Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.ListBox, False) & """, """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.ListBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
+                        Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.WinListBox, False) & """, """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.WinListBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
 
                     End If
 
@@ -374,9 +374,9 @@ Partial Public Class Group3
 
                     CommonClass.FindRelatedTable(Me.Application, _Proc, _Type)
 
-                    If _Type <> CommonClass.SqlObjectType.CustomStoredProcedure Then
+                    If _Type <> CommonClass.SqlObjectType.SpNone Then
 
-                        Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.ComboBox, False) & """, """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.ComboBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
+                        Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.WinComboBox, False) & """, """ & CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, _Proc, CommonClass.WindowsWebObject.WinComboBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
 
                     End If
 
@@ -397,7 +397,7 @@ Partial Public Class Group3
                 ' sections below require exactly one primary key column.
                 If Not _Table.MustBeIgnored And _Table.HasPrimaryKey Then
 
-                    Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.DataGrid, False) & """, """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.DataGrid, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
+                    Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.WinDataGrid, False) & """, """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.WinDataGrid, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
 
                 End If
 
@@ -413,7 +413,7 @@ Partial Public Class Group3
                 ' Tables with a composite key or no key are left out of this tab.
                 If Not _Table.MustBeIgnored And _Table.PrimaryKeys.Count = 1 Then
 
-                    Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.CheckedListBox, False) & """, """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.CheckedListBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
+                    Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.WinCheckedListBox, False) & """, """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.WinCheckedListBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
 
                 End If
 
@@ -428,7 +428,7 @@ Partial Public Class Group3
 
                 If Not _Table.MustBeIgnored And _Table.PrimaryKeys.Count = 1 Then
 
-                    Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.ListBox, False) & """, """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.ListBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
+                    Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.WinListBox, False) & """, """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.WinListBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
 
                 End If
 
@@ -443,7 +443,7 @@ Partial Public Class Group3
 
                 If Not _Table.MustBeIgnored And _Table.PrimaryKeys.Count = 1 Then
 
-                    Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.ComboBox, False) & """, """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.ComboBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
+                    Me.Response.WriteLine(vbTab & "objTab.ToolBoxItems.Add """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.WinComboBox, False) & """, """ & CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, _Table, CommonClass.WindowsWebObject.WinComboBox, True) & ","" + DllPath, vsToolBoxItemFormatDotNETComponent")
 
                 End If
 

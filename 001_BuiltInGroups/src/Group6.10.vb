@@ -63,7 +63,7 @@ Partial Public Class Group6
       Response.WriteLine("									<td>")
       ' Links to the select overview page for this table. The file name is built from the raw
       ' Table.Name, not the proper name.
-      Response.WriteLine("										<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.Class, False) & "</a>")
+      Response.WriteLine("										<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "</a>")
       Response.WriteLine("									</td>")
       Response.WriteLine("								</tr>")
       Response.WriteLine("								<tr>")
@@ -90,7 +90,7 @@ Partial Public Class Group6
       Response.WriteLine("										<i>Class</i>:")
       Response.WriteLine("									</td>")
       Response.WriteLine("									<td>")
-      Response.WriteLine("										<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.Class, False) & "</a>")
+      Response.WriteLine("										<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "</a>")
       Response.WriteLine("									</td>")
       Response.WriteLine("								</tr>")
       Response.WriteLine("								<tr>")
@@ -109,7 +109,7 @@ Partial Public Class Group6
       Response.WriteLine("					</tr>")
       Response.WriteLine("					<tr>")
       Response.WriteLine("						<td>")
-      Response.WriteLine("							<a href=""../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.Class, False) & ".htm"">" & GetSqlObjectName(Table, SqlObjectType.Class, False) & "</a>")
+      Response.WriteLine("							<a href=""../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & ".htm"">" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "</a>")
       Response.WriteLine("						</td>")
       Response.WriteLine("						<td>")
       Response.WriteLine("							Stored Procedure")
@@ -117,7 +117,7 @@ Partial Public Class Group6
       Response.WriteLine("					</tr>")
       Response.WriteLine("					<tr>")
       Response.WriteLine("						<td>")
-      Response.WriteLine("							<a href=""../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.Class, False) & ".htm"">" & GetSqlObjectName(Table, SqlObjectType.Class, False) & "</a>")
+      Response.WriteLine("							<a href=""../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & ".htm"">" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "</a>")
       Response.WriteLine("						</td>")
       Response.WriteLine("						<td>")
       Response.WriteLine("							Inline table-valued Function")
@@ -460,7 +460,7 @@ Partial Public Class Group6
       For Each objColumn In Table.Columns
         ' The column description comes from the MS_Description extended property and is written
         ' between the bold tags as it is.
-        strDescription = GetExtendedProperty(objColumn, ExtendedPropertyEnum.MS_Description)
+        strDescription = GetExtendedProperty(objColumn, ExtendedPropertyEnum.Olymars_Description)
         strProperColumnName = GetProperName(objColumn.Name, False)
         Response.WriteLine("			<a name=""Col_" & strProperColumnName & """></a>")
         Response.WriteLine("			<div class=""Highlight"">")

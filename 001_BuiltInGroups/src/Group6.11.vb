@@ -57,10 +57,10 @@ Partial Public Class Group6
             Response.WriteLine("						<li>")
             ' Both underlying classes link to the same Select overview page. Only the displayed
             ' class name differs, Parameters versus StoredProcedures.
-            Response.WriteLine("							[<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/DataClassesNamespaceName") & ".Parameters." & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SelectSP, False) & "</a>]")
+            Response.WriteLine("							[<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/DataClassesNamespaceName") & ".Parameters." & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & "</a>]")
             Response.WriteLine("						</li>")
             Response.WriteLine("						<li>")
-            Response.WriteLine("							[<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/DataClassesNamespaceName") & ".StoredProcedures." & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SelectSP, False) & "</a>].<br>")
+            Response.WriteLine("							[<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/DataClassesNamespaceName") & ".StoredProcedures." & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & "</a>].<br>")
             Response.WriteLine("						</li>")
             Response.WriteLine("					</ul>")
             Response.WriteLine("					<br>")
@@ -115,7 +115,7 @@ Partial Public Class Group6
             Response.WriteLine("					<div class=""Code"">")
             Response.WriteLine("						<div class=""FixedComment"">")
             Response.WriteLine("							// Let's build a connection string to the database.<br>")
-            Response.WriteLine("							// Note: the connection string policy is described <a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SelectSP, False) & "_CS.htm#Connection"">here</a>.<br>")
+            Response.WriteLine("							// Note: the connection string policy is described <a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & "_CS.htm#Connection"">here</a>.<br>")
             Response.WriteLine("							// <br>")
             Response.WriteLine("							// To see the documentation on how to build this connection string,<br>")
             Response.WriteLine("							// <a href=""ms-help://MS.NETFrameworkSDK/cpref/html/frlrfSystemDataSqlClientSqlConnectionClassConnectionStringTopic.htm"">click here</a>")

@@ -44,10 +44,10 @@ Partial Public Class Group6
             ' Both underlying classes link to the same Select overview page, because the
             ' parameters class and the stored procedure class belong to the same Select
             ' procedure.
-            Response.WriteLine("							[<a href=""../Tables/HowTo_Select/" & TABLE.Name & "_Overview.htm"">" & GetNamespaceName(Application, Source, "Olymars/DataClassesNamespaceName") & ".Parameters." & GetSqlObjectName(Table, SqlObjectType.SelectSP, False) & "</a>]")
+            Response.WriteLine("							[<a href=""../Tables/HowTo_Select/" & TABLE.Name & "_Overview.htm"">" & GetNamespaceName(Application, Source, "Olymars/DataClassesNamespaceName") & ".Parameters." & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "</a>]")
             Response.WriteLine("						</li>")
             Response.WriteLine("						<li>")
-            Response.WriteLine("							[<a href=""../Tables/HowTo_Select/" & TABLE.Name & "_Overview.htm"">" & GetNamespaceName(Application, Source, "Olymars/DataClassesNamespaceName") & ".StoredProcedures." & GetSqlObjectName(Table, SqlObjectType.SelectSP, False) & "</a>].<br>")
+            Response.WriteLine("							[<a href=""../Tables/HowTo_Select/" & TABLE.Name & "_Overview.htm"">" & GetNamespaceName(Application, Source, "Olymars/DataClassesNamespaceName") & ".StoredProcedures." & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "</a>].<br>")
             Response.WriteLine("						</li>")
             Response.WriteLine("					</ul>")
             Response.WriteLine("					<br>")
@@ -102,7 +102,7 @@ Partial Public Class Group6
 
             Response.WriteLine("						<div class=""FixedComment"">")
             Response.WriteLine("							' Let's build a connection string to the database.<br>")
-            Response.WriteLine("							' Note: the connection string policy is described <a href=""../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SelectSP, False) & "_CS.htm#Connection"">here</a>.<br>")
+            Response.WriteLine("							' Note: the connection string policy is described <a href=""../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "_CS.htm#Connection"">here</a>.<br>")
             Response.WriteLine("							' <br>")
             Response.WriteLine("							' To see the documentation on how to build this connection string,<br>")
             Response.WriteLine("							' <a href=""ms-help://MS.NETFrameworkSDK/cpref/html/frlrfSystemDataSqlClientSqlConnectionClassConnectionStringTopic.htm"">click here</a>")
@@ -250,16 +250,16 @@ Partial Public Class Group6
             Response.WriteLine("					<li>")
             ' Each of the four stored procedures links to the overview page of its own
             ' operation folder, so those folder names must match the pages produced for them.
-            Response.WriteLine("						<a href=""../Tables/HowTo_Insert/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.InsertSP, False) & "</a>")
+            Response.WriteLine("						<a href=""../Tables/HowTo_Insert/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.SpInsert, False) & "</a>")
             Response.WriteLine("					</li>")
             Response.WriteLine("					<li>")
-            Response.WriteLine("						<a href=""../Tables/HowTo_Update/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.UpdateSP, False) & "</a>")
+            Response.WriteLine("						<a href=""../Tables/HowTo_Update/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & "</a>")
             Response.WriteLine("					</li>")
             Response.WriteLine("					<li>")
-            Response.WriteLine("						<a href=""../Tables/HowTo_Delete/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.DeleteSP, False) & "</a>")
+            Response.WriteLine("						<a href=""../Tables/HowTo_Delete/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.SpDelete, False) & "</a>")
             Response.WriteLine("					</li>")
             Response.WriteLine("					<li>")
-            Response.WriteLine("						<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.SelectSP, False) & "</a>")
+            Response.WriteLine("						<a href=""../Tables/HowTo_Select/" & Table.Name & "_Overview.htm"">" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "</a>")
             Response.WriteLine("					</li>")
             Response.WriteLine("				</ul>")
             ' This anchor and the Members link below point to the file named by

@@ -563,7 +563,7 @@ Partial Public Class Group6
 			If table.HasForeignKey Then
 				For Each Col In CType(table.ForeignKeys, System.Collections.ArrayList)
 					Response.WriteLine("					<b>FK_" & CommonClass.GetProperName(Col.Name, True) & "</b>: Value for this foreign key.<br>")
-					Response.WriteLine("					&nbsp;&nbsp;&nbsp;Database description of this parameter: <b>" & CommonClass.GetExtendedProperty(Col, CommonClass.ExtendedPropertyEnum.Description) & "</b><br>")
+					Response.WriteLine("					&nbsp;&nbsp;&nbsp;Database description of this parameter: <b>" & CommonClass.GetExtendedProperty(Col, CommonClass.ExtendedPropertyEnum.Olymars_Description) & "</b><br>")
 					Response.WriteLine("					<br>")
 				Next
 			End If
@@ -643,7 +643,7 @@ Partial Public Class Group6
 			If table.HasForeignKey Then
 				For Each Col In CType(table.ForeignKeys, System.Collections.ArrayList)
 					Response.WriteLine("					<b>FK_" & CommonClass.GetProperName(Col.Name, True) & "</b>: Value for this foreign key.<br>")
-					Response.WriteLine("					&nbsp;&nbsp;&nbsp;Database description of this parameter: <b>" & CommonClass.GetExtendedProperty(Col, CommonClass.ExtendedPropertyEnum.Description) & "</b><br>")
+					Response.WriteLine("					&nbsp;&nbsp;&nbsp;Database description of this parameter: <b>" & CommonClass.GetExtendedProperty(Col, CommonClass.ExtendedPropertyEnum.Olymars_Description) & "</b><br>")
 					Response.WriteLine("					<br>")
 				Next
 			End If
@@ -719,7 +719,7 @@ Partial Public Class Group6
 			If table.HasForeignKey Then
 				For Each Col In CType(table.ForeignKeys, System.Collections.ArrayList)
 					Response.WriteLine("					<b>FK_" & CommonClass.GetProperName(Col.Name, True) & "</b>: Value for this foreign key.<br>")
-					Response.WriteLine("					&nbsp;&nbsp;&nbsp;Database description of this parameter: <b>" & CommonClass.GetExtendedProperty(Col, CommonClass.ExtendedPropertyEnum.Description) & "</b><br>")
+					Response.WriteLine("					&nbsp;&nbsp;&nbsp;Database description of this parameter: <b>" & CommonClass.GetExtendedProperty(Col, CommonClass.ExtendedPropertyEnum.Olymars_Description) & "</b><br>")
 					Response.WriteLine("					<br>")
 				Next
 			End If
@@ -796,7 +796,7 @@ Partial Public Class Group6
 			If table.HasForeignKey Then
 				For Each Col In CType(table.ForeignKeys, System.Collections.ArrayList)
 					Response.WriteLine("					<b>FK_" & CommonClass.GetProperName(Col.Name, True) & "</b>: Value for this foreign key.<br>")
-					Response.WriteLine("					&nbsp;&nbsp;&nbsp;Database description of this parameter: <b>" & CommonClass.GetExtendedProperty(Col, CommonClass.ExtendedPropertyEnum.Description) & "</b><br>")
+					Response.WriteLine("					&nbsp;&nbsp;&nbsp;Database description of this parameter: <b>" & CommonClass.GetExtendedProperty(Col, CommonClass.ExtendedPropertyEnum.Olymars_Description) & "</b><br>")
 					Response.WriteLine("					<br>")
 				Next
 			End If

@@ -50,20 +50,20 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<ul>")
             Response.WriteLine("						<li>")
-            Response.WriteLine("							[<a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.Get_Procedure, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.Get_Procedure, False) & "</a>]")
+            Response.WriteLine("							[<a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect, False) & "</a>]")
             Response.WriteLine("						</li>")
             ' The Save procedure is listed only when at least one column lies outside the primary
             ' key; with two key columns out of two, no Save link is written.
             If [Table].PrimaryKeys.Count < [Table].Columns.Count Then
                 Response.WriteLine("						<li>")
-                Response.WriteLine("							[<a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.Save_Procedure, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.Save_Procedure, False) & "</a>]")
+                Response.WriteLine("							[<a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.SpUpdate, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.SpUpdate, False) & "</a>]")
                 Response.WriteLine("						</li>")
             End If
             Response.WriteLine("						<li>")
-            Response.WriteLine("							[<a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.Add_Procedure, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.Add_Procedure, False) & "</a>]")
+            Response.WriteLine("							[<a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.SpInsert, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.SpInsert, False) & "</a>]")
             Response.WriteLine("						</li>")
             Response.WriteLine("						<li>")
-            Response.WriteLine("							[<a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.Delete_Procedure, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.Delete_Procedure, False) & "</a>]")
+            Response.WriteLine("							[<a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDelete, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDelete, False) & "</a>]")
             Response.WriteLine("						</li>")
             Response.WriteLine("					</ul>")
             ' The overview and members pages are linked by file name only, so they must be written
@@ -149,7 +149,7 @@ Partial Public Class Group6
             Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;// Let's build a connection string to the database.<br>")
             ' This link depends on the C# page of the Delete procedure carrying a Connection
             ' anchor; renaming that page or anchor breaks it.
-            Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;// Note: the connection string policy is described <a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.Delete_Procedure, False) & "_CS.htm#Connection"">here</a>.<br>")
+            Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;// Note: the connection string policy is described <a href=""../Stored_Procedures/" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName([Table], BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDelete, False) & "_CS.htm#Connection"">here</a>.<br>")
             Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;// <br>")
             Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;// To see the documentation on how to build this connection string,<br>")
             Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;// <a href=""ms-help://MS.NETFrameworkSDK/cpref/html/frlrfSystemDataSqlClientSqlConnectionClassConnectionStringTopic.htm"">click here</a>")

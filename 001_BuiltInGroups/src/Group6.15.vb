@@ -47,7 +47,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<ul>")
             Response.WriteLine("						<li>")
-            Response.WriteLine("							[<a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.insertStoredProcedure, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.insertStoredProcedure, False) & "</a>]")
+            Response.WriteLine("							[<a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & "</a>]")
             Response.WriteLine("						</li>")
             ' The update procedure is linked only when at least one column lies outside the
             ' primary key. A table of 3 columns with 2 in the key lists insert, update, delete
@@ -55,14 +55,14 @@ Partial Public Class Group6
             ' select.
             If Table.PrimaryKeys.Count < Table.Columns.Count Then
                 Response.WriteLine("						<li>")
-                Response.WriteLine("							[<a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.updateStoredProcedure, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.updateStoredProcedure, False) & "</a>]")
+                Response.WriteLine("							[<a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpUpdate, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpUpdate, False) & "</a>]")
                 Response.WriteLine("						</li>")
             End If
             Response.WriteLine("						<li>")
-            Response.WriteLine("							[<a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.deleteStoredProcedure, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.deleteStoredProcedure, False) & "</a>]")
+            Response.WriteLine("							[<a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False) & "</a>]")
             Response.WriteLine("						</li>")
             Response.WriteLine("						<li>")
-            Response.WriteLine("							[<a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.selectStoredProcedure, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.selectStoredProcedure, False) & "</a>]")
+            Response.WriteLine("							[<a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & "</a>]")
             Response.WriteLine("						</li>")
             Response.WriteLine("					</ul>")
             Response.WriteLine("					To read an overview on this class, click <a href=""HowTo_SqlDataAdapterClass_" & Table.Name & ".htm"">here</a>.<br>")
@@ -146,7 +146,7 @@ Partial Public Class Group6
             Response.WriteLine("						<br>")
             Response.WriteLine("						<div class=""FixedComment"">")
             Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;' Let's build a connection string to the database.<br>")
-            Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;' Note: the connection string policy is described <a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.selectStoredProcedure, False) & "_CS.htm#Connection"">here</a>.<br>")
+            Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;' Note: the connection string policy is described <a href=""../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & "_CS.htm#Connection"">here</a>.<br>")
             Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;' <br>")
             Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;' To see the documentation on how to build this connection string,<br>")
             Response.WriteLine("							&nbsp;&nbsp;&nbsp;&nbsp;' <a href=""ms-help://MS.NETFrameworkSDK/cpref/html/frlrfSystemDataSqlClientSqlConnectionClassConnectionStringTopic.htm"">click here</a>")
@@ -278,7 +278,7 @@ Partial Public Class Group6
     ''' select procedure instead, and the form page uses the raw table name.
     ''' </summary>
     Public Function HowToWinComboBox_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return ("Documentation\Documentation\Windows_Objects\ComboBoxes\WinComboBox_" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.viewStoredProcedure, False) & ".htm")
+        Return ("Documentation\Documentation\Windows_Objects\ComboBoxes\WinComboBox_" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDisplay, False) & ".htm")
     End Function
 
     ''' <summary>
@@ -289,8 +289,8 @@ Partial Public Class Group6
         Try
             If Table.MustBeIgnored Then Exit Sub
 
-            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, CommonClass.WindowsWebObject.WindowsFormComboBox, False), "How to use the Windows ComboBox", "../../")
-            Me.StandardControlsOverview(Table, CommonClass.WindowsWebObject.WindowsFormComboBox)
+            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, CommonClass.WindowsWebObject.WinComboBox, False), "How to use the Windows ComboBox", "../../")
+            Me.StandardControlsOverview(Table, CommonClass.WindowsWebObject.WinComboBox)
             HTMLFooter()
 
         Catch Exception As Exception
@@ -322,7 +322,7 @@ Partial Public Class Group6
     ''' sits in its own ListBoxes folder.
     ''' </summary>
     Public Function HowToWinListBox_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return ("Documentation\Documentation\Windows_Objects\ListBoxes\WinListBox_" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.viewStoredProcedure, False) & ".htm")
+        Return ("Documentation\Documentation\Windows_Objects\ListBoxes\WinListBox_" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDisplay, False) & ".htm")
     End Function
 
     ''' <summary>
@@ -333,8 +333,8 @@ Partial Public Class Group6
         Try
             If Table.MustBeIgnored Then Exit Sub
 
-            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, CommonClass.WindowsWebObject.WindowsFormListBox, False), "How to use the Windows ListBox", "../../")
-            Me.StandardControlsOverview(Table, CommonClass.WindowsWebObject.WindowsFormListBox)
+            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, CommonClass.WindowsWebObject.WinListBox, False), "How to use the Windows ListBox", "../../")
+            Me.StandardControlsOverview(Table, CommonClass.WindowsWebObject.WinListBox)
             HTMLFooter()
 
         Catch Exception As Exception
@@ -364,7 +364,7 @@ Partial Public Class Group6
     ''' CheckedListBoxes folder.
     ''' </summary>
     Public Function HowToWinCheckedListBox_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return ("Documentation\Documentation\Windows_Objects\CheckedListBoxes\WinCheckedListBox_" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.viewStoredProcedure, False) & ".htm")
+        Return ("Documentation\Documentation\Windows_Objects\CheckedListBoxes\WinCheckedListBox_" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDisplay, False) & ".htm")
     End Function
 
     ''' <summary>
@@ -374,8 +374,8 @@ Partial Public Class Group6
         Try
             If Table.MustBeIgnored Then Exit Sub
 
-            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, CommonClass.WindowsWebObject.WindowsFormCheckedListBox, False), "How to use the Windows CheckedListBox", "../../")
-            Me.StandardControlsOverview(Table, CommonClass.WindowsWebObject.WindowsFormCheckedListBox)
+            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, CommonClass.WindowsWebObject.WinCheckedListBox, False), "How to use the Windows CheckedListBox", "../../")
+            Me.StandardControlsOverview(Table, CommonClass.WindowsWebObject.WinCheckedListBox)
             HTMLFooter()
 
         Catch Exception As Exception
@@ -405,7 +405,7 @@ Partial Public Class Group6
     ''' procedure name.
     ''' </summary>
     Public Function HowToWinDataGrid_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
-        Return ("Documentation\Documentation\Windows_Objects\DataGrids\WinDataGrid_" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.selectStoredProcedure, False) & ".htm")
+        Return ("Documentation\Documentation\Windows_Objects\DataGrids\WinDataGrid_" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & ".htm")
     End Function
 
     ''' <summary>
@@ -415,8 +415,8 @@ Partial Public Class Group6
         Try
             If Table.MustBeIgnored Then Exit Sub
 
-            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, CommonClass.WindowsWebObject.WindowsFormDataGrid, False), "How to use the Windows DataGrid", "../../")
-            Me.StandardControlsOverview(Table, CommonClass.WindowsWebObject.WindowsFormDataGrid)
+            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, CommonClass.WindowsWebObject.WinDataGrid, False), "How to use the Windows DataGrid", "../../")
+            Me.StandardControlsOverview(Table, CommonClass.WindowsWebObject.WinDataGrid)
             HTMLFooter()
 
         Catch Exception As Exception

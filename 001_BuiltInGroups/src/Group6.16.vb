@@ -17,13 +17,13 @@ Partial Public Class Group6
 			If Table.PrimaryKeys.Count() <> 1 Then Exit Sub
 
 			'--------------------------------------------------------------------------------
-			HTMLHeader(BuiltInGroupsExtension.CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, BuiltInGroupsExtension.CommonClass.WindowsWebObject.Forms, False), "How to use the Windows Form", "../../")
+			HTMLHeader(BuiltInGroupsExtension.CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinForm, False), "How to use the Windows Form", "../../")
 			Response.WriteLine("		<div class=""MainTitle"">")
 			Response.WriteLine("			Overview")
 			Response.WriteLine("		</div>")
 			Response.WriteLine("		<blockquote>")
 			Response.WriteLine("			<div class=""MainBody"">")
-			Response.WriteLine("				This class derives from the <a href=""" & BuiltInGroupsExtension.CommonClass.GetURTHelp(BuiltInGroupsExtension.CommonClass.WindowsWebObject.Forms) & """>" & BuiltInGroupsExtension.CommonClass.GetBaseClassPath(BuiltInGroupsExtension.CommonClass.WindowsWebObject.Forms, True) & "</a> class")
+			Response.WriteLine("				This class derives from the <a href=""" & BuiltInGroupsExtension.CommonClass.GetURTHelp(BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinForm) & """>" & BuiltInGroupsExtension.CommonClass.GetBaseClassPath(BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinForm, True) & "</a> class")
 			Response.WriteLine("				and was built to allow you to interact (both for <b>insertion</b> AND <b>update</b>) with")
 			Response.WriteLine("				a form specifically designed for the <b>" & Table.Name & "</b> table.<br>")
 			Response.WriteLine("				<br>")

@@ -27,7 +27,7 @@ Partial Public Class Group6
             ' with the same arguments, so both show the same name. The "../../" prefix is the same
             ' relative prefix the links below use to reach the Data_Classes and Stored_Procedures
             ' pages.
-            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WindowsForm, False), "Members overview", "../../")
+            HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinForm, False), "Members overview", "../../")
 
             ' Doubled quotes inside the literals emit a single quote character into the HTML
             ' attribute values.
@@ -158,7 +158,7 @@ Partial Public Class Group6
             Response.WriteLine("							[Visual C# .NET]")
             Response.WriteLine("						</div>")
             Response.WriteLine("						<div class=""Code"">")
-            Response.WriteLine("						public " & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WindowsForm, False) & "();")
+            Response.WriteLine("						public " & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinForm, False) & "();")
             Response.WriteLine("						</div>")
             Response.WriteLine("					</td>")
             Response.WriteLine("				</tr>")
@@ -168,7 +168,7 @@ Partial Public Class Group6
             Response.WriteLine("			<div class=""MainBody"">")
             ' This call passes True where the header and the C# constructor pass False, so the
             ' class name in this sentence may differ in form from the one shown in those places.
-            Response.WriteLine("				Create a new instance of the <b>" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WindowsForm, True) & "</b> class.<br>")
+            Response.WriteLine("				Create a new instance of the <b>" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinForm, True) & "</b> class.<br>")
             Response.WriteLine("			</div>")
 
             Response.WriteLine("		</blockquote>")
@@ -361,12 +361,12 @@ Partial Public Class Group6
             ' parameter class name. Both uses must agree with the names produced when those
             ' procedures and their pages are generated. A lookup that throws ends the page through
             ' the Catch block.
-            Response.WriteLine("							<a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.Insert, False) & "_Param_Members.htm"">" & CommonClass.GetDataClassParameterName(Application, Source, Application.StoredProcedures(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.Insert, False)), True) & "</a>")
+            Response.WriteLine("							<a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.SpInsert, False) & "_Param_Members.htm"">" & CommonClass.GetDataClassParameterName(Application, Source, Application.StoredProcedures(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.SpInsert, False)), True) & "</a>")
             Response.WriteLine("						</li>")
             Response.WriteLine("						<li>")
             ' Same pattern for the update procedure; keep the two list items in step with each
             ' other.
-            Response.WriteLine("							<a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.Update, False) & "_Param_Members.htm"">" & CommonClass.GetDataClassParameterName(Application, Source, Application.StoredProcedures(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.Update, False)), True) & "</a>")
+            Response.WriteLine("							<a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.SpUpdate, False) & "_Param_Members.htm"">" & CommonClass.GetDataClassParameterName(Application, Source, Application.StoredProcedures(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.SpUpdate, False)), True) & "</a>")
             Response.WriteLine("						</li>")
             Response.WriteLine("					</ul>")
             Response.WriteLine("				</div>")

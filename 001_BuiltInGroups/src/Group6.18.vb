@@ -26,11 +26,11 @@ Partial Public Class Group6
             ' The third argument is the relative path back to the documentation root. Pages go
             ' to Documentation\Documentation\Windows_Objects\Forms\, two folders down, so
             ' "../../" reaches it. The ../../Tables/ link below relies on the same depth.
-            HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.Form, False), "Using the Windows Form in Visual C# .NET", "../../")
+            HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinForm, False), "Using the Windows Form in Visual C# .NET", "../../")
 
             ' The sample's variable name is the form class name with "1" appended. For
             ' example, a class named OrderForm gives OrderForm1.
-            Dim GridName As String = GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.Form, False) & "1"
+            Dim GridName As String = GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinForm, False) & "1"
 
             Response.WriteLine("		<div class=""MainTitle"">")
             Response.WriteLine("			Overview")
@@ -109,7 +109,7 @@ Partial Public Class Group6
             Response.WriteLine("				<div class=""Code"">")
             Response.WriteLine("					<div class=""FixedComment"">")
             Response.WriteLine("						// Let's build a connection string to the database.<br>")
-            Response.WriteLine("						// Note: the connection string policy is described <a href=""../../Stored_Procedures/spS_tProduct_VB.htm#Connection"">here</a>.<br>")
+            Response.WriteLine("						// Note: the connection string policy is described <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "_VB.htm#Connection"">here</a>.<br>")
             Response.WriteLine("						// <br>")
             Response.WriteLine("						// To see the documentation on how to build this connection string,<br>")
             Response.WriteLine("						// <a href=""ms-help://MS.NETFrameworkSDK/cpref/html/frlrfSystemDataSqlClientSqlConnectionClassConnectionStringTopic.htm"">click here</a>")
@@ -118,7 +118,7 @@ Partial Public Class Group6
             ' literals in the sample.
             Response.WriteLine("					string ConnectionString = _<br>&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;Information.BuildConnectionString(""" & Application.Server & """, """ & Application.Database & """);<br>")
             Response.WriteLine("					<br>")
-            Response.WriteLine("					" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.Form, False) & " " & GridName & " = new " & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.Form, False) & "();<br>")
+            Response.WriteLine("					" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinForm, False) & " " & GridName & " = new " & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinForm, False) & "();<br>")
             Response.WriteLine("					<br>")
             Response.WriteLine("					<div class=""FixedComment"">")
             Response.WriteLine("						// Here is how to display the form for insertion")
@@ -141,7 +141,7 @@ Partial Public Class Group6
                 ' procedure, looked up by name in Application.StoredProcedures. The member
                 ' read is the name GetParameterName gives for the key column. Both names must
                 ' match what the data classes expose, or the sample will not compile.
-                Response.WriteLine("					&nbsp;&nbsp;&nbsp;NewKey = ((" & GetDataClassParameterName(Application, Source, Application.StoredProcedures(GetSqlObjectName(Table, SqlObjectType.StoredProcedure_Insert, False)), False) & ")" & GridName & ".Parameter)." & GetParameterName(Table.PrimaryKeys(0)) & ";<br>")
+                Response.WriteLine("					&nbsp;&nbsp;&nbsp;NewKey = ((" & GetDataClassParameterName(Application, Source, Application.StoredProcedures(GetSqlObjectName(Table, SqlObjectType.SpInsert, False)), False) & ")" & GridName & ".Parameter)." & GetParameterName(Table.PrimaryKeys(0)) & ";<br>")
             End If
             Response.WriteLine("					}<br>")
             Response.WriteLine("					<br>")
@@ -227,9 +227,9 @@ Partial Public Class Group6
             ' same tables.
             If Table.PrimaryKeys.Count <> 1 Then Exit Sub
 
-            HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.Form, False), "Using the Windows Form in Visual Basic .NET", "../../")
+            HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinForm, False), "Using the Windows Form in Visual Basic .NET", "../../")
 
-            Dim GridName As String = GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.Form, False) & "1"
+            Dim GridName As String = GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinForm, False) & "1"
 
             Response.WriteLine("		<div class=""MainTitle"">")
             Response.WriteLine("			Overview")
@@ -301,14 +301,14 @@ Partial Public Class Group6
             Response.WriteLine("				<div class=""Code"">")
             Response.WriteLine("					<div class=""FixedComment"">")
             Response.WriteLine("						' Let's build a connection string to the database.<br>")
-            Response.WriteLine("						' Note: the connection string policy is described <a href=""../../Stored_Procedures/spS_tProduct_VB.htm#Connection"">here</a>.<br>")
+            Response.WriteLine("						' Note: the connection string policy is described <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & "_VB.htm#Connection"">here</a>.<br>")
             Response.WriteLine("						' <br>")
             Response.WriteLine("						' To see the documentation on how to build this connection string,<br>")
             Response.WriteLine("						' <a href=""ms-help://MS.NETFrameworkSDK/cpref/html/frlrfSystemDataSqlClientSqlConnectionClassConnectionStringTopic.htm"">click here</a>")
             Response.WriteLine("					</div>")
             Response.WriteLine("					Dim ConnectionString As String = _<br>&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;&nbsp;Information.BuildConnectionString(""" & Application.Server & """, """ & Application.Database & """)<br>")
             Response.WriteLine("					<br>")
-            Response.WriteLine("					Dim " & GridName & " As New " & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.Form, False) & "();<br>")
+            Response.WriteLine("					Dim " & GridName & " As New " & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinForm, False) & "();<br>")
             Response.WriteLine("					<br>")
             Response.WriteLine("					<div class=""FixedComment"">")
             Response.WriteLine("						' Here is how to display the form for insertion")
@@ -325,7 +325,7 @@ Partial Public Class Group6
                 Response.WriteLine("						&nbsp;&nbsp;&nbsp;' Let's retrieve the primary key")
                 Response.WriteLine("					</div>")
                 Response.WriteLine("					&nbsp;&nbsp;&nbsp;Dim NewKey As " & Table.PrimaryKeys(0).DotNetType.FullSqlTypesEquivalent & "<br>")
-                Response.WriteLine("					&nbsp;&nbsp;&nbsp;NewKey = CType(" & GridName & ".Parameter, " & GetDataClassParameterName(Application, Source, Application.StoredProcedures(GetSqlObjectName(Table, SqlObjectType.StoredProcedure_Insert, False)), False) & ")." & GetParameterName(Table.PrimaryKeys(0)) & "<br>")
+                Response.WriteLine("					&nbsp;&nbsp;&nbsp;NewKey = CType(" & GridName & ".Parameter, " & GetDataClassParameterName(Application, Source, Application.StoredProcedures(GetSqlObjectName(Table, SqlObjectType.SpInsert, False)), False) & ")." & GetParameterName(Table.PrimaryKeys(0)) & "<br>")
             End If
             Response.WriteLine("					<br>")
             Response.WriteLine("					End If<br>")
@@ -390,7 +390,7 @@ Partial Public Class Group6
     Public Function HowToWebDropDownList_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
         ' The file name is built from GetSqlObjectName for the table, while the form page
         ' names use Table.Name directly.
-        Return "Documentation\Documentation\Web_Objects\DropDownLists\WebDropDownList_" & GetSqlObjectName(Table, SqlObjectType.Table, False) & ".htm"
+        Return "Documentation\Documentation\Web_Objects\DropDownLists\WebDropDownList_" & GetSqlObjectName(Table, SqlObjectType.SpDisplay, False) & ".htm"
     End Function
     Public Sub HowToWebDropDownList(ByVal Table As Olymars.SqlDbScan.Table)
 
@@ -400,11 +400,11 @@ Partial Public Class Group6
             ' ignored tables are skipped.
             If Table.MustBeIgnored = True Then Exit Sub
 
-            HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.DropDownList, False), "How to use the Web DropDownList", "../../")
+            HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WebDropDownList, False), "How to use the Web DropDownList", "../../")
 
             ' The page body comes from StandardControlsOverview. This method only frames it
             ' with header and footer.
-            StandardControlsOverview(Table, WindowsWebObject.DropDownList)
+            StandardControlsOverview(Table, WindowsWebObject.WebDropDownList)
 
             'Close the page
             HTMLFooter()
@@ -443,7 +443,7 @@ Partial Public Class Group6
     Public Function HowToWebListBox_GetName(ByVal Table As Olymars.SqlDbScan.Table) As String
         ' Same scheme as the drop-down list page, with a ListBoxes folder and a WebListBox_
         ' prefix.
-        Return "Documentation\Documentation\Web_Objects\ListBoxes\WebListBox_" & GetSqlObjectName(Table, SqlObjectType.Table, False) & ".htm"
+        Return "Documentation\Documentation\Web_Objects\ListBoxes\WebListBox_" & GetSqlObjectName(Table, SqlObjectType.SpDisplay, False) & ".htm"
     End Function
 
 #End Region

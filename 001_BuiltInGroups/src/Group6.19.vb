@@ -64,7 +64,7 @@ Partial Public Class Group6
     ''' </summary>
     Public Function HowToWebRepeater_GetName(ByVal Table As Table) As String
 
-        Return "Documentation\Documentation\Web_Objects\Repeaters\WebRepeater_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.View, False) & ".htm"
+        Return "Documentation\Documentation\Web_Objects\Repeaters\WebRepeater_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect, False) & ".htm"
 
     End Function
 
@@ -107,7 +107,7 @@ Partial Public Class Group6
 
         ' The CheckBoxList file name uses the ForeignKey-type SQL object name, not the View-type
         ' name used by the repeater, grid and data list pages.
-        Return "Documentation\Documentation\Web_Objects\CheckBoxLists\WebCheckBoxList_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.ForeignKey, False) & ".htm"
+        Return "Documentation\Documentation\Web_Objects\CheckBoxLists\WebCheckBoxList_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay, False) & ".htm"
 
     End Function
 
@@ -148,7 +148,7 @@ Partial Public Class Group6
 
     Public Function HowToWebDataGrid_GetName(ByVal Table As Table) As String
 
-        Return "Documentation\Documentation\Web_Objects\DataGrids\WebDataGrid_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.View, False) & ".htm"
+        Return "Documentation\Documentation\Web_Objects\DataGrids\WebDataGrid_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect, False) & ".htm"
 
     End Function
 
@@ -193,7 +193,7 @@ Partial Public Class Group6
 
     Public Function HowToWebDataList_GetName(ByVal Table As Table) As String
 
-        Return "Documentation\Documentation\Web_Objects\DataLists\WebDataList_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.View, False) & ".htm"
+        Return "Documentation\Documentation\Web_Objects\DataLists\WebDataList_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect, False) & ".htm"
 
     End Function
 

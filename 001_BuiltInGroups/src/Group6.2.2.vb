@@ -28,7 +28,7 @@ Partial Public Class Group6
             Response.WriteLine(vbTab & vbTab & "<blockquote>")
             Response.WriteLine(vbTab & vbTab & vbTab & "<div class=""MainBody"">")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "This namespace contains")
-            Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.DataGrid) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.DataGrid, True) & "</a>")
+            Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebDataGrid) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebDataGrid, True) & "</a>")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "based class for each of your database tables and for each stored procedure known to retrieve one or more resultsets.<br>")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<br>")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "Those classes are ""standard"" <b>Web DataGrid</b>")
@@ -58,10 +58,10 @@ Partial Public Class Group6
                 If t.MustBeIgnored = False AndAlso t.HasPrimaryKey = True AndAlso t.PrimaryKeys.Count = 1 Then
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<tr>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
-                    ' Table class pages are named from the table's Procedure_Insert object name
+                    ' Table class pages are named from the table's SpSelect object name
                     ' rather than SqlObjectType.Table. The DataGrid detail pages must use this
                     ' same name, or the link breaks.
-                    Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""DataGrids/WebDataGrid_" & CommonClass.GetSqlObjectName(t, CommonClass.SqlObjectType.Procedure_Insert, False) & ".htm"">" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, t, CommonClass.WindowsWebObject.DataGrid, False) & "</a>")
+                    Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""DataGrids/WebDataGrid_" & CommonClass.GetSqlObjectName(t, CommonClass.SqlObjectType.SpSelect, False) & ".htm"">" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, t, CommonClass.WindowsWebObject.WebDataGrid, False) & "</a>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "</td>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""../Tables/" & t.Name & ".htm"">" & t.Name & "</a>")
@@ -91,12 +91,12 @@ Partial Public Class Group6
                     CommonClass.FindRelatedTable(Application, p, u)
                     ' And and AndAlso share one precedence level and bind left to right, so both u
                     ' tests are combined before the resultset check. Procedures related as
-                    ' Procedure_Insert or Table are skipped, as are those with no resultset. u is
+                    ' SpSelect or SpDisplay are skipped, as are those with no resultset. u is
                     ' not reset per iteration.
-                    If u <> CommonClass.SqlObjectType.Procedure_Insert And u <> CommonClass.SqlObjectType.Table AndAlso CommonClass.StoredProcedureReturnsResultset(p) = True Then
+                    If u <> CommonClass.SqlObjectType.SpSelect And u <> CommonClass.SqlObjectType.SpDisplay AndAlso CommonClass.StoredProcedureReturnsResultset(p) = True Then
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<tr>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
-                        Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""DataGrids/WebDataGrid_" & p.Name & ".htm"">" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, p, CommonClass.WindowsWebObject.DataGrid, False) & "</a>")
+                        Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""DataGrids/WebDataGrid_" & p.Name & ".htm"">" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, p, CommonClass.WindowsWebObject.WebDataGrid, False) & "</a>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "</td>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""../Stored_Procedures/" & p.Name & ".htm"">" & p.Name & "</a>")

@@ -58,12 +58,12 @@ Partial Public Class Group6
             Dim table, tableFrom As Olymars.SqlDbScan.Table
             Dim sp As Olymars.SqlDbScan.StoredProcedure
             Dim t As String
-            ' sob is never assigned before the table loop. Expressions such as sob.InsertSp,
-            ' sob.ComboBox and sob.SelectSp reach the enumeration constants through the variable,
+            ' sob is never assigned before the table loop. Expressions such as sob.SpInsert,
+            ' sob.SpDisplay and sob.SpSelect reach the enumeration constants through the variable,
             ' and Visual Basic resolves them to the constant whatever sob holds. That is why the
             ' namespace loops further down can read sob after FindRelatedTable(Application, sp,
-            ' sob) to learn a procedure's kind, and in the same loops still use sob.ComboBox and
-            ' sob.SelectSp as fixed names. spTable and foreignSpTable play the same receiving role
+            ' sob) to learn a procedure's kind, and in the same loops still use sob.SpDisplay and
+            ' sob.SpSelect as fixed names. spTable and foreignSpTable play the same receiving role
             ' in the Parameters and StoredProcedures sections.
             Dim sob, spTable, foreignSpTable As CommonClass.SqlObjectType
 
@@ -211,11 +211,11 @@ Partial Public Class Group6
                     ' They are named by GetSqlObjectName for the table and procedure kind, with
                     ' _CS or _VB appended. The Overview page lives under the table's own how-to
                     ' folder instead.
-                    Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.InsertSp, False) & "_CS.htm"">")
+                    Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SpInsert, False) & "_CS.htm"">")
                     Response.WriteLine("							</OBJECT>")
                     Response.WriteLine("						<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("							<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.InsertSp, False) & "_VB.htm"">")
+                    Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SpInsert, False) & "_VB.htm"">")
                     Response.WriteLine("							</OBJECT>")
                     Response.WriteLine("					</UL>")
 
@@ -238,11 +238,11 @@ Partial Public Class Group6
                             Response.WriteLine("							</OBJECT>")
                             Response.WriteLine("						<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("							<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.UpdateSp, False) & "_CS.htm"">")
+                            Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SpUpdate, False) & "_CS.htm"">")
                             Response.WriteLine("							</OBJECT>")
                             Response.WriteLine("						<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("							<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.UpdateSp, False) & "_VB.htm"">")
+                            Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SpUpdate, False) & "_VB.htm"">")
                             Response.WriteLine("							</OBJECT>")
                             Response.WriteLine("					</UL>")
                         End If
@@ -258,11 +258,11 @@ Partial Public Class Group6
                         Response.WriteLine("							</OBJECT>")
                         Response.WriteLine("						<LI> <OBJECT type=""text/sitemap"">")
                         Response.WriteLine("							<param name=""Name"" value=""Using Visual C# .NET"">")
-                        Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.DeleteSp, False) & "_CS.htm"">")
+                        Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SpDelete, False) & "_CS.htm"">")
                         Response.WriteLine("							</OBJECT>")
                         Response.WriteLine("						<LI> <OBJECT type=""text/sitemap"">")
                         Response.WriteLine("							<param name=""Name"" value=""Using Visual Basic .NET"">")
-                        Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.DeleteSp, False) & "_VB.htm"">")
+                        Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SpDelete, False) & "_VB.htm"">")
                         Response.WriteLine("							</OBJECT>")
                         Response.WriteLine("					</UL>")
                     End If
@@ -279,11 +279,11 @@ Partial Public Class Group6
                     Response.WriteLine("							</OBJECT>")
                     Response.WriteLine("						<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("							<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SelectSp, False) & "_CS.htm"">")
+                    Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SpSelect, False) & "_CS.htm"">")
                     Response.WriteLine("							</OBJECT>")
                     Response.WriteLine("						<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("							<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SelectSp, False) & "_VB.htm"">")
+                    Response.WriteLine("							<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(table, sob.SpSelect, False) & "_VB.htm"">")
                     Response.WriteLine("							</OBJECT>")
                     Response.WriteLine("					</UL>")
 
@@ -346,79 +346,79 @@ Partial Public Class Group6
                             ' namespace sections below build the same names, so both trees open
                             ' the same pages. Renaming one place without the other makes the two
                             ' trees point at different pages.
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             ' The mixed tabs and spaces in these strings change only the look of
                             ' the output.
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
                             Response.WriteLine("					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("						<param name=""Name"" value=""Use the Windows ListBox"">")
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
                             Response.WriteLine("					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("						<param name=""Name"" value=""Use the Windows CheckedListBox"">")
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
                             Response.WriteLine("					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("						<param name=""Name"" value=""Use the Windows DataGrid"">")
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
@@ -443,115 +443,115 @@ Partial Public Class Group6
 
                             Response.WriteLine("					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("						<param name=""Name"" value=""Use the Web DropDownList"">")
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
                             Response.WriteLine("					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("						<param name=""Name"" value=""Use the Web ListBox"">")
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
                             Response.WriteLine("					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("						<param name=""Name"" value=""Use the Web Repeater"">")
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SelectSp, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SpSelect, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SelectSp, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SpSelect, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SelectSp, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SpSelect, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SelectSp, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SpSelect, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
                             Response.WriteLine("					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("						<param name=""Name"" value=""Use the Web CheckBoxList"">")
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
                             Response.WriteLine("					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("						<param name=""Name"" value=""Use the Web DataGrid"">")
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
                             Response.WriteLine("					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("						<param name=""Name"" value=""Use the Web DataList"">")
-                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SelectSp, False) & ".htm"">")
+                            Response.WriteLine("						<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SpSelect, False) & ".htm"">")
                             Response.WriteLine("						</OBJECT>")
                             Response.WriteLine("					<UL>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Members overview"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SelectSp, False) & "_Members.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SpSelect, False) & "_Members.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("		  					<param name=""Name"" value=""Using Visual C# .NET"">")
-                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SelectSp, False) & "_CS.htm"">")
+                            Response.WriteLine("		  					<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SpSelect, False) & "_CS.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("	 					<LI> <OBJECT type=""text/sitemap"">")
                             Response.WriteLine("	  						<param name=""Name"" value=""Using Visual Basic .NET"">")
-                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SelectSp, False) & "_VB.htm"">")
+                            Response.WriteLine("	  						<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SpSelect, False) & "_VB.htm"">")
                             Response.WriteLine("	  						</OBJECT>")
                             Response.WriteLine("					</UL>")
 
@@ -910,27 +910,27 @@ Partial Public Class Group6
                     ' Local line, which leaves an entry with a label but no page.
                     tableFrom = FindRelatedTable(Application, sp, spTable)
                     Select Case spTable
-                        Case CommonClass.SqlObjectType.InsertSp
+                        Case CommonClass.SqlObjectType.SpInsert
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Insert/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.UpdateSp
+                        Case CommonClass.SqlObjectType.SpUpdate
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Update/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.DeleteSp
+                        Case CommonClass.SqlObjectType.SpDelete
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Delete/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.SelectSp
+                        Case CommonClass.SqlObjectType.SpSelect
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Select/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.ComboBox
+                        Case CommonClass.SqlObjectType.SpDisplay
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Select/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.ListBox
+                        Case CommonClass.SqlObjectType.SpFull
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Select/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.CheckedListBox
+                        Case CommonClass.SqlObjectType.SpSelectDisplay
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Select/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.DropDownList
+                        Case CommonClass.SqlObjectType.SpRebuildIndexes
                             ' For these two kinds the overview sits under Stored_Procedures and is
                             ' named from the related table and the kind, not from sp.Name.
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(tableFrom, spTable, False) & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.ListBoxWeb
+                        Case CommonClass.SqlObjectType.SpDeleteDatabase
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(tableFrom, spTable, False) & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.Unknown
+                        Case CommonClass.SqlObjectType.SpNone
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Stored_Procedures/" & sp.Name & "_Overview.htm"">")
                     End Select
                     Response.WriteLine("								</OBJECT>")
@@ -973,25 +973,25 @@ Partial Public Class Group6
                     ' change to one block needs the same change in the other.
                     tableFrom = FindRelatedTable(Application, sp, foreignSpTable)
                     Select Case foreignSpTable
-                        Case CommonClass.SqlObjectType.InsertSp
+                        Case CommonClass.SqlObjectType.SpInsert
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Insert/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.UpdateSp
+                        Case CommonClass.SqlObjectType.SpUpdate
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Update/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.DeleteSp
+                        Case CommonClass.SqlObjectType.SpDelete
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Delete/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.SelectSp
+                        Case CommonClass.SqlObjectType.SpSelect
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Select/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.ComboBox
+                        Case CommonClass.SqlObjectType.SpDisplay
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Select/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.ListBox
+                        Case CommonClass.SqlObjectType.SpFull
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Select/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.CheckedListBox
+                        Case CommonClass.SqlObjectType.SpSelectDisplay
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Tables/HowTo_Select/" & tableFrom.Name & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.DropDownList
+                        Case CommonClass.SqlObjectType.SpRebuildIndexes
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(tableFrom, foreignSpTable, False) & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.ListBoxWeb
+                        Case CommonClass.SqlObjectType.SpDeleteDatabase
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Stored_Procedures/" & GetSqlObjectName(tableFrom, foreignSpTable, False) & "_Overview.htm"">")
-                        Case CommonClass.SqlObjectType.Unknown
+                        Case CommonClass.SqlObjectType.SpNone
                             Response.WriteLine("								<param name=""Local"" value=""Documentation/Stored_Procedures/" & sp.Name & "_Overview.htm"">")
                     End Select
                     Response.WriteLine("								</OBJECT>")
@@ -1097,21 +1097,21 @@ Partial Public Class Group6
                 ' to.
                 If table.HasPrimaryKey And table.PrimaryKeys.Count = 1 And Not (table.MustBeIgnored) Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinCombo, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinComboBox, False) & """>")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1132,11 +1132,11 @@ Partial Public Class Group6
                     ' Procedures, which offer a ComboBox for every procedure that returns a result
                     ' set, whatever its kind. The same test is used for the ListBoxes,
                     ' CheckedListBoxes, DropDownLists, Web ListBoxes and CheckBoxLists namespaces.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.SelectSp Or sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpSelect Or sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WinCombo, False) & """>")
+                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WinComboBox, False) & """>")
                         Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/ComboBoxes/WinComboBox_" & sp.Name & ".htm"">")
                         Response.WriteLine("								</OBJECT>")
                         Response.WriteLine("								<UL>")
@@ -1167,21 +1167,21 @@ Partial Public Class Group6
             For Each table In Application.Tables
                 If Not table.MustBeIgnored And table.HasPrimaryKey And table.PrimaryKeys.Count = 1 Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinList, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinListBox, False) & """>")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1191,11 +1191,11 @@ Partial Public Class Group6
                 If Not sp.MustBeIgnored And IsStoredProcedureOK(Application, Source, sp) Then
                     FindRelatedTable(Application, sp, sob)
                     ' Same qualifying test as for ComboBoxes.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.SelectSp Or sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpSelect Or sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WinList, False) & """>")
+                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WinListBox, False) & """>")
                         Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/ListBoxes/WinListBox_" & sp.Name & ".htm"">")
                         Response.WriteLine("								</OBJECT>")
                         Response.WriteLine("								<UL>")
@@ -1226,21 +1226,21 @@ Partial Public Class Group6
             For Each table In Application.Tables
                 If Not table.MustBeIgnored And table.HasPrimaryKey And table.PrimaryKeys.Count = 1 Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinCheckedList, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinCheckedListBox, False) & """>")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1250,11 +1250,11 @@ Partial Public Class Group6
                 If Not sp.MustBeIgnored And IsStoredProcedureOK(Application, Source, sp) Then
                     FindRelatedTable(Application, sp, sob)
                     ' Same qualifying test as for ComboBoxes.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.SelectSp Or sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpSelect Or sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WinCheckedList, False) & """>")
+                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WinCheckedListBox, False) & """>")
                         Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & sp.Name & ".htm"">")
                         Response.WriteLine("								</OBJECT>")
                         Response.WriteLine("								<UL>")
@@ -1286,21 +1286,21 @@ Partial Public Class Group6
             For Each table In Application.Tables
                 If table.HasPrimaryKey And Not (table.MustBeIgnored) Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinGrid, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WinDataGrid, False) & """>")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1314,11 +1314,11 @@ Partial Public Class Group6
                     ' CheckedListBox kinds appear. The table-based grid entries above are already
                     ' named from the SelectSp object name. The Web Repeater, Web DataGrid and Web
                     ' DataList sections use this narrower test too.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WinGrid, False) & """>")
+                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WinDataGrid, False) & """>")
                         Response.WriteLine("								<param name=""Local"" value=""Documentation/Windows_Objects/DataGrids/WinDataGrid_" & sp.Name & ".htm"">")
                         Response.WriteLine("								</OBJECT>")
                         Response.WriteLine("								<UL>")
@@ -1396,21 +1396,21 @@ Partial Public Class Group6
             For Each table In Application.Tables
                 If Not table.MustBeIgnored And table.HasPrimaryKey And table.PrimaryKeys.Count = 1 Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WebCombo, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WebDropDownList, False) & """>")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1420,11 +1420,11 @@ Partial Public Class Group6
                 If Not sp.MustBeIgnored And IsStoredProcedureOK(Application, Source, sp) Then
                     FindRelatedTable(Application, sp, sob)
                     ' Same qualifying test as for ComboBoxes.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.SelectSp Or sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpSelect Or sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WebCombo, False) & """>")
+                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WebDropDownList, False) & """>")
                         Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/DropDownLists/WebDropDownList_" & sp.Name & ".htm"">")
                         Response.WriteLine("								</OBJECT>")
                         Response.WriteLine("								<UL>")
@@ -1455,21 +1455,21 @@ Partial Public Class Group6
             For Each table In Application.Tables
                 If Not table.MustBeIgnored And table.HasPrimaryKey And table.PrimaryKeys.Count = 1 Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WebList, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WebListBox, False) & """>")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1479,11 +1479,11 @@ Partial Public Class Group6
                 If Not sp.MustBeIgnored And IsStoredProcedureOK(Application, Source, sp) Then
                     FindRelatedTable(Application, sp, sob)
                     ' Same qualifying test as for ComboBoxes.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.SelectSp Or sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpSelect Or sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WebList, False) & """>")
+                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WebListBox, False) & """>")
                         Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/ListBoxes/WebListBox_" & sp.Name & ".htm"">")
                         Response.WriteLine("								</OBJECT>")
                         Response.WriteLine("								<UL>")
@@ -1517,20 +1517,20 @@ Partial Public Class Group6
                 If table.HasPrimaryKey And Not (table.MustBeIgnored) Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WebRepeater, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SelectSp, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SpSelect, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SelectSp, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SpSelect, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SelectSp, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SpSelect, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SelectSp, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(table, sob.SpSelect, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1540,8 +1540,8 @@ Partial Public Class Group6
                 If Not sp.MustBeIgnored And IsStoredProcedureOK(Application, Source, sp) Then
                     FindRelatedTable(Application, sp, sob)
                     ' Same narrower test as Windows DataGrids, without the SelectSp kind.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
                         Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WebRepeater, False) & """>")
@@ -1576,20 +1576,20 @@ Partial Public Class Group6
                 If Not table.MustBeIgnored And table.HasPrimaryKey And table.PrimaryKeys.Count = 1 Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WebCheckBoxList, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.ComboBox, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.SpDisplay, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.ComboBox, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(table, sob.SpDisplay, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1599,8 +1599,8 @@ Partial Public Class Group6
                 If Not sp.MustBeIgnored And IsStoredProcedureOK(Application, Source, sp) Then
                     FindRelatedTable(Application, sp, sob)
                     ' Same qualifying test as for ComboBoxes.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.SelectSp Or sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpSelect Or sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
                         Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WebCheckBoxList, False) & """>")
@@ -1634,21 +1634,21 @@ Partial Public Class Group6
             For Each table In Application.Tables
                 If table.HasPrimaryKey And Not (table.MustBeIgnored) Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WebGrid, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WebDataGrid, False) & """>")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SelectSp, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(table, sob.SpSelect, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1657,11 +1657,11 @@ Partial Public Class Group6
                 If Not sp.MustBeIgnored And IsStoredProcedureOK(Application, Source, sp) Then
                     FindRelatedTable(Application, sp, sob)
                     ' Same narrower test as Windows DataGrids, without the SelectSp kind.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
-                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WebGrid, False) & """>")
+                        Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WebDataGrid, False) & """>")
                         Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/DataGrids/WebDataGrid_" & sp.Name & ".htm"">")
                         Response.WriteLine("								</OBJECT>")
                         Response.WriteLine("								<UL>")
@@ -1694,20 +1694,20 @@ Partial Public Class Group6
                 If table.HasPrimaryKey And Not (table.MustBeIgnored) Then
                     Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, table, CommonClass.WindowsWebObject.WebDataList, False) & """>")
-                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SelectSp, False) & ".htm"">")
+                    Response.WriteLine("								<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SpSelect, False) & ".htm"">")
                     Response.WriteLine("								</OBJECT>")
                     Response.WriteLine("								<UL>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Members overview"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SelectSp, False) & "_Members.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SpSelect, False) & "_Members.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual C# .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SelectSp, False) & "_CS.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SpSelect, False) & "_CS.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("									<LI> <OBJECT type=""text/sitemap"">")
                     Response.WriteLine("										<param name=""Name"" value=""Using Visual Basic .NET"">")
-                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SelectSp, False) & "_VB.htm"">")
+                    Response.WriteLine("										<param name=""Local"" value=""Documentation/Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(table, sob.SpSelect, False) & "_VB.htm"">")
                     Response.WriteLine("										</OBJECT>")
                     Response.WriteLine("								</UL>")
                 End If
@@ -1717,8 +1717,8 @@ Partial Public Class Group6
                 If Not sp.MustBeIgnored And IsStoredProcedureOK(Application, Source, sp) Then
                     FindRelatedTable(Application, sp, sob)
                     ' Same narrower test as Windows DataGrids, without the SelectSp kind.
-                    If (sob = sob.Unknown And StoredProcedureReturnsResultset(sp)) Or
-                                (sob = sob.ListBox Or sob = sob.CheckedListBox) Then
+                    If (sob = sob.SpNone And StoredProcedureReturnsResultset(sp)) Or
+                                (sob = sob.SpFull Or sob = sob.SpSelectDisplay) Then
 
                         Response.WriteLine("							<LI> <OBJECT type=""text/sitemap"">")
                         Response.WriteLine("								<param name=""Name"" value=""" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, sp, CommonClass.WindowsWebObject.WebDataList, False) & """>")

@@ -229,7 +229,7 @@ Partial Public Class Group6
 				' Any ObjectType other than Generic appends "*", which matches the legend written
 				' above the table. The link is relative to this page's folder, so each procedure
 				' page has to be at Stored_Procedures/<Name>.htm next to DataClasses.htm.
-				Response.WriteLine("						" & "<a href=""Stored_Procedures/" & StoredProcedure.Name & ".htm"">" & StoredProcedure.Name & "</a>" & IIf(ObjectType <> SqlObjectType.Generic, "*", ""))
+				Response.WriteLine("						" & "<a href=""Stored_Procedures/" & StoredProcedure.Name & ".htm"">" & StoredProcedure.Name & "</a>" & IIf(ObjectType <> SqlObjectType.SpNone, "*", ""))
 				Response.WriteLine("					</td>")
 
 				' When the third cell is written, the row is closed and Counter returns to 0, so

@@ -10,13 +10,6 @@ Imports System.Windows.Forms
 
 Partial Public Class Group6
 
-	''' <summary>
-	''' These fields must be set before ErrorSourceOverview runs. Response and Source are used
-	''' without null checks, including inside the Catch block.
-	''' </summary>
-	Private Application As Olymars.SqlDbScan.Application
-	Private Response As Olymars.Executor.Response
-	Private Source As Olymars.Executor.Source
 
 #Region "ErrorSource"
 

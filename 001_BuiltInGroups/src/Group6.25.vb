@@ -507,7 +507,7 @@ Partial Public Class Group6
                 If TableLoop.HasPrimaryKey = True And TableLoop.MustBeIgnored = False Then
                     ' This is the table's Summary extended property. It is written into the
                     ' description cell as is.
-                    CurrentSummary = CommonClass.GetExtendedProperty(TableLoop, CommonClass.ExtendedPropertyEnum.Summary)
+                    CurrentSummary = CommonClass.GetExtendedProperty(TableLoop, CommonClass.ExtendedPropertyEnum.Olymars_Description)
 
                     Response.WriteLine("					<tr>")
                     Response.WriteLine("						<td>")

@@ -28,7 +28,7 @@ Partial Public Class Group6
 			Response.WriteLine("		<blockquote>")
 			Response.WriteLine("			<div class=""MainBody"">")
 			Response.WriteLine("				This namespace contains")
-			Response.WriteLine("				the <a href=""" & BuiltInGroupsExtension.CommonClass.GetURTHelp(BuiltInGroupsExtension.CommonClass.WindowsWebObject.ComboBoxes) & """>" & BuiltInGroupsExtension.CommonClass.GetBaseClassPath(BuiltInGroupsExtension.CommonClass.WindowsWebObject.ComboBoxes, True) & "</a>")
+			Response.WriteLine("				the <a href=""" & BuiltInGroupsExtension.CommonClass.GetURTHelp(BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinComboBox) & """>" & BuiltInGroupsExtension.CommonClass.GetBaseClassPath(BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinComboBox, True) & "</a>")
 			Response.WriteLine("				based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets.<br>")
 			Response.WriteLine("				<br>")
 			Response.WriteLine("				Those classes are ""standard"" <b>Windows ComboBoxes</b>")
@@ -64,7 +64,7 @@ Partial Public Class Group6
 					' Documentation/Documentation/Windows_Objects/ComboBoxes/WinComboBox_ plus the
 					' GetSqlObjectName result plus .htm. The link text comes from a different
 					' helper, so the displayed name and the file name can differ.
-					Response.WriteLine("						<a href=""ComboBoxes/WinComboBox_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.Table, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, BuiltInGroupsExtension.CommonClass.WindowsWebObject.ComboBoxes, False) & "</a>")
+					Response.WriteLine("						<a href=""ComboBoxes/WinComboBox_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinComboBox, False) & "</a>")
 					Response.WriteLine("					</td>")
 					Response.WriteLine("					<td>")
 					' For a table named Orders, "../Tables/Orders.htm" resolves to
@@ -101,13 +101,13 @@ Partial Public Class Group6
 					' Among the rest, only those that return a resultset are listed, which keeps
 					' this table in line with the page text about procedures returning one or more
 					' resultsets.
-					If StoredProcedureRelatedTableType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.Table AndAlso BuiltInGroupsExtension.CommonClass.StoredProcedureReturnsResultset(StoredProcedure) Then
+					If StoredProcedureRelatedTableType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay AndAlso BuiltInGroupsExtension.CommonClass.StoredProcedureReturnsResultset(StoredProcedure) Then
 						Response.WriteLine("				<tr>")
 						Response.WriteLine("					<td>")
 						' Unlike the table rows, the file name in this link is the raw
 						' StoredProcedure.Name. Only the link text goes through
 						' GetWindowsWebCustomObjectName.
-						Response.WriteLine("						<a href=""ComboBoxes/WinComboBox_" & StoredProcedure.Name & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, BuiltInGroupsExtension.CommonClass.WindowsWebObject.ComboBoxes, False) & "</a>")
+						Response.WriteLine("						<a href=""ComboBoxes/WinComboBox_" & StoredProcedure.Name & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinComboBox, False) & "</a>")
 						Response.WriteLine("					</td>")
 						Response.WriteLine("					<td>")
 						Response.WriteLine("						<a href=""../Stored_Procedures/" & StoredProcedure.Name & ".htm"">" & StoredProcedure.Name & "</a>")
@@ -165,7 +165,7 @@ Partial Public Class Group6
 			Response.WriteLine("		<blockquote>")
 			Response.WriteLine("			<div class=""MainBody"">")
 			Response.WriteLine("				This namespace contains")
-			Response.WriteLine("				the <a href=""" & BuiltInGroupsExtension.CommonClass.GetURTHelp(BuiltInGroupsExtension.CommonClass.WindowsWebObject.ListBoxes) & """>" & BuiltInGroupsExtension.CommonClass.GetBaseClassPath(BuiltInGroupsExtension.CommonClass.WindowsWebObject.ListBoxes, True) & "</a>")
+			Response.WriteLine("				the <a href=""" & BuiltInGroupsExtension.CommonClass.GetURTHelp(BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinListBox) & """>" & BuiltInGroupsExtension.CommonClass.GetBaseClassPath(BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinListBox, True) & "</a>")
 			Response.WriteLine("				based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets.<br>")
 			Response.WriteLine("				<br>")
 			Response.WriteLine("				Those classes are ""standard"" <b>Windows ListBoxes</b>")
@@ -190,7 +190,7 @@ Partial Public Class Group6
 				If Not Table.MustBeIgnored AndAlso Table.HasPrimaryKey AndAlso Table.PrimaryKeys.Count = 1 Then
 					Response.WriteLine("				<tr>")
 					Response.WriteLine("					<td>")
-					Response.WriteLine("						<a href=""ListBoxes/WinListBox_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.Table, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, BuiltInGroupsExtension.CommonClass.WindowsWebObject.ListBoxes, False) & "</a>")
+					Response.WriteLine("						<a href=""ListBoxes/WinListBox_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinListBox, False) & "</a>")
 					Response.WriteLine("					</td>")
 					Response.WriteLine("					<td>")
 					Response.WriteLine("						<a href=""../Tables/" & Table.Name & ".htm"">" & Table.Name & "</a>")
@@ -214,10 +214,10 @@ Partial Public Class Group6
 				' ComboBoxes page.
 				If Not StoredProcedure.MustBeIgnored And BuiltInGroupsExtension.CommonClass.IsStoredProcedureOK(Application, Source, StoredProcedure) Then
 					BuiltInGroupsExtension.CommonClass.FindRelatedTable(Application, StoredProcedure, StoredProcedureRelatedTableType)
-					If StoredProcedureRelatedTableType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.Table AndAlso BuiltInGroupsExtension.CommonClass.StoredProcedureReturnsResultset(StoredProcedure) Then
+					If StoredProcedureRelatedTableType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay AndAlso BuiltInGroupsExtension.CommonClass.StoredProcedureReturnsResultset(StoredProcedure) Then
 						Response.WriteLine("				<tr>")
 						Response.WriteLine("					<td>")
-						Response.WriteLine("						<a href=""ListBoxes/WinListBox_" & StoredProcedure.Name & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, BuiltInGroupsExtension.CommonClass.WindowsWebObject.ListBoxes, False) & "</a>")
+						Response.WriteLine("						<a href=""ListBoxes/WinListBox_" & StoredProcedure.Name & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinListBox, False) & "</a>")
 						Response.WriteLine("					</td>")
 						Response.WriteLine("					<td>")
 						Response.WriteLine("						<a href=""../Stored_Procedures/" & StoredProcedure.Name & ".htm"">" & StoredProcedure.Name & "</a>")
@@ -269,7 +269,7 @@ Partial Public Class Group6
 			Response.WriteLine("		<blockquote>")
 			Response.WriteLine("			<div class=""MainBody"">")
 			Response.WriteLine("				This namespace contains")
-			Response.WriteLine("				the <a href=""" & BuiltInGroupsExtension.CommonClass.GetURTHelp(BuiltInGroupsExtension.CommonClass.WindowsWebObject.CheckedListBoxes) & """>" & BuiltInGroupsExtension.CommonClass.GetBaseClassPath(BuiltInGroupsExtension.CommonClass.WindowsWebObject.CheckedListBoxes, True) & "</a>")
+			Response.WriteLine("				the <a href=""" & BuiltInGroupsExtension.CommonClass.GetURTHelp(BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinCheckedListBox) & """>" & BuiltInGroupsExtension.CommonClass.GetBaseClassPath(BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinCheckedListBox, True) & "</a>")
 			Response.WriteLine("				based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets.<br>")
 			Response.WriteLine("				<br>")
 			Response.WriteLine("				Those classes are ""standard"" <b>Windows CheckedListBoxes</b>")
@@ -294,7 +294,7 @@ Partial Public Class Group6
 				If Not Table.MustBeIgnored AndAlso Table.HasPrimaryKey AndAlso Table.PrimaryKeys.Count = 1 Then
 					Response.WriteLine("				<tr>")
 					Response.WriteLine("					<td>")
-					Response.WriteLine("						<a href=""CheckedListBoxes/WinCheckedListBox_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.Table, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, BuiltInGroupsExtension.CommonClass.WindowsWebObject.CheckedListBoxes, False) & "</a>")
+					Response.WriteLine("						<a href=""CheckedListBoxes/WinCheckedListBox_" & BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay, False) & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebStandardObjectName(Application, Source, Table, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinCheckedListBox, False) & "</a>")
 					Response.WriteLine("					</td>")
 					Response.WriteLine("					<td>")
 					Response.WriteLine("						<a href=""../Tables/" & Table.Name & ".htm"">" & Table.Name & "</a>")
@@ -318,10 +318,10 @@ Partial Public Class Group6
 				' ComboBoxes page.
 				If Not StoredProcedure.MustBeIgnored And BuiltInGroupsExtension.CommonClass.IsStoredProcedureOK(Application, Source, StoredProcedure) Then
 					BuiltInGroupsExtension.CommonClass.FindRelatedTable(Application, StoredProcedure, StoredProcedureRelatedTableType)
-					If StoredProcedureRelatedTableType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.Table AndAlso BuiltInGroupsExtension.CommonClass.StoredProcedureReturnsResultset(StoredProcedure) Then
+					If StoredProcedureRelatedTableType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay AndAlso BuiltInGroupsExtension.CommonClass.StoredProcedureReturnsResultset(StoredProcedure) Then
 						Response.WriteLine("				<tr>")
 						Response.WriteLine("					<td>")
-						Response.WriteLine("						<a href=""CheckedListBoxes/WinCheckedListBox_" & StoredProcedure.Name & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, BuiltInGroupsExtension.CommonClass.WindowsWebObject.CheckedListBoxes, False) & "</a>")
+						Response.WriteLine("						<a href=""CheckedListBoxes/WinCheckedListBox_" & StoredProcedure.Name & ".htm"">" & BuiltInGroupsExtension.CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinCheckedListBox, False) & "</a>")
 						Response.WriteLine("					</td>")
 						Response.WriteLine("					<td>")
 						Response.WriteLine("						<a href=""../Stored_Procedures/" & StoredProcedure.Name & ".htm"">" & StoredProcedure.Name & "</a>")

@@ -26,7 +26,7 @@ Partial Public Class Group6
             Response.WriteLine("		<blockquote>")
             Response.WriteLine("			<div class=""MainBody"">")
             Response.WriteLine("				This namespace contains")
-            Response.WriteLine("				the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.DataGrids) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.DataGrids, True) & "</a>")
+            Response.WriteLine("				the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WinDataGrid) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WinDataGrid, True) & "</a>")
             Response.WriteLine("				based class for each of your database tables and for each stored procedure known to retrieve one or more resultsets.<br>")
             Response.WriteLine("				<br>")
             Response.WriteLine("				Those classes are ""standard"" <b>Windows DataGrids</b> classes that populate themselves with the")
@@ -59,7 +59,7 @@ Partial Public Class Group6
                     ' here from GetSqlObjectName with False, e.g.
                     ' DataGrids/WinDataGrid_<name>.htm. Procedure rows below use the raw Name
                     ' instead, so each naming rule must stay in step with the pages it points at.
-                    Response.WriteLine("						<a href=""DataGrids/WinDataGrid_" & CommonClass.GetSqlObjectName(CurrentTable, CommonClass.SqlObjectType.Table, False) & ".htm"">" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, CurrentTable, CommonClass.WindowsWebObject.DataGrids, False) & "</a>")
+                    Response.WriteLine("						<a href=""DataGrids/WinDataGrid_" & CommonClass.GetSqlObjectName(CurrentTable, CommonClass.SqlObjectType.SpSelect, False) & ".htm"">" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, CurrentTable, CommonClass.WindowsWebObject.WinDataGrid, False) & "</a>")
                     Response.WriteLine("					</td>")
                     Response.WriteLine("					<td>")
                     Response.WriteLine("						<a href=""../Tables/" & CurrentTable.Name & ".htm"">" & CurrentTable.Name & "</a>")
@@ -93,10 +93,10 @@ Partial Public Class Group6
                     ' Not applies after the comparison, so this reads: RelatedTable is neither
                     ' Table nor View, and the procedure returns a resultset. Procedures that
                     ' FindRelatedTable ties to a table or view get no row here.
-                    If Not RelatedTable = CommonClass.SqlObjectType.Table And Not RelatedTable = CommonClass.SqlObjectType.View AndAlso CommonClass.StoredProcedureReturnsResultset(CurrentStoredProcedure) Then
+                    If Not RelatedTable = CommonClass.SqlObjectType.SpSelect And Not RelatedTable = CommonClass.SqlObjectType.SpDisplay AndAlso CommonClass.StoredProcedureReturnsResultset(CurrentStoredProcedure) Then
                         Response.WriteLine("				<tr>")
                         Response.WriteLine("					<td>")
-                        Response.WriteLine("						<a href=""DataGrids/WinDataGrid_" & CurrentStoredProcedure.Name & ".htm"">" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, CurrentStoredProcedure, CommonClass.WindowsWebObject.DataGrids, False) & "</a>")
+                        Response.WriteLine("						<a href=""DataGrids/WinDataGrid_" & CurrentStoredProcedure.Name & ".htm"">" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, CurrentStoredProcedure, CommonClass.WindowsWebObject.WinDataGrid, False) & "</a>")
                         Response.WriteLine("					</td>")
                         Response.WriteLine("					<td>")
                         Response.WriteLine("						<a href=""../Stored_Procedures/" & CurrentStoredProcedure.Name & ".htm"">" & CurrentStoredProcedure.Name & "</a>")
@@ -155,7 +155,7 @@ Partial Public Class Group6
             Response.WriteLine("		<blockquote>")
             Response.WriteLine("			<div class=""MainBody"">")
             Response.WriteLine("				This namespace contains")
-            Response.WriteLine("				the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.Forms) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.Forms, True) & "</a>")
+            Response.WriteLine("				the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WinForm) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WinForm, True) & "</a>")
             Response.WriteLine("				based class for each of your database tables that has <b>at least one </b> primary key.<br>")
             Response.WriteLine("				<br>")
             Response.WriteLine("				Those classes are ""standard"" <b>Windows Form</b>")
@@ -218,7 +218,7 @@ Partial Public Class Group6
             ' Documentation/Documentation/Web_Objects/WebDropDownLists.htm, so the two change
             ' together.
             Response.WriteLine("						<a href=""Web_Objects/WebDropDownLists.htm"">" & CommonClass.GetNamespaceName(Application, Source, "Olymars/WebNamespaceName") & ".DropDownLists</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebDropDownLists) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebDropDownLists, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebDropDownList) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebDropDownList, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets. Those classes are ""standard"" <b>Web DropDownLists</b>")
             Response.WriteLine("						classes that populate themselves with the corresponding table content or the resultset returned by the stored procedure. Only <span class=""FixedHighlight"">two lines of code</span> are required to use them.")
             Response.WriteLine("					</li>")
@@ -226,7 +226,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Web_Objects/WebListBoxes.htm"">" & CommonClass.GetNamespaceName(Application, Source, "Olymars/WebNamespaceName") & ".ListBoxes</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebListBoxes) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebListBoxes, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebListBox) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebListBox, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets. Those classes are ""standard"" <b>Web ListBox</b>")
             Response.WriteLine("						classes that populate themselves with the corresponding table content or the resultset returned by the stored procedure. Only <span class=""FixedHighlight"">two lines of code</span> are required to use them.")
             Response.WriteLine("					</li>")
@@ -234,7 +234,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Web_Objects/WebRepeaters.htm"">" & CommonClass.GetNamespaceName(Application, Source, "Olymars/WebNamespaceName") & ".Repeaters</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebRepeaters) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebRepeaters, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebRepeater) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebRepeater, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables and for each stored procedure known to retrieve one or more resultsets. Those classes are ""standard"" <b>Web Repeater</b>")
             Response.WriteLine("						classes that populate themselves with the corresponding table content or the resultset returned by the stored procedure. Only <span class=""FixedHighlight"">two lines of code</span> are required to use them.")
             Response.WriteLine("					</li>")
@@ -242,7 +242,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Web_Objects/WebCheckBoxLists.htm"">" & CommonClass.GetNamespaceName(Application, Source, "Olymars/WebNamespaceName") & ".CheckBoxLists</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebCheckBoxLists) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebCheckBoxLists, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebCheckBoxList) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebCheckBoxList, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets. Those classes are ""standard"" <b>Web CheckBoxList</b>")
             Response.WriteLine("						classes that populate themselves with the corresponding table content or the resultset returned by the stored procedure. Only <span class=""FixedHighlight"">two lines of code</span> are required to use them.")
             Response.WriteLine("					</li>")
@@ -250,7 +250,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Web_Objects/WebDataGrids.htm"">" & CommonClass.GetNamespaceName(Application, Source, "Olymars/WebNamespaceName") & ".DataGrids</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebDataGrids) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebDataGrids, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebDataGrid) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebDataGrid, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables and for each stored procedure known to retrieve one or more resultsets. Those classes are ""standard"" <b>Web DataGrid</b>")
             Response.WriteLine("						classes that populate themselves with the corresponding table content or the resultset returned by the stored procedure. Only <span class=""FixedHighlight"">two lines of code</span> are required to use them.")
             Response.WriteLine("					</li>")
@@ -258,7 +258,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Web_Objects/WebDataLists.htm"">" & CommonClass.GetNamespaceName(Application, Source, "Olymars/WebNamespaceName") & ".DataLists</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebDataLists) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebDataLists, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebDataList) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebDataList, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables and for each stored procedure known to retrieve one or more resultsets. Those classes are ""standard"" <b>Web DataList</b>")
             Response.WriteLine("						classes that populate themselves with the corresponding table content or the resultset returned by the stored procedure. Only <span class=""FixedHighlight"">two lines of code</span> are required to use them.")
             Response.WriteLine("					</li>")
@@ -266,7 +266,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Web_Objects/WebForms.htm"">" & CommonClass.GetNamespaceName(Application, Source, "Olymars/WebNamespaceName") & ".Forms</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebForms) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebForms, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebForm) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebForm, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables that has <b>at least one </b> primary key. Those classes are ""standard"" Web Form")
             Response.WriteLine("						classes and for each table, two different forms are created:<br>")
             Response.WriteLine("						<ul>")

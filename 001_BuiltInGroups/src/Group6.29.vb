@@ -25,7 +25,7 @@ Partial Public Class Group6
             Me.Response.WriteLine("		<blockquote>")
             Me.Response.WriteLine("			<div class=""MainBody"">")
             Me.Response.WriteLine("				This namespace contains")
-            Me.Response.WriteLine("				the <a href=""" & GetURTHelp(WindowsWebObject.DropDownList) & """>" & GetBaseClassPath(WindowsWebObject.DropDownList, True) & "</a>")
+            Me.Response.WriteLine("				the <a href=""" & GetURTHelp(WindowsWebObject.WebDropDownList) & """>" & GetBaseClassPath(WindowsWebObject.WebDropDownList, True) & "</a>")
             Me.Response.WriteLine("				based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets.<br>")
             Me.Response.WriteLine("				<br>")
             Me.Response.WriteLine("				Those classes are ""standard"" <b>Web DropDownLists</b>")
@@ -56,10 +56,10 @@ Partial Public Class Group6
                 If AtTable.MustBeIgnored = False AndAlso AtTable.HasPrimaryKey = True AndAlso AtTable.PrimaryKeys.Count = 1 Then
                     Me.Response.WriteLine("				<tr>")
                     Me.Response.WriteLine("					<td>")
-                    ' The file-name part comes from GetSqlObjectName with SqlObjectType.ListBox,
+                    ' The file-name part comes from GetSqlObjectName with SqlObjectType.SpDisplay,
                     ' the same call the list box page makes. The drop-down and list box links for
                     ' a table therefore share one name part and differ only in folder and prefix.
-                    Me.Response.WriteLine("						<a href=""DropDownLists/WebDropDownList_" & GetSqlObjectName(AtTable, SqlObjectType.ListBox, False) & ".htm"">" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, AtTable, WindowsWebObject.DropDownList, False) & "</a>")
+                    Me.Response.WriteLine("						<a href=""DropDownLists/WebDropDownList_" & GetSqlObjectName(AtTable, SqlObjectType.SpDisplay, False) & ".htm"">" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, AtTable, WindowsWebObject.WebDropDownList, False) & "</a>")
                     Me.Response.WriteLine("					</td>")
                     Me.Response.WriteLine("					<td>")
                     ' Links are relative to the page's own folder. For a page at
@@ -97,14 +97,14 @@ Partial Public Class Group6
                     ' this call. If the call does not overwrite it, the value from the previous
                     ' procedure drives the test below.
                     FindRelatedTable(Me.Application, AtStoredProcedure, AtRelatedTableType)
-                    If AtRelatedTableType <> SqlObjectType.ListBox Then
+                    If AtRelatedTableType <> SqlObjectType.SpDisplay Then
                         If StoredProcedureReturnsResultset(AtStoredProcedure) = True Then
                             Me.Response.WriteLine("				<tr>")
                             Me.Response.WriteLine("					<td>")
                             ' The link target uses the raw procedure name, but the link text comes
                             ' from GetWindowsWebCustomObjectName. The two can differ, so the
                             ' generated class page must be named after the procedure.
-                            Me.Response.WriteLine("						<a href=""DropDownLists/WebDropDownList_" & AtStoredProcedure.Name & ".htm"">" & GetWindowsWebCustomObjectName(Me.Application, Me.Source, AtStoredProcedure, WindowsWebObject.DropDownList, False) & "</a>")
+                            Me.Response.WriteLine("						<a href=""DropDownLists/WebDropDownList_" & AtStoredProcedure.Name & ".htm"">" & GetWindowsWebCustomObjectName(Me.Application, Me.Source, AtStoredProcedure, WindowsWebObject.WebDropDownList, False) & "</a>")
                             Me.Response.WriteLine("					</td>")
                             Me.Response.WriteLine("					<td>")
                             Me.Response.WriteLine("						<a href=""../Stored_Procedures/" & AtStoredProcedure.Name & ".htm"">" & AtStoredProcedure.Name & "</a>")
@@ -170,7 +170,7 @@ Partial Public Class Group6
             Me.Response.WriteLine("		<blockquote>")
             Me.Response.WriteLine("			<div class=""MainBody"">")
             Me.Response.WriteLine("				This namespace contains")
-            Me.Response.WriteLine("				the <a href=""" & GetURTHelp(WindowsWebObject.ListBox) & """>" & GetBaseClassPath(WindowsWebObject.ListBox, True) & "</a>")
+            Me.Response.WriteLine("				the <a href=""" & GetURTHelp(WindowsWebObject.WebListBox) & """>" & GetBaseClassPath(WindowsWebObject.WebListBox, True) & "</a>")
             Me.Response.WriteLine("				based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets.<br>")
             Me.Response.WriteLine("				<br>")
             Me.Response.WriteLine("				Those classes are ""standard"" <b>Web ListBox</b>")
@@ -197,7 +197,7 @@ Partial Public Class Group6
                 If AtTable.MustBeIgnored = False AndAlso AtTable.HasPrimaryKey = True AndAlso AtTable.PrimaryKeys.Count = 1 Then
                     Me.Response.WriteLine("				<tr>")
                     Me.Response.WriteLine("					<td>")
-                    Me.Response.WriteLine("						<a href=""ListBoxes/WebListBox_" & GetSqlObjectName(AtTable, SqlObjectType.ListBox, False) & ".htm"">" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, AtTable, WindowsWebObject.ListBox, False) & "</a>")
+                    Me.Response.WriteLine("						<a href=""ListBoxes/WebListBox_" & GetSqlObjectName(AtTable, SqlObjectType.SpDisplay, False) & ".htm"">" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, AtTable, WindowsWebObject.WebListBox, False) & "</a>")
                     Me.Response.WriteLine("					</td>")
                     Me.Response.WriteLine("					<td>")
                     Me.Response.WriteLine("						<a href=""../Tables/" & AtTable.Name & ".htm"">" & AtTable.Name & "</a>")
@@ -225,11 +225,11 @@ Partial Public Class Group6
                     FindRelatedTable(Me.Application, AtStoredProcedure, AtRelatedTableType)
                     ' Procedures whose related type is ListBox are left out of this table.
                     ' Procedures of any other related type are listed if they return a resultset.
-                    If AtRelatedTableType <> SqlObjectType.ListBox Then
+                    If AtRelatedTableType <> SqlObjectType.SpDisplay Then
                         If StoredProcedureReturnsResultset(AtStoredProcedure) = True Then
                             Me.Response.WriteLine("				<tr>")
                             Me.Response.WriteLine("					<td>")
-                            Me.Response.WriteLine("						<a href=""ListBoxes/WebListBox_" & AtStoredProcedure.Name & ".htm"">" & GetWindowsWebCustomObjectName(Me.Application, Me.Source, AtStoredProcedure, WindowsWebObject.ListBox, False) & "</a>")
+                            Me.Response.WriteLine("						<a href=""ListBoxes/WebListBox_" & AtStoredProcedure.Name & ".htm"">" & GetWindowsWebCustomObjectName(Me.Application, Me.Source, AtStoredProcedure, WindowsWebObject.WebListBox, False) & "</a>")
                             Me.Response.WriteLine("					</td>")
                             Me.Response.WriteLine("					<td>")
                             Me.Response.WriteLine("						<a href=""../Stored_Procedures/" & AtStoredProcedure.Name & ".htm"">" & AtStoredProcedure.Name & "</a>")
@@ -275,7 +275,7 @@ Partial Public Class Group6
 
     ''' <summary>
     ''' Same layout as the list box page, but for repeaters. The table rows use
-    ''' SqlObjectType.Repeater for the file-name part, and the procedure rows follow a stricter
+    ''' SqlObjectType.SpSelect for the file-name part, and the procedure rows follow a stricter
     ''' exclusion rule.
     ''' </summary>
     Public Sub WebRepeatersOverview()
@@ -289,7 +289,7 @@ Partial Public Class Group6
             Me.Response.WriteLine("		<blockquote>")
             Me.Response.WriteLine("			<div class=""MainBody"">")
             Me.Response.WriteLine("				This namespace contains")
-            Me.Response.WriteLine("				the <a href=""" & GetURTHelp(WindowsWebObject.Repeater) & """>" & GetBaseClassPath(WindowsWebObject.Repeater, True) & "</a>")
+            Me.Response.WriteLine("				the <a href=""" & GetURTHelp(WindowsWebObject.WebRepeater) & """>" & GetBaseClassPath(WindowsWebObject.WebRepeater, True) & "</a>")
             Me.Response.WriteLine("				based class for each of your database tables and for each stored procedure known to retrieve one or more resultsets.<br>")
             Me.Response.WriteLine("				<br>")
             Me.Response.WriteLine("				Those classes are ""standard"" <b>Web Repeater</b>")
@@ -317,8 +317,8 @@ Partial Public Class Group6
                     Me.Response.WriteLine("				<tr>")
                     Me.Response.WriteLine("					<td>")
                     ' Unlike the drop-down and list box pages, the name part here is taken with
-                    ' SqlObjectType.Repeater.
-                    Me.Response.WriteLine("						<a href=""Repeaters/WebRepeater_" & GetSqlObjectName(AtTable, SqlObjectType.Repeater, False) & ".htm"">" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, AtTable, WindowsWebObject.Repeater, False) & "</a>")
+                    ' SqlObjectType.SpSelect.
+                    Me.Response.WriteLine("						<a href=""Repeaters/WebRepeater_" & GetSqlObjectName(AtTable, SqlObjectType.SpSelect, False) & ".htm"">" & GetWindowsWebStandardObjectName(Me.Application, Me.Source, AtTable, WindowsWebObject.WebRepeater, False) & "</a>")
                     Me.Response.WriteLine("					</td>")
                     Me.Response.WriteLine("					<td>")
                     Me.Response.WriteLine("						<a href=""../Tables/" & AtTable.Name & ".htm"">" & AtTable.Name & "</a>")
@@ -348,11 +348,11 @@ Partial Public Class Group6
                     ' related type is either Repeater or ListBox, not just ListBox. Keep the two
                     ' rules separate when editing, or this page will list a different set of
                     ' procedure rows.
-                    If AtRelatedTableType <> SqlObjectType.Repeater And AtRelatedTableType <> SqlObjectType.ListBox Then
+                    If AtRelatedTableType <> SqlObjectType.SpSelect And AtRelatedTableType <> SqlObjectType.SpDisplay Then
                         If StoredProcedureReturnsResultset(AtStoredProcedure) = True Then
                             Me.Response.WriteLine("				<tr>")
                             Me.Response.WriteLine("					<td>")
-                            Me.Response.WriteLine("						<a href=""Repeaters/WebRepeater_" & AtStoredProcedure.Name & ".htm"">" & GetWindowsWebCustomObjectName(Me.Application, Me.Source, AtStoredProcedure, WindowsWebObject.Repeater, False) & "</a>")
+                            Me.Response.WriteLine("						<a href=""Repeaters/WebRepeater_" & AtStoredProcedure.Name & ".htm"">" & GetWindowsWebCustomObjectName(Me.Application, Me.Source, AtStoredProcedure, WindowsWebObject.WebRepeater, False) & "</a>")
                             Me.Response.WriteLine("					</td>")
                             Me.Response.WriteLine("					<td>")
                             Me.Response.WriteLine("						<a href=""../Stored_Procedures/" & AtStoredProcedure.Name & ".htm"">" & AtStoredProcedure.Name & "</a>")

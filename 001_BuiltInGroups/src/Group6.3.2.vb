@@ -25,7 +25,7 @@ Partial Public Class Group6
             Response.WriteLine(vbTab & vbTab & "<blockquote>")
             Response.WriteLine(vbTab & vbTab & vbTab & "<div class=""MainBody"">")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "This namespace contains")
-            Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.DataList) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.DataList, True) & "</a>")
+            Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebDataList) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebDataList, True) & "</a>")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "based class for each of your database tables and for each stored procedure known to retrieve one or more resultsets.<br>")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<br>")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "Those classes are ""standard"" <b>Web DataList</b>")
@@ -55,9 +55,9 @@ Partial Public Class Group6
                 If t.MustBeIgnored = False AndAlso t.HasPrimaryKey = True AndAlso t.PrimaryKeys.Count = 1 Then
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<tr>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
-                    ' The link uses the table's Procedure_Insert object name, matching the
+                    ' The link uses the table's SpSelect object name, matching the
                     ' DataGrids page. The DataList detail page files must carry that same name.
-                    Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""DataLists/WebDataList_" & CommonClass.GetSqlObjectName(t, CommonClass.SqlObjectType.Procedure_Insert, False) & ".htm"">" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, t, CommonClass.WindowsWebObject.DataList, False) & "</a>")
+                    Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""DataLists/WebDataList_" & CommonClass.GetSqlObjectName(t, CommonClass.SqlObjectType.SpSelect, False) & ".htm"">" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, t, CommonClass.WindowsWebObject.WebDataList, False) & "</a>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "</td>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""../Tables/" & t.Name & ".htm"">" & t.Name & "</a>")
@@ -85,13 +85,13 @@ Partial Public Class Group6
                 ' MustBeIgnored is True.
                 If p.MustBeIgnored = False And CommonClass.IsStoredProcedureOK(Application, Source, p) Then
                     CommonClass.FindRelatedTable(Application, p, u)
-                    ' Procedures related as Procedure_Insert or Table are skipped, as are those
+                    ' Procedures related as SpSelect or SpDisplay are skipped, as are those
                     ' with no resultset. Because u is declared outside the loop, it holds the
                     ' value from the latest FindRelatedTable call.
-                    If u <> CommonClass.SqlObjectType.Procedure_Insert And u <> CommonClass.SqlObjectType.Table AndAlso CommonClass.StoredProcedureReturnsResultset(p) = True Then
+                    If u <> CommonClass.SqlObjectType.SpSelect And u <> CommonClass.SqlObjectType.SpDisplay AndAlso CommonClass.StoredProcedureReturnsResultset(p) = True Then
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<tr>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
-                        Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""DataLists/WebDataList_" & p.Name & ".htm"">" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, p, CommonClass.WindowsWebObject.DataList, False) & "</a>")
+                        Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""DataLists/WebDataList_" & p.Name & ".htm"">" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, p, CommonClass.WindowsWebObject.WebDataList, False) & "</a>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "</td>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""../Stored_Procedures/" & p.Name & ".htm"">" & p.Name & "</a>")

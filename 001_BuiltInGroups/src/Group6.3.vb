@@ -278,7 +278,7 @@ Partial Public Class Group6
                 ' that has no content.
                 If Table.MustBeIgnored = False Then
 
-                    TableDescription = GetExtendedProperty(Table, ExtendedPropertyEnum.Description)
+                    TableDescription = GetExtendedProperty(Table, ExtendedPropertyEnum.Olymars_Description)
 
                     Response.WriteLine("				<LI>")
                     Response.WriteLine("					<div class=""MainBody"">")
@@ -357,7 +357,7 @@ Partial Public Class Group6
 
             HTMLHeader(Table.Name, "Overview", "../")
 
-            TableDescription = GetExtendedProperty(Table, ExtendedPropertyEnum.Description)
+            TableDescription = GetExtendedProperty(Table, ExtendedPropertyEnum.Olymars_Description)
 
             Response.WriteLine("		<div class=""MainTitle"">")
             Response.WriteLine("			Overview")
@@ -666,45 +666,45 @@ Partial Public Class Group6
                 ' Grid-style controls (DataGrid, Repeater, DataList) use the `DataGrid` name. The
                 ' suffix must match the file names the control pages are written under, or these
                 ' links break.
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(Table, SqlObjectType.ComboBox, False) & ".htm"">To use the Windows ComboBox</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/ComboBoxes/WinComboBox_" & GetSqlObjectName(Table, SqlObjectType.SpDisplay, False) & ".htm"">To use the Windows ComboBox</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(Table, SqlObjectType.ComboBox, False) & ".htm"">To use the Windows ListBox</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/ListBoxes/WinListBox_" & GetSqlObjectName(Table, SqlObjectType.SpDisplay, False) & ".htm"">To use the Windows ListBox</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(Table, SqlObjectType.ComboBox, False) & ".htm"">To use the Windows CheckedListBox</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/CheckedListBoxes/WinCheckedListBox_" & GetSqlObjectName(Table, SqlObjectType.SpDisplay, False) & ".htm"">To use the Windows CheckedListBox</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(Table, SqlObjectType.DataGrid, False) & ".htm"">To use the Windows DataGrid</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/DataGrids/WinDataGrid_" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & ".htm"">To use the Windows DataGrid</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
                 ' Form guides are keyed by the table name, not by a generated object name.
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/Forms/" & Table.Name & ".htm"">To use the Windows Form</a></div>")
+                If Table.PrimaryKeys.Count = 1 Then Response.WriteLine("					<div class=""MainBody""><a href=""../Windows_Objects/Forms/" & Table.Name & ".htm"">To use the Windows Form</a></div>")
                 Response.WriteLine("					<BR>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("			</UL>")
 
                 Response.WriteLine("			<UL>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(Table, SqlObjectType.ComboBox, False) & ".htm"">To use the Web DropDownList</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/DropDownLists/WebDropDownList_" & GetSqlObjectName(Table, SqlObjectType.SpDisplay, False) & ".htm"">To use the Web DropDownList</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(Table, SqlObjectType.ComboBox, False) & ".htm"">To use the Web ListBox</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/ListBoxes/WebListBox_" & GetSqlObjectName(Table, SqlObjectType.SpDisplay, False) & ".htm"">To use the Web ListBox</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(Table, SqlObjectType.DataGrid, False) & ".htm"">To use the Web Repeater</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/Repeaters/WebRepeater_" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & ".htm"">To use the Web Repeater</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(Table, SqlObjectType.ComboBox, False) & ".htm"">To use the Web CheckBoxList</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/CheckBoxLists/WebCheckBoxList_" & GetSqlObjectName(Table, SqlObjectType.SpDisplay, False) & ".htm"">To use the Web CheckBoxList</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(Table, SqlObjectType.DataGrid, False) & ".htm"">To use the Web DataGrid</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/DataGrids/WebDataGrid_" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & ".htm"">To use the Web DataGrid</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(Table, SqlObjectType.DataGrid, False) & ".htm"">To use the Web DataList</a></div>")
+                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/DataLists/WebDataList_" & GetSqlObjectName(Table, SqlObjectType.SpSelect, False) & ".htm"">To use the Web DataList</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("				<LI>")
-                Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/Forms/" & Table.Name & ".htm"">To use the Web Form</a></div>")
+                If Table.PrimaryKeys.Count = 1 Then Response.WriteLine("					<div class=""MainBody""><a href=""../Web_Objects/Forms/" & Table.Name & ".htm"">To use the Web Form</a></div>")
                 Response.WriteLine("				</LI>")
                 Response.WriteLine("			</UL>")
 

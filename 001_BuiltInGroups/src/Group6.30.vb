@@ -24,7 +24,7 @@ Partial Public Class Group6
             Response.WriteLine(vbTab & vbTab & "<blockquote>")
             Response.WriteLine(vbTab & vbTab & vbTab & "<div class=""MainBody"">")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "This namespace contains")
-            Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.CheckBoxList) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.CheckBoxList, True) & "</a>")
+            Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "the <a href=""" & CommonClass.GetURTHelp(CommonClass.WindowsWebObject.WebCheckBoxList) & """>" & CommonClass.GetBaseClassPath(CommonClass.WindowsWebObject.WebCheckBoxList, True) & "</a>")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets.<br>")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<br>")
             Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "Those classes are ""standard"" <b>Web CheckBoxList</b>")
@@ -52,9 +52,9 @@ Partial Public Class Group6
                 If t.MustBeIgnored = False AndAlso t.HasPrimaryKey = True AndAlso t.PrimaryKeys.Count = 1 Then
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<tr>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
-                    ' This page name is built with SqlObjectType.Table. It has to match the file
+                    ' This page name is built with SqlObjectType.SpDisplay. It has to match the file
                     ' name of the per-table CheckBoxList pages, or the link breaks.
-                    Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""CheckBoxLists/WebCheckBoxList_" & CommonClass.GetSqlObjectName(t, CommonClass.SqlObjectType.Table, False) & ".htm"">" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, t, CommonClass.WindowsWebObject.CheckBoxList, False) & "</a>")
+                    Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""CheckBoxLists/WebCheckBoxList_" & CommonClass.GetSqlObjectName(t, CommonClass.SqlObjectType.SpDisplay, False) & ".htm"">" & CommonClass.GetWindowsWebStandardObjectName(Application, Source, t, CommonClass.WindowsWebObject.WebCheckBoxList, False) & "</a>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "</td>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
                     Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""../Tables/" & t.Name & ".htm"">" & t.Name & "</a>")
@@ -87,12 +87,12 @@ Partial Public Class Group6
                     ' whatever the last FindRelatedTable call left in it. Procedures whose related
                     ' type is Table are not listed, and neither are those that return no
                     ' resultset.
-                    If u <> CommonClass.SqlObjectType.Table AndAlso CommonClass.StoredProcedureReturnsResultset(p) = True Then
+                    If u <> CommonClass.SqlObjectType.SpDisplay AndAlso CommonClass.StoredProcedureReturnsResultset(p) = True Then
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<tr>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
                         ' Procedure class pages are named directly from p.Name, while table class
                         ' pages go through GetSqlObjectName.
-                        Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""CheckBoxLists/WebCheckBoxList_" & p.Name & ".htm"">" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, p, CommonClass.WindowsWebObject.CheckBoxList, False) & "</a>")
+                        Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""CheckBoxLists/WebCheckBoxList_" & p.Name & ".htm"">" & CommonClass.GetWindowsWebCustomObjectName(Application, Source, p, CommonClass.WindowsWebObject.WebCheckBoxList, False) & "</a>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "</td>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<td>")
                         Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""../Stored_Procedures/" & p.Name & ".htm"">" & p.Name & "</a>")

@@ -94,35 +94,35 @@ Partial Public Class Group6
 
         'The Stored Procedure is a Generated Stored Procedure: its help name is returned
         Select Case Type
-            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.Insert
+            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SpInsert
                 Name = HowToInsertOverview_GetName(RelatedTable)
                 ' Substring(14) drops the first 14 characters of the overview name, and a name
                 ' shorter than 14 characters throws ArgumentOutOfRangeException.
                 Name = Name.Substring(14)
                 Return Name
-            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.Update
+            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SpUpdate
                 Name = HowToUpdateOverview_GetName(RelatedTable)
                 Name = Name.Substring(14)
                 Return Name
-            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.Delete
+            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDelete
                 Name = HowToDeleteOverview_GetName(RelatedTable)
                 Name = Name.Substring(14)
                 Return Name
-            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.Select
+            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect
                 Name = HowToSelectOverview_GetName(RelatedTable)
                 Name = Name.Substring(14)
                 Return Name
-            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SelectDisplay
+            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay
                 Name = HowToSelectOverview_GetName(RelatedTable)
                 ' The suffixes "#Display", "#Full" and "#SelectDisplay" point the name at sections
                 ' of the same select help page, so all select variants share one base page.
                 Name = Name.Substring(14) & "#Display"
                 Return Name
-            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SelectFull
+            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SpFull
                 Name = HowToSelectOverview_GetName(RelatedTable)
                 Name = Name.Substring(14) & "#Full"
                 Return Name
-            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SelectOtherDisplay
+            Case BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelectDisplay
                 Name = HowToSelectOverview_GetName(RelatedTable)
                 Name = Name.Substring(14) & "#SelectDisplay"
                 Return Name
@@ -149,7 +149,7 @@ Partial Public Class Group6
         End If
 
         'Returns whether the stored procedure is not a display stored procedure
-        Return (Type <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SelectDisplay)
+        Return (Type <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay)
 
     End Function
 
@@ -190,19 +190,19 @@ Partial Public Class Group6
         SqlObjectType = CType(0, BuiltInGroupsExtension.CommonClass.SqlObjectType)
         Select Case CurrentObject
 
-            Case BuiltInGroupsExtension.CommonClass.WindowsWebObject.ListView, BuiltInGroupsExtension.CommonClass.WindowsWebObject.ListBox, BuiltInGroupsExtension.CommonClass.WindowsWebObject.TreeView
+            Case BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinCheckedListBox, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinListBox, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebCheckBoxList
 
-                SqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SelectDisplay
+                SqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay
 
-            Case BuiltInGroupsExtension.CommonClass.WindowsWebObject.ComboBox, BuiltInGroupsExtension.CommonClass.WindowsWebObject.ComboBoxEdit, BuiltInGroupsExtension.CommonClass.WindowsWebObject.DropDownList
+            Case BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinComboBox, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebListBox, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebDropDownList
 
-                SqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SelectDisplay
+                SqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay
 
-            Case BuiltInGroupsExtension.CommonClass.WindowsWebObject.DataGrid, BuiltInGroupsExtension.CommonClass.WindowsWebObject.DataGridEdit, BuiltInGroupsExtension.CommonClass.WindowsWebObject.DataGridView, BuiltInGroupsExtension.CommonClass.WindowsWebObject.UltraWinGrid
+            Case BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebDataGrid, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinDataGrid, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebRepeater, BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebDataList
 
                 ' Grids call the full select procedure, while the list and combo controls above
                 ' call the display procedure.
-                SqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.Select
+                SqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect
 
         End Select
 
@@ -222,7 +222,7 @@ Partial Public Class Group6
         Response.WriteLine("				To do so, this class calls the <b>" & SqlObjectName & "</b> stored procedure.")
         ' The display and value member note applies only to the display procedure, so grids skip
         ' it.
-        If SqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SelectDisplay Then
+        If SqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay Then
             Response.WriteLine("				The <b>Display</b> field is used as a display member and the <b>ID1</b> field is used as a value member.<br>")
             Response.WriteLine("				<br>")
         End If
@@ -241,7 +241,7 @@ Partial Public Class Group6
         Response.WriteLine("				</ul>")
         Response.WriteLine("				<br>")
         ' Only the editable grid supports the four operations and the CommitChanges link.
-        If CurrentObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.DataGridEdit Then
+        If CurrentObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinDataGrid Then
             Response.WriteLine("				This DataGrid is completely <b>editable</b>. The four basic operations are supported:")
             Response.WriteLine("				<ul>")
             Response.WriteLine("					<li>")

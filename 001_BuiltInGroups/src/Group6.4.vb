@@ -30,7 +30,7 @@ Partial Public Class Group6
                 ' The description comes from the column's extended property and is written as it
                 ' stands inside the blockquote. A column without one still gets an item, with an
                 ' empty quote.
-                Dim Description As String = GetExtendedProperty(Column, ExtendedPropertyEnum.Description)
+                Dim Description As String = GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_Description)
                 Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<LI>")
                 Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<div class=""MainBody"">")
                 ' The fragment after "#" is the bare column name, so the Column page has to use
@@ -108,7 +108,7 @@ Partial Public Class Group6
             Response.WriteLine(vbTab & vbTab & "<UL>")
             ' Only columns in Table.PrimaryKeys are listed here, in the order of that collection.
             For Each Column As Column In Table.PrimaryKeys
-                Dim Description As String = GetExtendedProperty(Column, ExtendedPropertyEnum.Description)
+                Dim Description As String = GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_Description)
                 Response.WriteLine(vbTab & vbTab & vbTab & "<LI>")
                 Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<div class=""MainBody"">")
                 Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""../Column/" & Table.Name & ".htm#" & Column.Name & """>" & Column.Name & "</a>")
@@ -178,7 +178,7 @@ Partial Public Class Group6
             ' Only columns in Table.ForeignKeys are listed, each linking to its own entry on this
             ' table's Column page.
             For Each Column As Column In Table.ForeignKeys
-                Dim Description As String = GetExtendedProperty(Column, ExtendedPropertyEnum.Description)
+                Dim Description As String = GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_Description)
                 Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<LI>")
                 Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<div class=""MainBody"">")
                 Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href=""../Column/" & Table.Name & ".htm#" & Column.Name & """>" & Column.Name & "</a>")
@@ -251,7 +251,7 @@ Partial Public Class Group6
                 If DependingTable.MustBeIgnored Then Continue For
                 ' For depending tables, the description is read from the depending table itself,
                 ' not from any column.
-                Dim Description As String = GetExtendedProperty(DependingTable, ExtendedPropertyEnum.Description)
+                Dim Description As String = GetExtendedProperty(DependingTable, ExtendedPropertyEnum.Olymars_Description)
                 Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "<LI>")
                 Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "<div class=""MainBody"">")
                 ' "../" goes up from the DependingTables folder to Tables\[TableName].htm, the

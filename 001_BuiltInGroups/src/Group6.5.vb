@@ -42,7 +42,7 @@ Partial Public Class Group6
 
             Dim Column As Column
             For Each Column In Table.Columns
-                Dim Description As String = Global.BuiltInGroupsExtension.CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.Column)
+                Dim Description As String = Global.BuiltInGroupsExtension.CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.Olymars_Description)
                 Count += 1
 
                 ' The anchor name is the bare column name, so foreign-key links built as
@@ -241,10 +241,10 @@ Partial Public Class Group6
             Response.WriteLine("				<LI>")
             ' These links use the same stored procedure name as HowToInsertOverview, but this
             ' method does not look the procedure up.
-            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False) & "_CS.htm"">Using Visual C# .NET</a></div>")
+            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & "_CS.htm"">Using Visual C# .NET</a></div>")
             Response.WriteLine("				</LI>")
             Response.WriteLine("				<LI>")
-            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False) & "_VB.htm"">Using Visual Basic .NET</a></div>")
+            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & "_VB.htm"">Using Visual Basic .NET</a></div>")
             Response.WriteLine("				</LI>")
             Response.WriteLine("			</UL>")
             HTMLFooter()
@@ -293,7 +293,7 @@ Partial Public Class Group6
             ' The stored procedure is looked up by the same name used in the links. When it is
             ' not found, the method returns before HTMLHeader, so nothing is written for this
             ' table, while InsertRecord still links to this page.
-            Dim StoredProcedure As StoredProcedure = Me.Application.StoredProcedures.Item(Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False))
+            Dim StoredProcedure As StoredProcedure = Me.Application.StoredProcedures.Item(Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False))
             If StoredProcedure Is Nothing Then
                 Exit Sub
             End If
@@ -304,7 +304,7 @@ Partial Public Class Group6
             Response.WriteLine("		</div>")
             Response.WriteLine("		<blockquote>")
             Response.WriteLine("			<div class=""MainBody"">")
-            Response.WriteLine("				In order to insert a new record in [<a href=""../" & Table.Name & ".htm"">" & Table.Name & "</a>] table, a specific stored procedure was created: [<a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False) & ".htm"">" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False) & "</a>].")
+            Response.WriteLine("				In order to insert a new record in [<a href=""../" & Table.Name & ".htm"">" & Table.Name & "</a>] table, a specific stored procedure was created: [<a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & ".htm"">" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & "</a>].")
             Response.WriteLine("			</div>")
             Response.WriteLine("			<br>")
             Response.WriteLine("			<div class=""MainBody"">")
@@ -314,7 +314,7 @@ Partial Public Class Group6
 
             Dim Column As Column
             For Each Column In Table.Columns
-                Dim Description As String = Global.BuiltInGroupsExtension.CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.Column)
+                Dim Description As String = Global.BuiltInGroupsExtension.CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.Olymars_Description)
                 ' Only columns with a matching parameter, named "@" plus GetSPProperName of
                 ' the column name, get a bullet here. A column with no such parameter is
                 ' skipped silently. The parameters table below makes no such check and lists
@@ -501,23 +501,23 @@ Partial Public Class Group6
             Response.WriteLine("				<div class=""SeeAlsoBody"">")
 
             Response.WriteLine("					<li>")
-            Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False) & "_Param_Members.htm"">Parameter</a> class members.<br>")
+            Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & "_Param_Members.htm"">Parameter</a> class members.<br>")
             Response.WriteLine("					</li>")
 
             Response.WriteLine("					<li>")
-            Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False) & "_Sp_Members.htm"">StoredProcedure</a> class members.<br>")
+            Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & "_Sp_Members.htm"">StoredProcedure</a> class members.<br>")
             Response.WriteLine("					</li>")
 
             Response.WriteLine("					<li>")
-            Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False) & "_CS.htm"">Visual C# .NET</a> example on how to call this stored procedure.<br>")
+            Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & "_CS.htm"">Visual C# .NET</a> example on how to call this stored procedure.<br>")
             Response.WriteLine("					</li>")
 
             Response.WriteLine("					<li>")
-            Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False) & "_VB.htm"">Visual Basic .NET</a> example on how to call this stored procedure.<br>")
+            Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & "_VB.htm"">Visual Basic .NET</a> example on how to call this stored procedure.<br>")
             Response.WriteLine("					</li>")
 
             Response.WriteLine("					<li>")
-            Response.WriteLine("						Click <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.StoredProcedure, False) & "_SqlScript.htm"">here</a> to see the T-SQL code for this stored procedure.<br>")
+            Response.WriteLine("						Click <a href=""../../Stored_Procedures/" & Global.BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpInsert, False) & "_SqlScript.htm"">here</a> to see the T-SQL code for this stored procedure.<br>")
             Response.WriteLine("					</li>")
 
             Response.WriteLine("				</div>")

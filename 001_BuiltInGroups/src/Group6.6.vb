@@ -44,10 +44,10 @@ Partial Public Class Group6
             Response.WriteLine("					<div class=""MainBody""><a href=""" & Table.Name & "_Overview.htm"">Overview</a></div>")
             Response.WriteLine("				</LI>")
             Response.WriteLine("				<LI>")
-            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False) & "_CS.htm"">Using Visual C# .NET</a></div>")
+            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & "_CS.htm"">Using Visual C# .NET</a></div>")
             Response.WriteLine("				</LI>")
             Response.WriteLine("				<LI>")
-            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False) & "_VB.htm"">Using Visual Basic .NET</a></div>")
+            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & "_VB.htm"">Using Visual Basic .NET</a></div>")
             Response.WriteLine("				</LI>")
             Response.WriteLine("			</UL>")
 
@@ -104,7 +104,7 @@ Partial Public Class Group6
             ' The overview is written only when the update procedure is found under the same
             ' name the page links to. If Item returns Nothing, the sub exits before any header
             ' is written, so the output stays empty.
-            Dim SqlObject As Olymars.SqlDbScan.StoredProcedure = Application.StoredProcedures.Item(GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False))
+            Dim SqlObject As Olymars.SqlDbScan.StoredProcedure = Application.StoredProcedures.Item(GetSqlObjectName(Table, SqlObjectType.SpUpdate, False))
 
             If SqlObject Is Nothing Then
                 Exit Sub
@@ -118,7 +118,7 @@ Partial Public Class Group6
             Response.WriteLine("		<blockquote>")
             ' Every link on this page uses the same GetSqlObjectName call as the lookup above,
             ' so the links point at the procedure whose parameters are listed.
-            Response.WriteLine("				<div class=""MainBody"">In order to update an existing record of this table, a specific stored procedure was created: [<a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False) & ".htm"">" & GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False) & "</a>].")
+            Response.WriteLine("				<div class=""MainBody"">In order to update an existing record of this table, a specific stored procedure was created: [<a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & ".htm"">" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & "</a>].")
             Response.WriteLine("				With this stored procedure you can update only one of the table column if this is what is wanted. For each column, you can")
             Response.WriteLine("				specify how to treat Null values.")
             Response.WriteLine("				</div>")
@@ -132,7 +132,7 @@ Partial Public Class Group6
             Dim Parameter As Olymars.SqlDbScan.Parameter
 
             For Each Column In Table.Columns
-                Description = GetExtendedProperty(Column, ExtendedPropertyEnum.Description)
+                Description = GetExtendedProperty(Column, ExtendedPropertyEnum.Olymars_Description)
                 ' Parameter names are "@" plus GetSPProperName of the column name. A column
                 ' with no parameter of that name on the procedure gets no entry in this list.
                 Parameter = SqlObject.Parameters.Item("@" & GetSPProperName(Column.Name))
@@ -338,19 +338,19 @@ Partial Public Class Group6
             ' These links resolve only if pages with these suffixes exist under
             ' Stored_Procedures. Changing a suffix here without changing the page names breaks
             ' the link.
-            Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False) & "_Param_Members.htm"">Parameter</a> class members.<br>")
+            Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & "_Param_Members.htm"">Parameter</a> class members.<br>")
             Response.WriteLine("					</li>")
             Response.WriteLine("					<li>")
-            Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False) & "_Sp_Members.htm"">StoredProcedure</a> class members.<br>")
+            Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & "_Sp_Members.htm"">StoredProcedure</a> class members.<br>")
             Response.WriteLine("					</li>")
             Response.WriteLine("					<li>")
-            Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False) & "_CS.htm"">Visual C# .NET</a> example on how to call this stored procedure.<br>")
+            Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & "_CS.htm"">Visual C# .NET</a> example on how to call this stored procedure.<br>")
             Response.WriteLine("					</li>")
             Response.WriteLine("					<li>")
-            Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False) & "_VB.htm"">Visual Basic .NET</a> example on how to call this stored procedure.<br>")
+            Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & "_VB.htm"">Visual Basic .NET</a> example on how to call this stored procedure.<br>")
             Response.WriteLine("					</li>")
             Response.WriteLine("					<li>")
-            Response.WriteLine("						Click <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_UPDATE, False) & "_SqlScript.htm"">here</a> to see the T-SQL code for this stored procedure.<br>")
+            Response.WriteLine("						Click <a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpUpdate, False) & "_SqlScript.htm"">here</a> to see the T-SQL code for this stored procedure.<br>")
             Response.WriteLine("					</li>")
             Response.WriteLine("				</div>")
             Response.WriteLine("			</ul>")
@@ -411,10 +411,10 @@ Partial Public Class Group6
             Response.WriteLine("					<div class=""MainBody""><a href=""" & Table.Name & "_Overview.htm"">Overview</a></div>")
             Response.WriteLine("				</LI>")
             Response.WriteLine("				<LI>")
-            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_DELETE, False) & "_CS.htm"">Using Visual C# .NET</a></div>")
+            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpDelete, False) & "_CS.htm"">Using Visual C# .NET</a></div>")
             Response.WriteLine("				</LI>")
             Response.WriteLine("				<LI>")
-            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SP_DELETE, False) & "_VB.htm"">Using Visual Basic .NET</a></div>")
+            Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & GetSqlObjectName(Table, SqlObjectType.SpDelete, False) & "_VB.htm"">Using Visual Basic .NET</a></div>")
             Response.WriteLine("				</LI>")
             Response.WriteLine("			</UL>")
 

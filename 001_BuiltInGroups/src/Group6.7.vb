@@ -26,7 +26,7 @@ Partial Public Class Group6
                ' The delete procedure is found by the name GetSqlObjectName builds for the Delete
                ' type. The same name is rebuilt for every link below, so the links only resolve
                ' if the pages use that exact name.
-               Dim Sp As Olymars.SqlDbScan.StoredProcedure = Application.StoredProcedures(CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Delete, False))
+               Dim Sp As Olymars.SqlDbScan.StoredProcedure = Application.StoredProcedures(CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False))
 
                ' Returning before HTMLHeader means no page is written when the procedure is
                ' absent, rather than a partial page.
@@ -43,7 +43,7 @@ Partial Public Class Group6
                Response.WriteLine("		</div>")
                Response.WriteLine("		<blockquote>")
                Response.WriteLine("			<div class=""MainBody"">")
-               Response.WriteLine("				In order to delete some records from [<a href=""../" & Table.Name & ".htm"">" & Table.Name & "</a>] table, a specific stored procedure was created: [<a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Delete, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Delete, False) & "</a>].")
+               Response.WriteLine("				In order to delete some records from [<a href=""../" & Table.Name & ".htm"">" & Table.Name & "</a>] table, a specific stored procedure was created: [<a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False) & ".htm"">" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False) & "</a>].")
                Response.WriteLine("			</div>")
                Response.WriteLine("			<br>")
                Response.WriteLine("			<div class=""MainBody"">")
@@ -56,7 +56,7 @@ Partial Public Class Group6
                Dim Param As Olymars.SqlDbScan.Parameter
 
                For Each pk In Table.PrimaryKeys
-                   Description = GetExtendedProperty(pk, CommonClass.ExtendedPropertyEnum.Description)
+                   Description = GetExtendedProperty(pk, CommonClass.ExtendedPropertyEnum.Olymars_Description)
                    ' The parameter name is "@" plus GetSPProperName of the column name. A key
                    ' column with no matching parameter in the procedure is left out of this list.
                    Param = Sp.Parameters("@" & GetSPProperName(pk.Name))
@@ -81,7 +81,7 @@ Partial Public Class Group6
                        If fk.IsPrimaryKey = False Then
                            Param = Sp.Parameters("@" & GetSPProperName(fk.Name))
                            If Param Is Nothing = False Then
-                               fkdescription = GetExtendedProperty(fk, CommonClass.ExtendedPropertyEnum.Description)
+                               fkdescription = GetExtendedProperty(fk, CommonClass.ExtendedPropertyEnum.Olymars_Description)
                                Response.WriteLine("					<LI>")
                                Response.WriteLine("						<b>@" & GetSPProperName(fk.Name) & "</b>:")
                                Response.WriteLine("						<br>")
@@ -244,19 +244,19 @@ Partial Public Class Group6
                ' These five links expect pages named after the delete procedure with the suffixes
                ' _Param_Members, _Sp_Members, _CS, _VB and _SqlScript in the Stored_Procedures
                ' folder.
-               Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Delete, False) & "_Param_Members.htm"">Parameter</a> class members.<br>")
+               Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False) & "_Param_Members.htm"">Parameter</a> class members.<br>")
                Response.WriteLine("					</li>")
                Response.WriteLine("					<li>")
-               Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Delete, False) & "_Sp_Members.htm"">StoredProcedure</a> class members.<br>")
+               Response.WriteLine("						Overview on the <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False) & "_Sp_Members.htm"">StoredProcedure</a> class members.<br>")
                Response.WriteLine("					</li>")
                Response.WriteLine("					<li>")
-               Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Delete, False) & "_CS.htm"">Visual C# .NET</a> example on how to call this stored procedure.<br>")
+               Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False) & "_CS.htm"">Visual C# .NET</a> example on how to call this stored procedure.<br>")
                Response.WriteLine("					</li>")
                Response.WriteLine("					<li>")
-               Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Delete, False) & "_VB.htm"">Visual Basic .NET</a> example on how to call this stored procedure.<br>")
+               Response.WriteLine("						See a <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False) & "_VB.htm"">Visual Basic .NET</a> example on how to call this stored procedure.<br>")
                Response.WriteLine("					</li>")
                Response.WriteLine("					<li>")
-               Response.WriteLine("						Click <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Delete, False) & "_SqlScript.htm"">here</a> to see the T-SQL code for this stored procedure.<br>")
+               Response.WriteLine("						Click <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpDelete, False) & "_SqlScript.htm"">here</a> to see the T-SQL code for this stored procedure.<br>")
                Response.WriteLine("					</li>")
                Response.WriteLine("				</div>")
                Response.WriteLine("			</ul>")
@@ -311,10 +311,10 @@ Partial Public Class Group6
                Response.WriteLine("					<div class=""MainBody""><a href=""" & Table.Name & "_Overview.htm"">Overview</a></div>")
                Response.WriteLine("				</LI>")
                Response.WriteLine("				<LI>")
-               Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Select, False) & "_CS.htm"">Using Visual C# .NET</a></div>")
+               Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & "_CS.htm"">Using Visual C# .NET</a></div>")
                Response.WriteLine("				</LI>")
                Response.WriteLine("				<LI>")
-               Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.Select, False) & "_VB.htm"">Using Visual Basic .NET</a></div>")
+               Response.WriteLine("					<div class=""MainBody""><a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & "_VB.htm"">Using Visual Basic .NET</a></div>")
                Response.WriteLine("				</LI>")
                Response.WriteLine("			</UL>")
                HTMLFooter()

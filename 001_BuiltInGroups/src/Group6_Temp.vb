@@ -56,9 +56,10 @@ Partial Public Class Group6
             Response.WriteLine("						</td>")
             Response.WriteLine("					</tr>")
             Dim Table As Olymars.SqlDbScan.Table
-            ' One row is written per entry in Application.Tables, in that collection's order. With
-            ' no tables, the grid holds only its header row.
+            ' One row is written per table with a primary key that is not ignored (the tables that
+            ' get an adapter page), in the order of Application.Tables.
             For Each Table In Application.Tables
+                If Table.HasPrimaryKey And Not Table.MustBeIgnored Then
                 Response.WriteLine("					<tr>")
                 Response.WriteLine("						<td>")
                 ' The link target is built from the raw table name, so it must match the file name
@@ -73,6 +74,7 @@ Partial Public Class Group6
                 Response.WriteLine("							<a href=""Tables/" & Table.Name & ".htm"">" & Table.Name & "</a>")
                 Response.WriteLine("						</td>")
                 Response.WriteLine("					</tr>")
+                End If
             Next
             Response.WriteLine("				</table>")
             Response.WriteLine("			</blockquote>")
@@ -134,7 +136,7 @@ Partial Public Class Group6
             ' Each link text is the configured Windows namespace name plus a fixed suffix, e.g.
             ' "MyApp.Windows.ComboBoxes". The name is looked up again for every item.
             Response.WriteLine("						<a href=""Windows_Objects/WinComboBoxes.htm"">" & GetNamespaceName(Application, Source, "Olymars/WindowsNamespaceName") & ".ComboBoxes</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.ComboBox) & """>" & GetBaseClassPath(WindowsWebObject.ComboBox, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.WinComboBox) & """>" & GetBaseClassPath(WindowsWebObject.WinComboBox, True) & "</a>")
             ' The table condition stated here, exactly one primary key, differs from the Forms
             ' item, which says at least one. Keep each text in step with the generator for that
             ' control kind.
@@ -145,7 +147,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Windows_Objects/WinListBoxes.htm"">" & GetNamespaceName(Application, Source, "Olymars/WindowsNamespaceName") & ".ListBoxes</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.ListBox) & """>" & GetBaseClassPath(WindowsWebObject.ListBox, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.WinListBox) & """>" & GetBaseClassPath(WindowsWebObject.WinListBox, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets. Those classes are ""standard"" <b>Windows ListBoxes</b>")
             Response.WriteLine("						classes that populate themselves with the corresponding table content or the resultset returned by the stored procedure. Only <span class=""FixedHighlight"">two lines of code</span> are required to use them.")
             Response.WriteLine("					</li>")
@@ -153,7 +155,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Windows_Objects/WinCheckedListBoxes.htm"">" & GetNamespaceName(Application, Source, "Olymars/WindowsNamespaceName") & ".CheckedListBoxes</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.ListBox) & """>" & GetBaseClassPath(WindowsWebObject.CheckedListBox, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.WinListBox) & """>" & GetBaseClassPath(WindowsWebObject.WinCheckedListBox, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables that has <b>one and only one</b> primary key and for each stored procedure known to retrieve one or more resultsets. Those classes are ""standard"" <b>Windows CheckedListBoxes</b>")
             Response.WriteLine("						classes that populate themselves with the corresponding table content or the resultset returned by the stored procedure. Only <span class=""FixedHighlight"">two lines of code</span> are required to use them.")
             Response.WriteLine("					</li>")
@@ -161,7 +163,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Windows_Objects/WinDataGrids.htm"">" & GetNamespaceName(Application, Source, "Olymars/WindowsNamespaceName") & ".DataGrids</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.DataGrid) & """>" & GetBaseClassPath(WindowsWebObject.DataGrid, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.WinDataGrid) & """>" & GetBaseClassPath(WindowsWebObject.WinDataGrid, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables and for each stored procedure known to retrieve one or more resultsets. Those classes are ""standard"" <b>Windows DataGrids</b> classes that populate themselves with the")
             Response.WriteLine("						corresponding table content. Only <span class=""FixedHighlight"">two lines of code</span> are required to use them.")
             Response.WriteLine("					</li>")
@@ -169,7 +171,7 @@ Partial Public Class Group6
             Response.WriteLine("					<br>")
             Response.WriteLine("					<li>")
             Response.WriteLine("						<a href=""Windows_Objects/WinForms.htm"">" & GetNamespaceName(Application, Source, "Olymars/WindowsNamespaceName") & ".Forms</a>: this namespace contains")
-            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.Form) & """>" & GetBaseClassPath(WindowsWebObject.Form, True) & "</a>")
+            Response.WriteLine("						the <a href=""" & GetURTHelp(WindowsWebObject.WinForm) & """>" & GetBaseClassPath(WindowsWebObject.WinForm, True) & "</a>")
             Response.WriteLine("						based class for each of your database tables that has <b>at least one </b> primary key. Those classes are ""standard"" <b>Windows Form</b>")
             Response.WriteLine("						classes that allow you to <b>Add</b> and <b>Update</b> records from the corresponding table.")
             Response.WriteLine("					</li>")

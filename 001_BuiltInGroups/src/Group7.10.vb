@@ -101,7 +101,7 @@ Partial Public Class Group7
             ' HasPrimaryKey is tested before the key count. Together the two exits let a standard
             ' select through only with a single-column key. CustomControlsMembers receives
             ' objectType and relatedTable on both branches.
-            If objectType = CommonClass.SqlObjectType.StandardSelectStoredProcedure Then
+            If objectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Check if Table has a primary key
                 If Not relatedTable.HasPrimaryKey Then Exit Sub
 
@@ -173,7 +173,7 @@ Partial Public Class Group7
             Dim relatedTable As Table = FindRelatedTable(Application, StoredProcedure, objectType)
 
             'Render the HTML header
-            If objectType = CommonClass.SqlObjectType.StandardSelectStoredProcedure Then
+            If objectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Check if Table has a unique primary key
                 If relatedTable.PrimaryKeys.Count = 1 Then
                     ' The header title and the language-specific body must match.
@@ -235,7 +235,7 @@ Partial Public Class Group7
             Dim relatedTable As Table = FindRelatedTable(Application, StoredProcedure, objectType)
 
             'Render the HTML header
-            If objectType = CommonClass.SqlObjectType.StandardSelectStoredProcedure Then
+            If objectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Check if Table has a unique primary key
                 If relatedTable.PrimaryKeys.Count = 1 Then
                     ' VBStandardControl receives the same control kind string, "ListBox", as the
@@ -356,7 +356,7 @@ Partial Public Class Group7
             Dim objectType As SqlObjectType
             Dim relatedTable As Table = FindRelatedTable(Application, storedProcedure, objectType)
 
-            If objectType = CommonClass.SqlObjectType.StandardSelectStoredProcedure Then
+            If objectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Check if Table has a primary key
                 If Not relatedTable.HasPrimaryKey Then Exit Sub
 
@@ -421,7 +421,7 @@ Partial Public Class Group7
             Dim relatedTable As Table = FindRelatedTable(Application, StoredProcedure, objectType)
 
             'Render the HTML header
-            If objectType = CommonClass.SqlObjectType.StandardSelectStoredProcedure Then
+            If objectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Check if Table has a unique primary key
                 If relatedTable.PrimaryKeys.Count = 1 Then
                     HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, relatedTable, WindowsWebObject.WinCheckedListBox, False), "Reusing the Windows CheckedListBox in Visual C# .NET", "../../")
@@ -481,7 +481,7 @@ Partial Public Class Group7
             Dim relatedTable As Table = FindRelatedTable(Application, StoredProcedure, objectType)
 
             'Render the HTML header
-            If objectType = CommonClass.SqlObjectType.StandardSelectStoredProcedure Then
+            If objectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Check if Table has a unique primary key
                 If relatedTable.PrimaryKeys.Count = 1 Then
                     HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, relatedTable, WindowsWebObject.WinCheckedListBox, False), "Reusing the Windows CheckedListBox in Visual Basic .NET", "../../")
@@ -602,11 +602,11 @@ Partial Public Class Group7
             Dim objectType As SqlObjectType
             Dim relatedTable As Table = FindRelatedTable(Application, storedProcedure, objectType)
 
-            If objectType = CommonClass.SqlObjectType.StandardSelectStoredProcedure Then
+            If objectType = CommonClass.SqlObjectType.SpDisplay Then
                 ' This exit comes before HTMLHeader, so a standard select procedure writes nothing
                 ' at all, not even the footer.
                 Exit Sub
-            ElseIf objectType = CommonClass.SqlObjectType.StandardCountStoredProcedure Then
+            ElseIf objectType = CommonClass.SqlObjectType.SpSelect Then
                 'Render the HTML header
                 HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, relatedTable, WindowsWebObject.WinDataGrid, False), "Members overview", "../../")
             Else
@@ -666,11 +666,11 @@ Partial Public Class Group7
             Dim relatedTable As Table = FindRelatedTable(Application, StoredProcedure, objectType)
 
             'Render the HTML header
-            If objectType = CommonClass.SqlObjectType.StandardSelectStoredProcedure Then
+            If objectType = CommonClass.SqlObjectType.SpDisplay Then
                 ' Leaving here skips HTMLFooter too, so no partial page is produced for standard
                 ' select procedures.
                 Exit Sub
-            ElseIf objectType = CommonClass.SqlObjectType.StandardCountStoredProcedure Then
+            ElseIf objectType = CommonClass.SqlObjectType.SpSelect Then
                 'Check if Table has a unique primary key
                 If relatedTable.PrimaryKeys.Count = 1 Then
                     HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, relatedTable, WindowsWebObject.WinDataGrid, False), "Reusing the Windows DataGrid in Visual C# .NET", "../../")

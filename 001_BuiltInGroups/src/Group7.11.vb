@@ -32,19 +32,19 @@ Partial Public Class Group7
 
             ' When the related object is itself a stored procedure, no grid page is written at
             ' all, not even a header or footer.
-            If SqlObjectType = SqlObjectType.StoredProcedure Then
+            If SqlObjectType = SqlObjectType.SpDisplay Then
                 Return
-            ElseIf SqlObjectType = SqlObjectType.Table Then
+            ElseIf SqlObjectType = SqlObjectType.SpSelect Then
                 ' Only a table with exactly one primary key column gets the standard grid page. A
                 ' table with no key or a composite key gets neither a header nor a body.
                 If Table.PrimaryKeys.Count() = 1 Then
-                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WindowsDataGrid, False), "Reusing the Windows DataGrid in Visual Basic .NET", "../../")
+                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinDataGrid, False), "Reusing the Windows DataGrid in Visual Basic .NET", "../../")
                     VBStandardControl("Windows", Table, "DataGrid")
                 End If
             Else
                 ' Any other related kind is documented through the procedure's own custom control
                 ' name rather than a table name.
-                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WindowsDataGrid, False), "Reusing the Windows DataGrid in Visual Basic .NET", "../../")
+                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WinDataGrid, False), "Reusing the Windows DataGrid in Visual Basic .NET", "../../")
                 VBCustomControl("Windows", StoredProcedure, "DataGrid")
             End If
 
@@ -107,8 +107,8 @@ Partial Public Class Group7
             ' The "../../" prefix climbs from Web_Objects\DropDownLists up to the
             ' Documentation\Documentation folder named in WebDropDownList_GetName, which is where
             ' the page's shared resources are resolved from.
-            HTMLHeader(GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, WindowsWebObject.DropDownList, False), "How to use the Web DropDownList", "../../")
-            CustomControlsOverview(StoredProcedure, WindowsWebObject.DropDownList)
+            HTMLHeader(GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, WindowsWebObject.WebDropDownList, False), "How to use the Web DropDownList", "../../")
+            CustomControlsOverview(StoredProcedure, WindowsWebObject.WebDropDownList)
             HTMLFooter()
 
         Catch Exc As System.Exception
@@ -154,23 +154,23 @@ Partial Public Class Group7
             Dim SqlObjectType As SqlObjectType
             Dim Table As Table = FindRelatedTable(Me.Application, storedProcedure, SqlObjectType)
 
-            If SqlObjectType = SqlObjectType.StoredProcedure Then
+            If SqlObjectType = SqlObjectType.SpDisplay Then
                 ' A table with no primary key gets no Members page. The return happens before
                 ' HTMLHeader, so no partial page is started.
                 If Not Table.HasPrimaryKey Then Return
                 ' A composite key also ends here, so only a single-column key reaches the standard
                 ' members page.
                 If Table.PrimaryKeys.Count() > 1 Then Return
-                HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.DropDownList, False), "Members overview", "../../")
+                HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WebDropDownList, False), "Members overview", "../../")
 
             Else
-                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, storedProcedure, WindowsWebObject.DropDownList, False), "Members overview", "../../")
+                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, storedProcedure, WindowsWebObject.WebDropDownList, False), "Members overview", "../../")
 
             End If
 
             ' The same kind and table that chose the header are passed on, so the member list
             ' describes the same object as the page title.
-            CustomControlsMembers(storedProcedure, WindowsWebObject.DropDownList, SqlObjectType, Table)
+            CustomControlsMembers(storedProcedure, WindowsWebObject.WebDropDownList, SqlObjectType, Table)
             HTMLFooter()
 
         Catch Exc As System.Exception
@@ -220,15 +220,15 @@ Partial Public Class Group7
             Dim SqlObjectType As SqlObjectType
             Dim Table As Table = FindRelatedTable(Me.Application, StoredProcedure, SqlObjectType)
 
-            If SqlObjectType = SqlObjectType.StoredProcedure Then
+            If SqlObjectType = SqlObjectType.SpDisplay Then
                 ' The standard C# page is written only for a single-column primary key. With any
                 ' other key count, nothing is written before the footer.
                 If Table.PrimaryKeys.Count() = 1 Then
-                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.DropDownList, False), "Reusing the Web DropDownList in Visual C# .NET", "../../")
+                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WebDropDownList, False), "Reusing the Web DropDownList in Visual C# .NET", "../../")
                     CSStandardControl("Web", Table, "DropDownList")
                 End If
             Else
-                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.DropDownList, False), "Reusing the Web DropDownList in Visual C# .NET", "../../")
+                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WebDropDownList, False), "Reusing the Web DropDownList in Visual C# .NET", "../../")
                 CSCustomControl("Web", StoredProcedure, "DropDownList")
             End If
 
@@ -280,15 +280,15 @@ Partial Public Class Group7
             Dim SqlObjectType As SqlObjectType
             Dim Table As Table = FindRelatedTable(Me.Application, StoredProcedure, SqlObjectType)
 
-            If SqlObjectType = SqlObjectType.StoredProcedure Then
+            If SqlObjectType = SqlObjectType.SpDisplay Then
                 ' The standard VB page is written only for a single-column primary key. With any
                 ' other key count, nothing is written before the footer.
                 If Table.PrimaryKeys.Count() = 1 Then
-                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.DropDownList, False), "Reusing the Web DropDownList in Visual Basic .NET", "../../")
+                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WebDropDownList, False), "Reusing the Web DropDownList in Visual Basic .NET", "../../")
                     VBStandardControl("Web", Table, "DropDownList")
                 End If
             Else
-                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.DropDownList, False), "Reusing the Web DropDownList in Visual Basic .NET", "../../")
+                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WebDropDownList, False), "Reusing the Web DropDownList in Visual Basic .NET", "../../")
                 VBCustomControl("Web", StoredProcedure, "DropDownList")
             End If
 
@@ -342,8 +342,8 @@ Partial Public Class Group7
             ' rule.
             If IsDisplayStoredProcedure(StoredProcedure) Then Return
 
-            HTMLHeader(GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, WindowsWebObject.ListBox, False), "How to use the Web ListBox", "../../")
-            CustomControlsOverview(StoredProcedure, WindowsWebObject.ListBox)
+            HTMLHeader(GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, WindowsWebObject.WebListBox, False), "How to use the Web ListBox", "../../")
+            CustomControlsOverview(StoredProcedure, WindowsWebObject.WebListBox)
             HTMLFooter()
 
         Catch Exc As System.Exception
@@ -389,20 +389,20 @@ Partial Public Class Group7
             Dim SqlObjectType As SqlObjectType
             Dim Table As Table = FindRelatedTable(Me.Application, storedProcedure, SqlObjectType)
 
-            If SqlObjectType = SqlObjectType.StoredProcedure Then
+            If SqlObjectType = SqlObjectType.SpDisplay Then
                 ' A table with no primary key gets no list box Members page, and nothing is
                 ' written before the return.
                 If Not Table.HasPrimaryKey Then Return
                 ' A composite key also stops here before any HTML is written.
                 If Table.PrimaryKeys.Count() > 1 Then Return
-                HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.ListBox, False), "Members overview", "../../")
+                HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WebListBox, False), "Members overview", "../../")
 
             Else
-                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, storedProcedure, WindowsWebObject.ListBox, False), "Members overview", "../../")
+                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, storedProcedure, WindowsWebObject.WebListBox, False), "Members overview", "../../")
 
             End If
 
-            CustomControlsMembers(storedProcedure, WindowsWebObject.ListBox, SqlObjectType, Table)
+            CustomControlsMembers(storedProcedure, WindowsWebObject.WebListBox, SqlObjectType, Table)
             HTMLFooter()
 
         Catch Exc As System.Exception
@@ -450,13 +450,13 @@ Partial Public Class Group7
             Dim SqlObjectType As SqlObjectType
             Dim Table As Table = FindRelatedTable(Me.Application, StoredProcedure, SqlObjectType)
 
-            If SqlObjectType = SqlObjectType.StoredProcedure Then
+            If SqlObjectType = SqlObjectType.SpDisplay Then
                 If Table.PrimaryKeys.Count() = 1 Then
-                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.ListBox, False), "Reusing the Web ListBox in Visual C# .NET", "../../")
+                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WebListBox, False), "Reusing the Web ListBox in Visual C# .NET", "../../")
                     CSStandardControl("Web", Table, "ListBox")
                 End If
             Else
-                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.ListBox, False), "Reusing the Web ListBox in Visual C# .NET", "../../")
+                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WebListBox, False), "Reusing the Web ListBox in Visual C# .NET", "../../")
                 CSCustomControl("Web", StoredProcedure, "ListBox")
             End If
 
@@ -508,13 +508,13 @@ Partial Public Class Group7
             Dim SqlObjectType As SqlObjectType
             Dim Table As Table = FindRelatedTable(Me.Application, StoredProcedure, SqlObjectType)
 
-            If SqlObjectType = SqlObjectType.StoredProcedure Then
+            If SqlObjectType = SqlObjectType.SpDisplay Then
                 If Table.PrimaryKeys.Count() = 1 Then
-                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.ListBox, False), "Reusing the Web ListBox in Visual Basic .NET", "../../")
+                    HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WebListBox, False), "Reusing the Web ListBox in Visual Basic .NET", "../../")
                     VBStandardControl("Web", Table, "ListBox")
                 End If
             Else
-                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.ListBox, False), "Reusing the Web ListBox in Visual Basic .NET", "../../")
+                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WebListBox, False), "Reusing the Web ListBox in Visual Basic .NET", "../../")
                 VBCustomControl("Web", StoredProcedure, "ListBox")
             End If
 
@@ -567,8 +567,8 @@ Partial Public Class Group7
             ' so standard select and display procedures never get one.
             If IsStandardSelectStoredProcedure(StoredProcedure) Or IsDisplayStoredProcedure(StoredProcedure) Then Return
 
-            HTMLHeader(GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, WindowsWebObject.Repeater, False), "How to use the Web Repeater", "../../")
-            CustomControlsOverview(StoredProcedure, WindowsWebObject.Repeater)
+            HTMLHeader(GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, WindowsWebObject.WebRepeater, False), "How to use the Web Repeater", "../../")
+            CustomControlsOverview(StoredProcedure, WindowsWebObject.WebRepeater)
             HTMLFooter()
 
         Catch Exc As System.Exception
@@ -617,22 +617,22 @@ Partial Public Class Group7
 
             ' For a repeater, a stored procedure as the related object means no Members page. The
             ' return comes before HTMLHeader.
-            If SqlObjectType = SqlObjectType.StoredProcedure Then
+            If SqlObjectType = SqlObjectType.SpDisplay Then
                 Return
 
-            ElseIf SqlObjectType = SqlObjectType.Table Then
+            ElseIf SqlObjectType = SqlObjectType.SpSelect Then
                 ' A related table is documented under its standard repeater name, whatever its
                 ' primary key count.
-                HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.Repeater, False), "Members overview", "../../")
+                HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WebRepeater, False), "Members overview", "../../")
 
             Else
-                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, storedProcedure, WindowsWebObject.Repeater, False), "Members overview", "../../")
+                HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, storedProcedure, WindowsWebObject.WebRepeater, False), "Members overview", "../../")
 
             End If
 
             ' Table is passed along even on the custom branch, and the kind tells
             ' CustomControlsMembers which of the two to describe.
-            CustomControlsMembers(storedProcedure, WindowsWebObject.Repeater, SqlObjectType, Table)
+            CustomControlsMembers(storedProcedure, WindowsWebObject.WebRepeater, SqlObjectType, Table)
             HTMLFooter()
 
         Catch Exc As System.Exception

@@ -36,17 +36,17 @@ Partial Public Class Group7
 
             ' A View exits before anything is written, so no page is produced for it, not even a
             ' header or footer.
-            If sqlObjectType = CommonClass.SqlObjectType.View Then
+            If sqlObjectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Do nothing if relatedTable is a View object
                 Exit Sub
             End If
 
-            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.Table Then
+            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect Then
                 ' A single-column key is required by the standard control sample. Two or more key
                 ' columns, or none, skip the header and the sample.
                 If relatedTable.PrimaryKeys.Count = 1 Then
                     'This method only accepts Table objects whose primary key contains only one column
-                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.Repeater, False), "Reusing the Web Repeater in Visual C# .NET", "../../")
+                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.WebRepeater, False), "Reusing the Web Repeater in Visual C# .NET", "../../")
                     ' The standard sample is built from the related table, not from the procedure.
                     ' The C# and VB pages for the same table therefore describe the same control.
                     CSStandardControl("Web", relatedTable, "Repeater")
@@ -54,7 +54,7 @@ Partial Public Class Group7
             Else
                 ' Any type other than Table or View takes the custom-object name and sample, which
                 ' are built from the procedure itself.
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.Repeater, False), "Reusing the Web Repeater in Visual C# .NET", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.WebRepeater, False), "Reusing the Web Repeater in Visual C# .NET", "../../")
                 CSCustomControl("Web", StoredProcedure, "Repeater")
             End If
 
@@ -120,21 +120,21 @@ Partial Public Class Group7
             Dim sqlObjectType As BuiltInGroupsExtension.CommonClass.SqlObjectType
             Dim relatedTable As Table = CommonClass.FindRelatedTable(Application, StoredProcedure, sqlObjectType)
 
-            If sqlObjectType = CommonClass.SqlObjectType.View Then
+            If sqlObjectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Do nothing if relatedTable is a View object
                 Exit Sub
             End If
 
-            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.Table Then
+            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect Then
                 ' Same rule as the C# Repeater page. Keep the two in step, so that a table never
                 ' has a page in one language and not the other.
                 If relatedTable.PrimaryKeys.Count = 1 Then
                     'This method only accepts Table objects whose primary key contains only one column
-                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.Repeater, False), "Reusing the Web Repeater in Visual Basic .NET", "../../")
+                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.WebRepeater, False), "Reusing the Web Repeater in Visual Basic .NET", "../../")
                     VBStandardControl("Web", relatedTable, "Repeater")
                 End If
             Else
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.Repeater, False), "Reusing the Web Repeater in Visual Basic .NET", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.WebRepeater, False), "Reusing the Web Repeater in Visual Basic .NET", "../../")
                 VBCustomControl("Web", StoredProcedure, "Repeater")
             End If
 
@@ -194,9 +194,9 @@ Partial Public Class Group7
 
             ' The overview always uses the custom-object name, even when a related table exists.
             ' This differs from the Members page, which uses the standard name for a View.
-            HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.CheckBoxList, False), "How to use the Web CheckBoxList", "../../")
+            HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.WebCheckBoxList, False), "How to use the Web CheckBoxList", "../../")
 
-            CustomControlsOverview(StoredProcedure, CommonClass.WindowsWebObject.CheckBoxList)
+            CustomControlsOverview(StoredProcedure, CommonClass.WindowsWebObject.WebCheckBoxList)
 
             HTMLFooter()
         Catch ex As Exception
@@ -244,7 +244,7 @@ Partial Public Class Group7
             Dim sqlObjectType As BuiltInGroupsExtension.CommonClass.SqlObjectType
             Dim relatedTable As Table = CommonClass.FindRelatedTable(Application, storedProcedure, sqlObjectType)
 
-            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.View Then
+            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay Then
                 ' HasPrimaryKey is tested before PrimaryKeys.Count. A View without a key leaves
                 ' this method before its keys are counted.
                 If Not relatedTable.HasPrimaryKey() Then
@@ -258,14 +258,14 @@ Partial Public Class Group7
 
                 ' The header is named after the related View rather than the procedure, so it
                 ' matches the standard CheckBoxList for that View.
-                HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.CheckBoxList, False), "Members overview", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.WebCheckBoxList, False), "Members overview", "../../")
             Else
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, storedProcedure, CommonClass.WindowsWebObject.CheckBoxList, False), "Members overview", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, storedProcedure, CommonClass.WindowsWebObject.WebCheckBoxList, False), "Members overview", "../../")
             End If
 
             ' The object type and related table are passed on, so the member list can follow
             ' whichever header was chosen above. Both the View and custom paths reach this call.
-            CustomControlsMembers(storedProcedure, CommonClass.WindowsWebObject.CheckBoxList, sqlObjectType, relatedTable)
+            CustomControlsMembers(storedProcedure, CommonClass.WindowsWebObject.WebCheckBoxList, sqlObjectType, relatedTable)
 
             HTMLFooter()
         Catch ex As Exception
@@ -315,16 +315,16 @@ Partial Public Class Group7
             Dim sqlObjectType As BuiltInGroupsExtension.CommonClass.SqlObjectType
             Dim relatedTable As Table = CommonClass.FindRelatedTable(Application, StoredProcedure, sqlObjectType)
 
-            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.View Then
+            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay Then
                 ' Here the standard control goes with a View that has a one-column primary key.
                 ' Every other kind, Table included, gets the custom control. This is the reverse
                 ' of the Repeater and DataGrid pages, which exit on a View.
                 If relatedTable.PrimaryKeys.Count = 1 Then
-                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.CheckBoxList, False), "Reusing the Web CheckBoxList in Visual C# .NET", "../../")
+                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.WebCheckBoxList, False), "Reusing the Web CheckBoxList in Visual C# .NET", "../../")
                     CSStandardControl("Web", relatedTable, "CheckBoxList")
                 End If
             Else
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.CheckBoxList, False), "Reusing the Web CheckBoxList in Visual C# .NET", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.WebCheckBoxList, False), "Reusing the Web CheckBoxList in Visual C# .NET", "../../")
                 CSCustomControl("Web", StoredProcedure, "CheckBoxList")
             End If
 
@@ -376,13 +376,13 @@ Partial Public Class Group7
             Dim sqlObjectType As BuiltInGroupsExtension.CommonClass.SqlObjectType
             Dim relatedTable As Table = CommonClass.FindRelatedTable(Application, StoredProcedure, sqlObjectType)
 
-            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.View Then
+            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay Then
                 If relatedTable.PrimaryKeys.Count = 1 Then
-                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.CheckBoxList, False), "Reusing the Web CheckBoxList in Visual Basic .NET", "../../")
+                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.WebCheckBoxList, False), "Reusing the Web CheckBoxList in Visual Basic .NET", "../../")
                     VBStandardControl("Web", relatedTable, "CheckBoxList")
                 End If
             Else
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.CheckBoxList, False), "Reusing the Web CheckBoxList in Visual Basic .NET", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.WebCheckBoxList, False), "Reusing the Web CheckBoxList in Visual Basic .NET", "../../")
                 VBCustomControl("Web", StoredProcedure, "CheckBoxList")
             End If
 
@@ -439,9 +439,9 @@ Partial Public Class Group7
                 Exit Sub
             End If
 
-            HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.DataGrid, False), "How to use the Web DataGrid", "../../")
+            HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.WebDataGrid, False), "How to use the Web DataGrid", "../../")
 
-            CustomControlsOverview(StoredProcedure, CommonClass.WindowsWebObject.DataGrid)
+            CustomControlsOverview(StoredProcedure, CommonClass.WindowsWebObject.WebDataGrid)
 
             HTMLFooter()
         Catch ex As Exception
@@ -487,17 +487,17 @@ Partial Public Class Group7
 
             ' A Table takes the standard-object header. Any type other than Table or View takes
             ' the custom-object header. A View exits without writing anything.
-            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.Table Then
+            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect Then
                 'This method only accepts Table objects, not View objects
-                HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.DataGrid, False), "Members overview", "../../")
-            ElseIf sqlObjectType <> CommonClass.SqlObjectType.View Then
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, storedProcedure, CommonClass.WindowsWebObject.DataGrid, False), "Members overview", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.WebDataGrid, False), "Members overview", "../../")
+            ElseIf sqlObjectType <> CommonClass.SqlObjectType.SpDisplay Then
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, storedProcedure, CommonClass.WindowsWebObject.WebDataGrid, False), "Members overview", "../../")
             Else
                 'Do nothing if relatedTable Is a View object
                 Exit Sub
             End If
 
-            CustomControlsMembers(storedProcedure, CommonClass.WindowsWebObject.DataGrid, sqlObjectType, relatedTable)
+            CustomControlsMembers(storedProcedure, CommonClass.WindowsWebObject.WebDataGrid, sqlObjectType, relatedTable)
 
             HTMLFooter()
         Catch ex As Exception
@@ -545,21 +545,21 @@ Partial Public Class Group7
             Dim sqlObjectType As BuiltInGroupsExtension.CommonClass.SqlObjectType
             Dim relatedTable As Table = CommonClass.FindRelatedTable(Application, StoredProcedure, sqlObjectType)
 
-            If sqlObjectType = CommonClass.SqlObjectType.View Then
+            If sqlObjectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Do nothing if relatedTable is a View object
                 Exit Sub
             End If
 
-            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.Table Then
+            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect Then
                 ' Same single-column key rule as the Web Repeater: a Table with a composite key,
                 ' or with no key, gets only the footer.
                 If relatedTable.PrimaryKeys.Count = 1 Then
                     'This method only accepts Table objects whose primary key contains only one column
-                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.DataGrid, False), "Reusing the Web DataGrid in Visual C# .NET", "../../")
+                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.WebDataGrid, False), "Reusing the Web DataGrid in Visual C# .NET", "../../")
                     CSStandardControl("Web", relatedTable, "DataGrid")
                 End If
             Else
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.DataGrid, False), "Reusing the Web DataGrid in Visual C# .NET", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.WebDataGrid, False), "Reusing the Web DataGrid in Visual C# .NET", "../../")
                 CSCustomControl("Web", StoredProcedure, "DataGrid")
             End If
 
@@ -609,21 +609,21 @@ Partial Public Class Group7
             Dim sqlObjectType As BuiltInGroupsExtension.CommonClass.SqlObjectType
             Dim relatedTable As Table = CommonClass.FindRelatedTable(Application, StoredProcedure, sqlObjectType)
 
-            If sqlObjectType = CommonClass.SqlObjectType.View Then
+            If sqlObjectType = CommonClass.SqlObjectType.SpDisplay Then
                 'Do nothing if relatedTable is a View object
                 Exit Sub
             End If
 
-            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.Table Then
+            If sqlObjectType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect Then
                 ' Same single-column key rule as the C# DataGrid page. Both language pages skip
                 ' the same tables.
                 If relatedTable.PrimaryKeys.Count = 1 Then
                     'This method only accepts Table objects whose primary key contains only one column
-                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.DataGrid, False), "Reusing the Web DataGrid in Visual Basic .NET", "../../")
+                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Application, Source, relatedTable, CommonClass.WindowsWebObject.WebDataGrid, False), "Reusing the Web DataGrid in Visual Basic .NET", "../../")
                     VBStandardControl("Web", relatedTable, "DataGrid")
                 End If
             Else
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.DataGrid, False), "Reusing the Web DataGrid in Visual Basic .NET", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.WebDataGrid, False), "Reusing the Web DataGrid in Visual Basic .NET", "../../")
                 VBCustomControl("Web", StoredProcedure, "DataGrid")
             End If
 
@@ -679,9 +679,9 @@ Partial Public Class Group7
                 Exit Sub
             End If
 
-            HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.DataList, False), "How to use the Web DataList", "../../")
+            HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, CommonClass.WindowsWebObject.WebDataList, False), "How to use the Web DataList", "../../")
 
-            CustomControlsOverview(StoredProcedure, CommonClass.WindowsWebObject.DataList)
+            CustomControlsOverview(StoredProcedure, CommonClass.WindowsWebObject.WebDataList)
 
             HTMLFooter()
         Catch ex As Exception

@@ -29,20 +29,20 @@ Partial Public Class Group7
             Dim table As Table = CommonClass.FindRelatedTable(Me.Application, storedProcedure, sqlObjectType)
             ' Leaving here, like the two exits above, happens before HTMLHeader, so nothing is
             ' written for this object.
-            If sqlObjectType = CommonClass.SqlObjectType.Bug Then Exit Sub
+            If sqlObjectType = CommonClass.SqlObjectType.SpDisplay Then Exit Sub
 
             ' Generate header
-            If sqlObjectType = CommonClass.SqlObjectType.TableSelect Then
+            If sqlObjectType = CommonClass.SqlObjectType.SpSelect Then
                 ' A plain table select documents the standard control named after the table.
                 ' Every other procedure documents the custom control named after the procedure
                 ' itself.
-                HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, table, CommonClass.WindowsWebObject.DataList, False), "Members overview", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, table, CommonClass.WindowsWebObject.WebDataList, False), "Members overview", "../../")
             Else
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, storedProcedure, CommonClass.WindowsWebObject.DataList, False), "Members overview", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, storedProcedure, CommonClass.WindowsWebObject.WebDataList, False), "Members overview", "../../")
             End If
 
             ' Generate members
-            Me.CustomControlsMembers(storedProcedure, CommonClass.WindowsWebObject.DataList, sqlObjectType, table)
+            Me.CustomControlsMembers(storedProcedure, CommonClass.WindowsWebObject.WebDataList, sqlObjectType, table)
 
             ' Reached only when no exception was thrown. After a failure the page gets the
             ' exception text instead of a footer.
@@ -107,19 +107,19 @@ Partial Public Class Group7
 
             ' Finding related table
             Dim table As Table = CommonClass.FindRelatedTable(Me.Application, StoredProcedure, sqlObjectType)
-            If sqlObjectType = CommonClass.SqlObjectType.Bug Then Exit Sub
+            If sqlObjectType = CommonClass.SqlObjectType.SpDisplay Then Exit Sub
 
             ' Same branching as WebDataListVB, with C# titles and samples.
-            If sqlObjectType = CommonClass.SqlObjectType.TableSelect Then
+            If sqlObjectType = CommonClass.SqlObjectType.SpSelect Then
                 ' Generate header
                 If table.PrimaryKeys.Count = 1 Then
                     ' Standard control with a single custom sort
-                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, table, CommonClass.WindowsWebObject.DataList, False), "Reusing the Web DataList in Visual C# .NET", "../../")
+                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, table, CommonClass.WindowsWebObject.WebDataList, False), "Reusing the Web DataList in Visual C# .NET", "../../")
                     CSStandardControl("Web", table, "DataList")
                 End If
             Else
                 ' Generate header
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, CommonClass.WindowsWebObject.DataList, False), "Reusing the Web DataList in Visual C# .NET", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, CommonClass.WindowsWebObject.WebDataList, False), "Reusing the Web DataList in Visual C# .NET", "../../")
                 CSCustomControl("Web", StoredProcedure, "DataList")
             End If
 
@@ -172,19 +172,19 @@ Partial Public Class Group7
 
             ' Finding related table
             Dim table As Table = CommonClass.FindRelatedTable(Me.Application, StoredProcedure, sqlObjectType)
-            If sqlObjectType = CommonClass.SqlObjectType.Bug Then Exit Sub
+            If sqlObjectType = CommonClass.SqlObjectType.SpDisplay Then Exit Sub
 
             ' Same branching as WebDataListCS, with Visual Basic titles and samples.
-            If sqlObjectType = CommonClass.SqlObjectType.TableSelect Then
+            If sqlObjectType = CommonClass.SqlObjectType.SpSelect Then
                 ' Generate header
                 If table.PrimaryKeys.Count = 1 Then
                     ' Standard control with a single custom sort
-                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, table, CommonClass.WindowsWebObject.DataList, False), "Reusing the Web DataList in Visual Basic .NET", "../../")
+                    HTMLHeader(CommonClass.GetWindowsWebStandardObjectName(Me.Application, Me.Source, table, CommonClass.WindowsWebObject.WebDataList, False), "Reusing the Web DataList in Visual Basic .NET", "../../")
                     VBStandardControl("Web", table, "DataList")
                 End If
             Else
                 ' Generate header
-                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, CommonClass.WindowsWebObject.DataList, False), "Reusing the Web DataList in Visual Basic .NET", "../../")
+                HTMLHeader(CommonClass.GetWindowsWebCustomObjectName(Me.Application, Me.Source, StoredProcedure, CommonClass.WindowsWebObject.WebDataList, False), "Reusing the Web DataList in Visual Basic .NET", "../../")
                 VBCustomControl("Web", StoredProcedure, "DataList")
             End If
 
@@ -243,21 +243,21 @@ Partial Public Class Group7
 
         ' Retrieving the generated file name
         Select Case sqlObjectType
-            Case CommonClass.SqlObjectType.TableInsert
+            Case CommonClass.SqlObjectType.SpInsert
                 Return HowToInsertOverview_GetName(Table)
-            Case CommonClass.SqlObjectType.TableUpdate
+            Case CommonClass.SqlObjectType.SpUpdate
                 Return HowToUpdateOverview_GetName(Table)
-            Case CommonClass.SqlObjectType.TableDelete
+            Case CommonClass.SqlObjectType.SpDelete
                 Return HowToDeleteOverview_GetName(Table)
-            Case CommonClass.SqlObjectType.TableSelectByPrimaryKeys
+            Case CommonClass.SqlObjectType.SpDisplay
                 ' Several procedure kinds share the one select overview page. The anchor picks
                 ' their section, and a plain TableSelect links to the top of the page.
                 Return HowToSelectOverview_GetName(Table) & "#Display"
-            Case CommonClass.SqlObjectType.TableSelect
+            Case CommonClass.SqlObjectType.SpSelect
                 Return HowToSelectOverview_GetName(Table)
-            Case CommonClass.SqlObjectType.FullSelect
+            Case CommonClass.SqlObjectType.SpFull
                 Return HowToSelectOverview_GetName(Table) & "#Full"
-            Case CommonClass.SqlObjectType.TableSelectDisplay
+            Case CommonClass.SqlObjectType.SpSelectDisplay
                 Return HowToSelectOverview_GetName(Table) & "#SelectDisplay"
         End Select
     End Function
@@ -270,7 +270,7 @@ Partial Public Class Group7
         ' The returned table is discarded; only the object type set by the call is used.
         CommonClass.FindRelatedTable(Me.Application, StoredProcedure, sqlObjectType)
 
-        Return sqlObjectType = CommonClass.SqlObjectType.TableSelectByPrimaryKeys
+        Return sqlObjectType = CommonClass.SqlObjectType.SpDisplay
     End Function
 
     ''' <summary>Is this stored procedure associated to the "How to select records"?</summary>
@@ -281,7 +281,7 @@ Partial Public Class Group7
         ' As in IsDisplayStoredProcedure, only the object type matters here.
         CommonClass.FindRelatedTable(Me.Application, StoredProcedure, sqlObjectType)
 
-        Return sqlObjectType = CommonClass.SqlObjectType.TableSelect
+        Return sqlObjectType = CommonClass.SqlObjectType.SpSelect
     End Function
 
 #End Region
@@ -363,7 +363,7 @@ Partial Public Class Group7
         Me.Response.WriteLine("					<div class=""Code"">")
         Me.Response.WriteLine("						<div class=""FixedComment"">")
         Me.Response.WriteLine("							// Let's build a connection string to the database.<br>")
-        Me.Response.WriteLine("							// Note: the connection string policy is described <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.TableSelect, False) & "_CS.htm#Connection"">here</a>.<br>")
+        Me.Response.WriteLine("							// Note: the connection string policy is described <a href=""../../Stored_Procedures/" & CommonClass.GetSqlObjectName(Table, CommonClass.SqlObjectType.SpSelect, False) & "_CS.htm#Connection"">here</a>.<br>")
         Me.Response.WriteLine("							// <br>")
         Me.Response.WriteLine("							// To see the documentation on how to build this connection string,<br>")
         Me.Response.WriteLine("							// <a href=""ms-help://MS.NETFrameworkSDK/cpref/html/frlrfSystemDataSqlClientSqlConnectionClassConnectionStringTopic.htm"">click here</a>")

@@ -53,7 +53,7 @@ Partial Public Class Group7
       Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "' Let's build a connection string to the database.<br>")
       ' Relative link two folders up into Stored_Procedures, built from the table's SQL object
       ' name plus "_VB.htm", pointing at the Connection anchor.
-      Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "' Note: the connection string policy is described <a href=""../../Stored_Procedures/" & commonClass.GetSqlObjectName(Table, commonClass.SqlObjectType.Table, False) & "_VB.htm#Connection"">here</a>.<br>")
+      Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "' Note: the connection string policy is described <a href=""../../Stored_Procedures/" & commonClass.GetSqlObjectName(Table, commonClass.SqlObjectType.SpSelect, False) & "_VB.htm#Connection"">here</a>.<br>")
       Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "' <br>")
       Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "' To see the documentation on how to build this connection string,<br>")
       Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "' <a href=""ms-help://MS.NETFrameworkSDK/cpref/html/frlrfSystemDataSqlClientSqlConnectionClassConnectionStringTopic.htm"">click here</a>")
@@ -236,7 +236,7 @@ Partial Public Class Group7
 
       ' Nothing when no related table exists. This decides both StartIndex and whether
       ' return-value parameters are listed.
-      Dim ParentTable As SqlDbScan.Table = commonClass.FindRelatedTable(Application, StoredProcedure, commonClass.SqlObjectType.StoredProcedure)
+      Dim ParentTable As SqlDbScan.Table = commonClass.FindRelatedTable(Application, StoredProcedure, commonClass.SqlObjectType.SpNone)
 
       ' ControlVariableName and RenderBeforeChildControlRendering are used below without being set
       ' in this method, so they must come from this header call.

@@ -61,7 +61,7 @@ Partial Public Class Group7
         ' For anything other than a table, @ReturnXML is also excluded from the sample variables,
         ' so it raises the baseline to 2. This must stay in step with the filter in the loop
         ' below.
-        If Not SqlType = CommonClass.SqlObjectType.Table And _
+        If Not SqlType = CommonClass.SqlObjectType.SpNone And _
             Not StoredProcedure.Parameters("@ReturnXML") Is Nothing Then
             NumberOfParameters = 2
         End If
@@ -80,7 +80,7 @@ Partial Public Class Group7
                 ' values only. @ReturnXML is skipped unless the object is a table, matching the
                 ' baseline count above.
                 If Not Parameter.Direction = SqlDbScan.ParameterDirection.Output AndAlso _
-                    (SqlType = CommonClass.SqlObjectType.Table Or _
+                    (SqlType = CommonClass.SqlObjectType.SpNone Or _
                     Not Parameter.Name = "@ReturnXML") Then
 
                     ' Drops the first character of the name, e.g. "@CustomerID" becomes

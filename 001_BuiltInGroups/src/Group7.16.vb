@@ -70,28 +70,28 @@ Partial Public Class Group7
             Case "Windows"
                 Select Case ControlClassName
                     Case "ComboBox"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Windows_ComboBox
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinComboBox
                     Case "ListBox"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Windows_ListBox
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinListBox
                     Case "CheckedListBox"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Windows_CheckedListBox
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinCheckedListBox
                     Case "DataGrid"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Windows_DataGrid
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinDataGrid
                 End Select
             Case "Web"
                 Select Case ControlClassName
                     Case "DropDownList"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_DropDownList
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebDropDownList
                     Case "ListBox"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_ListBox
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebListBox
                     Case "CheckBoxList"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_CheckBoxList
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebCheckBoxList
                     Case "DataGrid"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_DataGrid
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebDataGrid
                     Case "DataList"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_DataList
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebDataList
                     Case "Repeater"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_Repeater
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebRepeater
                 End Select
         End Select
 
@@ -117,9 +117,9 @@ Partial Public Class Group7
         ' GetSqlObjectName builds, so that procedure must be present in
         ' Application.StoredProcedures.
         If boolIsMultiLine Then
-            Response.WriteLine("					class [<a href=""../../Tables/HowTo_Select/" & Table.Name & "_Overview.htm#Select"">" & BuiltInGroupsExtension.CommonClass.GetDataClassStoredProcedureName(Application, Source, Application.StoredProcedures(BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.Table_Select, False)), True) & "</a>].<br>")
+            Response.WriteLine("					class [<a href=""../../Tables/HowTo_Select/" & Table.Name & "_Overview.htm#Select"">" & BuiltInGroupsExtension.CommonClass.GetDataClassStoredProcedureName(Application, Source, Application.StoredProcedures(BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.SpSelect, False)), True) & "</a>].<br>")
         Else
-            Response.WriteLine("					class [<a href=""../../Tables/HowTo_Select/" & Table.Name & "_Overview.htm#Display"">" & BuiltInGroupsExtension.CommonClass.GetDataClassStoredProcedureName(Application, Source, Application.StoredProcedures(BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.Table_Display, False)), True) & "</a>].<br>")
+            Response.WriteLine("					class [<a href=""../../Tables/HowTo_Select/" & Table.Name & "_Overview.htm#Display"">" & BuiltInGroupsExtension.CommonClass.GetDataClassStoredProcedureName(Application, Source, Application.StoredProcedures(BuiltInGroupsExtension.CommonClass.GetSqlObjectName(Table, BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay, False)), True) & "</a>].<br>")
         End If
         Response.WriteLine("				</div>")
         Response.WriteLine("			</blockquote>")
@@ -255,28 +255,28 @@ Partial Public Class Group7
             Case "Windows"
                 Select Case ControlClassName
                     Case "ComboBox"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Windows_ComboBox
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinComboBox
                     Case "ListBox"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Windows_ListBox
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinListBox
                     Case "CheckedListBox"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Windows_CheckedListBox
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinCheckedListBox
                     Case "DataGrid"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Windows_DataGrid
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WinDataGrid
                 End Select
             Case "Web"
                 Select Case ControlClassName
                     Case "DropDownList"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_DropDownList
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebDropDownList
                     Case "ListBox"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_ListBox
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebListBox
                     Case "CheckBoxList"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_CheckBoxList
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebCheckBoxList
                     Case "DataGrid"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_DataGrid
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebDataGrid
                     Case "DataList"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_DataList
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebDataList
                     Case "Repeater"
-                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.Web_Repeater
+                        controlObject = BuiltInGroupsExtension.CommonClass.WindowsWebObject.WebRepeater
                 End Select
         End Select
 

@@ -97,19 +97,19 @@ Partial Public Class Group7
             ' ../Tables/HowTo_Update/Orders_Overview.htm. A type not listed in any Case writes no
             ' overview line at all.
             Select Case relatedType
-                Case CommonClass.SqlObjectType.Insert
+                Case CommonClass.SqlObjectType.SpInsert
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Insert/" & relatedTable.Name & "_Overview.htm"">here</a>.<br>")
-                Case CommonClass.SqlObjectType.Update
+                Case CommonClass.SqlObjectType.SpUpdate
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Update/" & relatedTable.Name & "_Overview.htm"">here</a>.<br>")
-                Case CommonClass.SqlObjectType.Delete
+                Case CommonClass.SqlObjectType.SpDelete
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Delete/" & relatedTable.Name & "_Overview.htm"">here</a>.<br>")
                 ' All four ItemSelect variants share the same HowTo_Select overview page of the
                 ' table.
-                Case CommonClass.SqlObjectType.ItemSelectU, CommonClass.SqlObjectType.ItemSelectUU, CommonClass.SqlObjectType.ItemSelectUUU, CommonClass.SqlObjectType.ItemSelectUC
+                Case CommonClass.SqlObjectType.SpSelect, CommonClass.SqlObjectType.SpFull, CommonClass.SqlObjectType.SpSelectDisplay, CommonClass.SqlObjectType.SpDisplay
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Select/" & relatedTable.Name & "_Overview.htm"">here</a>.<br>")
                 ' These types link an overview page in the same folder, named from the procedure,
                 ' instead of a page under Tables.
-                Case CommonClass.SqlObjectType.None, CommonClass.SqlObjectType.UserDefinedProcedure, CommonClass.SqlObjectType.UserDefinedProcedureSelect
+                Case CommonClass.SqlObjectType.SpNone, CommonClass.SqlObjectType.SpNone, CommonClass.SqlObjectType.SpNone
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""" & storedProcedure.Name & "_Overview.htm"">here</a>.<br>")
             End Select
 
@@ -472,7 +472,7 @@ Partial Public Class Group7
 
                     Response.WriteLine("					Gets or sets the value of the stored procedure " & IIf(currentParameter.Direction = ParameterDirection.Output, "Input", "Input/Output") & " parameter '<b>" & currentParameter.Name & "</b>'.<br>")
                     Response.WriteLine("					<br>")
-                    Response.WriteLine("						Description of this parameter: <b>" & CommonClass.GetExtendedProperty(Me.Application, currentParameter, CommonClass.ExtendedPropertyEnum.Summary) & "</b>.<br>")
+                    Response.WriteLine("						Description of this parameter: <b>" & CommonClass.GetExtendedProperty(Me.Application, currentParameter, CommonClass.ExtendedPropertyEnum.Olymars_Description) & "</b>.<br>")
                     Response.WriteLine("					<br>")
                     Response.WriteLine("					In SQL Server, this parameter is of type: <b>" & CommonClass.GetFullBaseType(currentParameter) & "</b>.<br>")
                     Response.WriteLine("					<br>")

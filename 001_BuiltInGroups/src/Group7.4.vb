@@ -78,23 +78,23 @@ Partial Public Class Group7
             ' one level into ../Tables/HowTo_<action>/. The StoredProcedure cases link to a page
             ' in the current folder.
             Select Case sqlObjectType
-                Case CommonClass.SqlObjectType.Table_InsertSqlQuery
+                Case CommonClass.SqlObjectType.SpInsert
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Insert/" & table.Name & "_Overview.htm"">here</a>.<br>")
 
-                Case CommonClass.SqlObjectType.Table_UpdateSqlQuery
+                Case CommonClass.SqlObjectType.SpUpdate
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Update/" & table.Name & "_Overview.htm"">here</a>.<br>")
 
-                Case CommonClass.SqlObjectType.Table_DeleteSqlQuery
+                Case CommonClass.SqlObjectType.SpDelete
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Delete/" & table.Name & "_Overview.htm"">here</a>.<br>")
 
                 ' All four select variants, plain and with joins, outer joins or parent-child
                 ' joins, share the single HowTo_Select overview page for the table.
-                Case CommonClass.SqlObjectType.Table_SelectSqlQuery, CommonClass.SqlObjectType.Table_SelectSqlQueryWithJoins, CommonClass.SqlObjectType.Table_SelectSqlQueryWithOuterJoins, CommonClass.SqlObjectType.Table_SelectSqlQueryWithParentChildJoins
+                Case CommonClass.SqlObjectType.SpSelect, CommonClass.SqlObjectType.SpFull, CommonClass.SqlObjectType.SpSelectDisplay, CommonClass.SqlObjectType.SpDisplay
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Select/" & table.Name & "_Overview.htm"">here</a>.<br>")
 
                 ' Every page for a procedure that is not tied to a table uses a relative link in
                 ' the same folder, named <procedure>_Overview.htm.
-                Case CommonClass.SqlObjectType.StoredProcedure, CommonClass.SqlObjectType.StoredProcedure_SelectResultsColumns, CommonClass.SqlObjectType.StoredProcedure_SelectResultsOutputParameters
+                Case CommonClass.SqlObjectType.SpNone, CommonClass.SqlObjectType.SpNone, CommonClass.SqlObjectType.SpNone
                     Response.WriteLine("			To read an overview on this stored procedure, click <a href=""" & storedProcedure.Name & "_Overview.htm"">here</a>.<br>")
 
             End Select
@@ -553,7 +553,7 @@ Partial Public Class Group7
                 ' object type. The table-related query types and the other StoredProcedure_* types
                 ' get no multi-resultset note. For example, a procedure named Foo that returns
                 ' three resultsets fills tables Foo, Foo1 and Foo2, so X = 3 - 1 = 2.
-                If (sqlObjectType = CommonClass.SqlObjectType.StoredProcedure) Then
+                If (sqlObjectType = CommonClass.SqlObjectType.SpNone) Then
                     Response.WriteLine("					If this stored procedure returns more than one resultset, the DataSet will be populated with tables which names are:")
                     Response.WriteLine("					<ul>")
                     Response.WriteLine("						<li>")
@@ -658,7 +658,7 @@ Partial Public Class Group7
                 ' This is the same multi-resultset note as for Execute3 and follows the same rule.
                 ' It appears only for the plain StoredProcedure type, and the first table is
                 ' unnumbered while later ones are numbered 1 to X.
-                If (sqlObjectType = CommonClass.SqlObjectType.StoredProcedure) Then
+                If (sqlObjectType = CommonClass.SqlObjectType.SpNone) Then
                     Response.WriteLine("					If this stored procedure returns more than one resultset, the DataSet will be populated with tables which names are:")
                     Response.WriteLine("					<ul>")
                     Response.WriteLine("						<li>")
@@ -765,7 +765,7 @@ Partial Public Class Group7
                 ' Here the multi-resultset note uses the caller-supplied table name instead of the
                 ' procedure name. With tableName "Orders" and two resultsets, the tables are
                 ' Orders and Orders1.
-                If (sqlObjectType = CommonClass.SqlObjectType.StoredProcedure) Then
+                If (sqlObjectType = CommonClass.SqlObjectType.SpNone) Then
                     Response.WriteLine("					If this stored procedure returns more than one resultset, the DataSet will be populated with tables which names are:")
                     Response.WriteLine("					<ul>")
                     Response.WriteLine("						<li>")
@@ -874,7 +874,7 @@ Partial Public Class Group7
                 Response.WriteLine("					<br>")
                 ' The same multi-resultset note for Execute6, based on the supplied table name.
                 ' Keep it in step with the Execute5 copy.
-                If (sqlObjectType = CommonClass.SqlObjectType.StoredProcedure) Then
+                If (sqlObjectType = CommonClass.SqlObjectType.SpNone) Then
                     Response.WriteLine("					If this stored procedure returns more than one resultset, the DataSet will be populated with tables which names are:")
                     Response.WriteLine("					<ul>")
                     Response.WriteLine("						<li>")

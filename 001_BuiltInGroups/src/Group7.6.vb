@@ -146,7 +146,7 @@ Partial Public Class Group7
                 ' stored procedure. @ReturnXML, Output and ReturnValue parameters are skipped,
                 ' so only Input and InputOutput parameters get a section. If sqlObjectType is
                 ' StoredProcedure, this whole section is empty.
-                If (sqlObjectType <> CommonClass.SqlObjectType.StoredProcedure _
+                If (sqlObjectType <> CommonClass.SqlObjectType.SpNone _
                   And parameter.Name <> "@ReturnXML" _
                   And parameter.Direction <> ParameterDirection.Output _
                   And parameter.Direction <> ParameterDirection.ReturnValue) Then
@@ -155,7 +155,7 @@ Partial Public Class Group7
                     Dim defaultValue As String = ""
 
                     'Initialize the default value
-                    If (sqlObjectType = CommonClass.SqlObjectType.Table Or sqlObjectType = CommonClass.SqlObjectType.View) Then
+                    If (sqlObjectType = CommonClass.SqlObjectType.SpInsert Or sqlObjectType = CommonClass.SqlObjectType.SpInsert) Then
                         ' For a Table or View, relatedTable must not be Nothing. Otherwise the
                         ' loop throws, and the page ends with the exception text written by
                         ' the Catch.

@@ -164,7 +164,7 @@ Partial Public Class Group7
                     comment = ""
                     ' Column notes are looked up only for tables and views. For any other related
                     ' object type, comment stays empty and the block shows no note.
-                    If (relatedSqlObjectType = CommonClass.SqlObjectType.Table) Or (relatedSqlObjectType = CommonClass.SqlObjectType.View) Then
+                    If (relatedSqlObjectType = CommonClass.SqlObjectType.SpInsert) Or (relatedSqlObjectType = CommonClass.SqlObjectType.SpInsert) Then
                         For Each col As Column In relatedTable.Columns
                             ' A column is matched to a parameter when "@" plus its GetSPProperName
                             ' form equals the parameter name exactly. Only the first matching

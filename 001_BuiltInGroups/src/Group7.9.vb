@@ -33,28 +33,28 @@ Partial Public Class Group7
 			Response.WriteLine("				<div class=""MainBody"">")
 			Response.WriteLine("					This stored procedure was automatically generated")
 			Select Case InternalRelatedSqlObjectType
-				Case SqlObjectType.InsertProcedure
+				Case SqlObjectType.SpInsert
 					' Table links are relative and assume this page sits one folder below the
 					' folder that holds Tables.
 					Response.WriteLine("					and allows you to insert a new record in the [<a href=""../Tables/HowTo_Insert/" & RelatedTableName & "_Overview.htm"">" & RelatedTableName & "</a>] table.")
-				Case SqlObjectType.UpdateProcedure
+				Case SqlObjectType.SpUpdate
 					Response.WriteLine("					and allows you to update a existing record in the [<a href=""../Tables/HowTo_Update/" & RelatedTableName & "_Overview.htm"">" & RelatedTableName & "</a>] table.")
-				Case SqlObjectType.DeleteProcedure
+				Case SqlObjectType.SpDelete
 					Response.WriteLine("					and allows you to delete some records from the [<a href=""../Tables/HowTo_Delete/" & RelatedTableName & "_Overview.htm"">" & RelatedTableName & "</a>] table.")
-				Case SqlObjectType.SelectProcedure
+				Case SqlObjectType.SpSelect
 					Response.WriteLine("					and allows you to retrieve some records (all the columns) from the [<a href=""../Tables/HowTo_Select/" & RelatedTableName & "_Overview.htm"">" & RelatedTableName & "</a>] table.")
-				Case SqlObjectType.MemberProcedure
+				Case SqlObjectType.SpDisplay
 					Response.WriteLine("					and allows you to retrieve some records (only the Display) from the [<a href=""../Tables/HowTo_Select/" & RelatedTableName & "_Overview.htm"">" & RelatedTableName & "</a>] table.")
-				Case SqlObjectType.DetailsProcedure
+				Case SqlObjectType.SpFull
 					Response.WriteLine("					and allows you to retrieve some records (all the columns and all the columns of the related tables) from the [<a href=""../Tables/HowTo_Select/" & RelatedTableName & "_Overview.htm"">" & RelatedTableName & "</a>] table.")
-				Case SqlObjectType.ForeignMemberProcedure
+				Case SqlObjectType.SpSelectDisplay
 					Response.WriteLine("					and allows you to retrieve some records (all the columns and the Display) from the [<a href=""../Tables/HowTo_Select/" & RelatedTableName & "_Overview.htm"">" & RelatedTableName & "</a>] table.")
-				Case SqlObjectType.ReindexTablesProcedure
+				Case SqlObjectType.SpRebuildIndexes
 					Response.WriteLine("						and allows you to rebuild all the indexes for all tables.")
 					Response.WriteLine("						It uses the following command:<br>")
 					Response.WriteLine("						<br>")
 					Response.WriteLine("						DBCC DBREINDEX ('[<b>owner</b>].[<b>TableName</b>]', '', 70)")
-				Case SqlObjectType.EmptyTablesProcedure
+				Case SqlObjectType.SpDeleteDatabase
 					Response.WriteLine("						This stored procedure allows you to delete all the tables content.")
 					Response.WriteLine("						The deletion is done in the <b>correct order</b> so that no error")
 					Response.WriteLine("						can be thrown.")
@@ -65,15 +65,15 @@ Partial Public Class Group7
 			' and empty-tables procedures link to their own overview page in the current
 			' folder.
 			Select Case InternalRelatedSqlObjectType
-				Case SqlObjectType.InsertProcedure
+				Case SqlObjectType.SpInsert
 					Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Insert/" & RelatedTable.Name & "_Overview.htm"">here</a>.<br>")
-				Case SqlObjectType.UpdateProcedure
+				Case SqlObjectType.SpUpdate
 					Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Update/" & RelatedTable.Name & "_Overview.htm"">here</a>.<br>")
-				Case SqlObjectType.DeleteProcedure
+				Case SqlObjectType.SpDelete
 					Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Delete/" & RelatedTable.Name & "_Overview.htm"">here</a>.<br>")
-				Case SqlObjectType.SelectProcedure, SqlObjectType.MemberProcedure, SqlObjectType.DetailsProcedure, SqlObjectType.ForeignMemberProcedure
+				Case SqlObjectType.SpSelect, SqlObjectType.SpDisplay, SqlObjectType.SpFull, SqlObjectType.SpSelectDisplay
 					Response.WriteLine("			To read an overview on this stored procedure, click <a href=""../Tables/HowTo_Select/" & RelatedTable.Name & "_Overview.htm"">here</a>.<br>")
-				Case SqlObjectType.Unknown, SqlObjectType.ReindexTablesProcedure, SqlObjectType.EmptyTablesProcedure
+				Case SqlObjectType.SpNone, SqlObjectType.SpRebuildIndexes, SqlObjectType.SpDeleteDatabase
 					Response.WriteLine("			To read an overview on this stored procedure, click <a href=""" & StoredProcedure.Name & "_Overview.htm"">here</a>.<br>")
 			End Select
 			' The test is an exact string match, so any language value other than "Visual
@@ -276,8 +276,8 @@ Partial Public Class Group7
 			If IsDisplayStoredProcedure(StoredProcedure) Then
 				Return
 			End If
-			HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.ComboBox, False), "How to use the Windows ComboBox", "../../")
-			CustomControlsOverview(StoredProcedure, WindowsWebObject.ComboBox)
+			HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WinComboBox, False), "How to use the Windows ComboBox", "../../")
+			CustomControlsOverview(StoredProcedure, WindowsWebObject.WinComboBox)
 			HTMLFooter()
 		Catch Ex As Exception
 			Response.WriteLine()
@@ -322,18 +322,18 @@ Partial Public Class Group7
 			' A member procedure's combo box is documented under the table's standard control
 			' name, and only for a table with exactly one primary key column. With no key or a
 			' composite key, no page is written.
-			If InternalRelatedSqlObjectType = SqlObjectType.MemberProcedure Then
+			If InternalRelatedSqlObjectType = SqlObjectType.SpDisplay Then
 				If Not RelatedTable.HasPrimaryKey Then
 					Return
 				End If
 				If RelatedTable.PrimaryKeys.Count > 1 Then
 					Return
 				End If
-				HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, RelatedTable, WindowsWebObject.ComboBox, False), "Members overview", "../../")
+				HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, RelatedTable, WindowsWebObject.WinComboBox, False), "Members overview", "../../")
 			Else
-				HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, storedProcedure, WindowsWebObject.ComboBox, False), "Members overview", "../../")
+				HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, storedProcedure, WindowsWebObject.WinComboBox, False), "Members overview", "../../")
 			End If
-			CustomControlsMembers(storedProcedure, WindowsWebObject.ComboBox, InternalRelatedSqlObjectType, RelatedTable)
+			CustomControlsMembers(storedProcedure, WindowsWebObject.WinComboBox, InternalRelatedSqlObjectType, RelatedTable)
 			HTMLFooter()
 		Catch Ex As Exception
 			Response.WriteLine()
@@ -377,13 +377,13 @@ Partial Public Class Group7
 			Dim RelatedTable As Table = FindRelatedTable(Application, StoredProcedure, InternalRelatedSqlObjectType)
 			' Same single-key rule as the members page, checked as Count = 1, so tables with
 			' zero or several key columns get no header or sample.
-			If InternalRelatedSqlObjectType = SqlObjectType.MemberProcedure Then
+			If InternalRelatedSqlObjectType = SqlObjectType.SpDisplay Then
 				If RelatedTable.PrimaryKeys.Count = 1 Then
-					HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, RelatedTable, WindowsWebObject.ComboBox, False), "Reusing the Windows ComboBox in Visual C# .NET", "../../")
+					HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, RelatedTable, WindowsWebObject.WinComboBox, False), "Reusing the Windows ComboBox in Visual C# .NET", "../../")
 					CSStandardControl("Windows", RelatedTable, "ComboBox")
 				End If
 			Else
-				HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.ComboBox, False), "Reusing the Windows ComboBox in Visual C# .NET", "../../")
+				HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WinComboBox, False), "Reusing the Windows ComboBox in Visual C# .NET", "../../")
 				CSCustomControl("Windows", StoredProcedure, "ComboBox")
 			End If
 			HTMLFooter()
@@ -426,13 +426,13 @@ Partial Public Class Group7
 			End If
 			Dim InternalRelatedSqlObjectType As SqlObjectType
 			Dim RelatedTable As Table = FindRelatedTable(Application, StoredProcedure, InternalRelatedSqlObjectType)
-			If InternalRelatedSqlObjectType = SqlObjectType.MemberProcedure Then
+			If InternalRelatedSqlObjectType = SqlObjectType.SpDisplay Then
 				If RelatedTable.PrimaryKeys.Count = 1 Then
-					HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, RelatedTable, WindowsWebObject.ComboBox, False), "Reusing the Windows ComboBox in Visual Basic .NET", "../../")
+					HTMLHeader(GetWindowsWebStandardObjectName(Application, Source, RelatedTable, WindowsWebObject.WinComboBox, False), "Reusing the Windows ComboBox in Visual Basic .NET", "../../")
 					VBStandardControl("Windows", RelatedTable, "ComboBox")
 				End If
 			Else
-				HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.ComboBox, False), "Reusing the Windows ComboBox in Visual Basic .NET", "../../")
+				HTMLHeader(GetWindowsWebCustomObjectName(Application, Source, StoredProcedure, WindowsWebObject.WinComboBox, False), "Reusing the Windows ComboBox in Visual Basic .NET", "../../")
 				VBCustomControl("Windows", StoredProcedure, "ComboBox")
 			End If
 			HTMLFooter()

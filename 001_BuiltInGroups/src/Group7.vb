@@ -213,7 +213,7 @@ Public Sub StoredProcedureOverview(StoredProcedure As Olymars.SqlDbScan.StoredPr
 		' IndexReBuilder and TableCleaner get fixed text and leave early. None falls through
 		' to the full overview. Any other type exits before HTMLHeader, so its page is empty.
 		Select Case ObjectType
-			Case CommonClass.SqlObjectType.IndexReBuilder
+			Case CommonClass.SqlObjectType.SpRebuildIndexes
 				HTMLHeader(StoredProcedure.Name, "Overview on this stored procedure", "../")
 				Response.WriteLine ("		<div class=""MainTitle"">")
 				Response.WriteLine ("			Overview")
@@ -232,7 +232,7 @@ Public Sub StoredProcedureOverview(StoredProcedure As Olymars.SqlDbScan.StoredPr
 				Response.WriteLine ("		</blockquote>")
 				HTMLFooter ()
 				Exit Sub
-			Case CommonClass.SqlObjectType.TableCleaner
+			Case CommonClass.SqlObjectType.SpDeleteDatabase
 				HTMLHeader(StoredProcedure.Name, "Overview on this stored procedure", "../")
 				Response.WriteLine ("		<div class=""MainTitle"">")
 				Response.WriteLine ("			Overview")
@@ -247,7 +247,7 @@ Public Sub StoredProcedureOverview(StoredProcedure As Olymars.SqlDbScan.StoredPr
 				Response.WriteLine ("		</blockquote>")
 				HTMLFooter ()
 				Exit Sub
-			Case CommonClass.SqlObjectType.None
+			Case CommonClass.SqlObjectType.SpNone
 				HTMLHeader(StoredProcedure.Name, "Overview on this stored procedure", "../")
 			Case Else
 				Exit Sub
@@ -261,7 +261,7 @@ Public Sub StoredProcedureOverview(StoredProcedure As Olymars.SqlDbScan.StoredPr
 		Response.WriteLine ("			<div class=""MainBody"">")
 		' The description extended property is written into the page as is, inside the
 		' MainBody div.
-		Response.WriteLine ("				" & CommonClass.GetExtendedProperty(Application, StoredProcedure, CommonClass.ExtendedPropertyEnum.Description))
+		Response.WriteLine ("				" & CommonClass.GetExtendedProperty(Application, StoredProcedure, CommonClass.ExtendedPropertyEnum.Olymars_Description))
 		Response.WriteLine ("			</div>")
 		Response.WriteLine ("		</blockquote>")
 		Response.WriteLine ("		<br>")
@@ -270,7 +270,7 @@ Public Sub StoredProcedureOverview(StoredProcedure As Olymars.SqlDbScan.StoredPr
 		Response.WriteLine ("		</div>")
 		Response.WriteLine ("		<blockquote>")
 		Response.WriteLine ("			<div class=""MainBody"">")
-		Response.WriteLine ("				" & CommonClass.GetExtendedProperty(Application, StoredProcedure, CommonClass.ExtendedPropertyEnum.ReturnCodeValues))
+		Response.WriteLine ("				" & CommonClass.GetExtendedProperty(Application, StoredProcedure, CommonClass.ExtendedPropertyEnum.Olymars_ReturnCodeValues))
 		Response.WriteLine ("			</div>")
 		Response.WriteLine ("		</blockquote>")
 		Response.WriteLine ("		<br>")
@@ -293,7 +293,7 @@ Public Sub StoredProcedureOverview(StoredProcedure As Olymars.SqlDbScan.StoredPr
 					Response.WriteLine ("					<LI>")
 					Response.WriteLine ("						<b>" & Parameter.Name & "</b>:")
 					Response.WriteLine ("						<br>")
-					Response.WriteLine ("						" & CommonClass.GetExtendedProperty(Application, Parameter, CommonClass.ExtendedPropertyEnum.Description))
+					Response.WriteLine ("						" & CommonClass.GetExtendedProperty(Application, Parameter, CommonClass.ExtendedPropertyEnum.Olymars_Description))
 					Response.WriteLine ("					</LI>")
 					Response.WriteLine ("					<br>")
 					Response.WriteLine ("					<br>")
@@ -454,7 +454,7 @@ Public Sub StoredProcedureSqlScript(storedProcedure as Olymars.SqlDbScan.StoredP
 		' div and blockquote, the second fills them and the third closes them, so a type added
 		' to only one of them leaves a heading with no script or unbalanced tags.
 		Select Case objectType
-			Case CommonClass.SqlObjectType.SelectList, CommonClass.SqlObjectType.SelectSp, CommonClass.SqlObjectType.Search, CommonClass.SqlObjectType.SelectResultset
+			Case CommonClass.SqlObjectType.SpDisplay, CommonClass.SqlObjectType.SpSelect, CommonClass.SqlObjectType.SpSelectDisplay, CommonClass.SqlObjectType.SpFull
 				Response.WriteLine ("		<hr>")
 				Response.WriteLine ("		<a name=""Function"">")
 				Response.WriteLine ("		<div class=""MainTitle"">")
@@ -465,21 +465,21 @@ Public Sub StoredProcedureSqlScript(storedProcedure as Olymars.SqlDbScan.StoredP
 		End Select
 
 		Select Case objectType
-			Case CommonClass.SqlObjectType.Search
+			Case CommonClass.SqlObjectType.SpSelectDisplay
 				' The function is looked up by the name GetSqlObjectName builds for the
 				' related table, so this relies on that name being a key of
 				' InlineTableValuedFunctions.
-				Response.WriteLine (CommonClass.FormatSqlCode(Application.InlineTableValuedFunctions(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.SearchFunction, False)).CreationSqlScript, 4))
-			Case CommonClass.SqlObjectType.SelectSp
-				Response.WriteLine (CommonClass.FormatSqlCode(Application.InlineTableValuedFunctions(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.SelectFunction, False)).CreationSqlScript, 4))
-			Case CommonClass.SqlObjectType.SelectResultset
-				Response.WriteLine (CommonClass.FormatSqlCode(Application.InlineTableValuedFunctions(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.SelectResultSetFunction, False)).CreationSqlScript, 4))
-			Case CommonClass.SqlObjectType.SelectList
-				Response.WriteLine (CommonClass.FormatSqlCode(Application.InlineTableValuedFunctions(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.SelectListFunction, False)).CreationSqlScript, 4))
+				Response.WriteLine (CommonClass.FormatSqlCode(Application.InlineTableValuedFunctions(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.FnSelectDisplay, False)).CreationSqlScript, 4))
+			Case CommonClass.SqlObjectType.SpSelect
+				Response.WriteLine (CommonClass.FormatSqlCode(Application.InlineTableValuedFunctions(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.FnSelect, False)).CreationSqlScript, 4))
+			Case CommonClass.SqlObjectType.SpFull
+				Response.WriteLine (CommonClass.FormatSqlCode(Application.InlineTableValuedFunctions(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.FnFull, False)).CreationSqlScript, 4))
+			Case CommonClass.SqlObjectType.SpDisplay
+				Response.WriteLine (CommonClass.FormatSqlCode(Application.InlineTableValuedFunctions(CommonClass.GetSqlObjectName(table, CommonClass.SqlObjectType.FnDisplay, False)).CreationSqlScript, 4))
 		End Select
 
 		Select Case objectType
-			Case CommonClass.SqlObjectType.SelectList, CommonClass.SqlObjectType.SelectSp, CommonClass.SqlObjectType.Search, CommonClass.SqlObjectType.SelectResultset
+			Case CommonClass.SqlObjectType.SpDisplay, CommonClass.SqlObjectType.SpSelect, CommonClass.SqlObjectType.SpSelectDisplay, CommonClass.SqlObjectType.SpFull
 				Response.WriteLine ("			</div>")
 				Response.WriteLine ("		</blockquote>")
 		End Select

@@ -13,7 +13,7 @@ Partial Public Class Group3
     ''' its own folder.
     ''' </summary>
     Public Function CSListBox_GetName(ByVal Table As Table) As String
-        Return "Windows\ListBoxes\CS\" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.ListBox, False) & ".cs"
+        Return "Windows\ListBoxes\CS\" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinListBox, False) & ".cs"
     End Function
 
     ''' <summary>
@@ -33,8 +33,8 @@ Partial Public Class Group3
                 Source.CurrentTemplate.ExecutionStatusMessage = String.Format("The 'Ignore' flag is set on the '{0}' table (Extended Property: Olymars/Ignore = True). As a consequence, no code has been generated.", Table.Name)
                 Exit Sub
             End If
-            CopyImages(Source, WindowsWebObject.ListBox)
-            CreateControls(Table, WindowsWebObject.ListBox)
+            CopyImages(Source, WindowsWebObject.WinListBox)
+            CreateControls(Table, WindowsWebObject.WinListBox)
         Catch ex As Exception
             Source.CurrentTemplate.ExecutionStatusCode = GenerationStatus.Failed
             Source.CurrentTemplate.ExecutionStatusMessage = ex.Message
@@ -65,7 +65,7 @@ Partial Public Class Group3
     ''' Same naming pattern as the list box, under the ComboBoxes folder.
     ''' </summary>
     Public Function CSComboBox_GetName(ByVal Table As Table) As String
-        Return "Windows\ComboBoxes\CS\" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.ComboBox, False) & ".cs"
+        Return "Windows\ComboBoxes\CS\" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinComboBox, False) & ".cs"
     End Function
 
     ''' <summary>
@@ -79,8 +79,8 @@ Partial Public Class Group3
                 Source.CurrentTemplate.ExecutionStatusMessage = String.Format("The 'Ignore' flag is set on the '{0}' table (Extended Property: Olymars/Ignore = True). As a consequence, no code has been generated.", Table.Name)
                 Exit Sub
             End If
-            CopyImages(Source, WindowsWebObject.ComboBox)
-            CreateControls(Table, WindowsWebObject.ComboBox)
+            CopyImages(Source, WindowsWebObject.WinComboBox)
+            CreateControls(Table, WindowsWebObject.WinComboBox)
         Catch ex As Exception
             Source.CurrentTemplate.ExecutionStatusCode = GenerationStatus.Failed
             Source.CurrentTemplate.ExecutionStatusMessage = ex.Message
@@ -109,7 +109,7 @@ Partial Public Class Group3
     ''' Same naming pattern as the list box, under the CheckedListBoxes folder.
     ''' </summary>
     Public Function CSCheckedListBox_GetName(ByVal Table As Table) As String
-        Return "Windows\CheckedListBoxes\CS\" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.CheckedListBox, False) & ".cs"
+        Return "Windows\CheckedListBoxes\CS\" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinCheckedListBox, False) & ".cs"
     End Function
 
     ''' <summary>
@@ -123,8 +123,8 @@ Partial Public Class Group3
                 Source.CurrentTemplate.ExecutionStatusMessage = String.Format("The 'Ignore' flag is set on the '{0}' table (Extended Property: Olymars/Ignore = True). As a consequence, no code has been generated.", Table.Name)
                 Exit Sub
             End If
-            CopyImages(Source, WindowsWebObject.CheckedListBox)
-            CreateControls(Table, WindowsWebObject.CheckedListBox)
+            CopyImages(Source, WindowsWebObject.WinCheckedListBox)
+            CreateControls(Table, WindowsWebObject.WinCheckedListBox)
         Catch ex As Exception
             Source.CurrentTemplate.ExecutionStatusCode = GenerationStatus.Failed
             Source.CurrentTemplate.ExecutionStatusMessage = ex.Message
@@ -153,7 +153,7 @@ Partial Public Class Group3
     ''' Same naming pattern as the list box, under the DataGrids folder.
     ''' </summary>
     Public Function CSWinFormDataGrid_GetName(ByVal Table As Table) As String
-        Return "Windows\DataGrids\CS\" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinFormDataGrid, False) & ".cs"
+        Return "Windows\DataGrids\CS\" & GetWindowsWebStandardObjectName(Application, Source, Table, WindowsWebObject.WinDataGrid, False) & ".cs"
     End Function
 
     ''' <summary>
@@ -178,7 +178,7 @@ Partial Public Class Group3
             Dim StoredProcedure As StoredProcedure, SqlObjectName As String
             ' The stored procedure name is derived from the table, and the procedure must
             ' already exist in Application.StoredProcedures.
-            SqlObjectName = GetSqlObjectName(Table, SqlObjectType.WebFormDataGrid, False)
+            SqlObjectName = GetSqlObjectName(Table, SqlObjectType.SpSelect, False)
             StoredProcedure = Application.StoredProcedures(SqlObjectName)
             ' A missing procedure is marked Failed rather than Skipped, but it throws nothing,
             ' so the catch block and its dialog are not reached.
@@ -188,7 +188,7 @@ Partial Public Class Group3
                 Exit Sub
             End If
             ' Images are copied only after the ignore, key and procedure checks all pass.
-            CopyImages(Source, WindowsWebObject.WinFormDataGrid)
+            CopyImages(Source, WindowsWebObject.WinDataGrid)
             CreateWinDataGrid(Table)
         Catch ex As Exception
             Source.CurrentTemplate.ExecutionStatusCode = GenerationStatus.Failed

@@ -29,6 +29,17 @@ namespace BuiltInGroupsExtension
             WebDataList,
 			WebForm,
 			WebFormList,
+			// Control kinds Group7's CustomControlsOverview tests for.
+			EditableDataGridWindowsControl,
+			EditableDataGridWindowsItemControl,
+			EditableDataGridWindowsRowControl,
+			EditableDataGridWebControl,
+			EditableDataGridWebItemControl,
+			EditableDataGridWebRowControl,
+			TreeViewWindowsComponent,
+			TreeViewWindowsItemComponent,
+			TreeViewWebUserControl,
+			TreeViewWebItemUserControl,
 		}
 
 		// SQL objects that can be generated
@@ -48,6 +59,9 @@ namespace BuiltInGroupsExtension
 			SpSelectDisplay,
 			SpRebuildIndexes,
 			SpDeleteDatabase,
+			// Kinds Group7's CustomControlsOverview sets for those controls.
+			EditableDataGrid,
+			TreeView,
 		}
 
 		//Describes columns table content

@@ -535,9 +535,10 @@ namespace BuiltIn_Templates_AddIn
 			{
 				textBoxStoredProcedureDescription.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(application, storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_Description, String.Empty, true);
 				textBoxStoredProcedureReturnValue.Text = BuiltInGroupsExtension.CommonClass.GetExtendedProperty(application, storedProcedure, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_ReturnCodeValues, String.Empty, true);
-				// Only parameters whose direction is not Input are listed.
+				// Only output parameters are listed: neither Input ones nor the return value, which
+				// has its own box and no extended properties.
 				foreach (Parameter parameter in (ArrayList)storedProcedure.Parameters)
-					if (parameter.Direction != Olymars.SqlDbScan.ParameterDirection.Input)
+					if (parameter.Direction != Olymars.SqlDbScan.ParameterDirection.Input && parameter.Direction != Olymars.SqlDbScan.ParameterDirection.ReturnValue)
 						listBoxParameters.Items.Add(parameter);
 				if (listBoxParameters.Items.Count > 0)
 					listBoxParameters.SelectedIndex = 0;
