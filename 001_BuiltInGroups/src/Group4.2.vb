@@ -53,7 +53,7 @@ Partial Public Class Group4
 
 		' This exit happens before CSComment and before any Response output, so an error produces
 		' no partial file.
-		If ReturnType = BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlSpecialStoredProcedure Then
+		If ReturnType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpDisplay Then
 
 			'
 			' Can't proceed, control code from Group #3 already exists for this stored procedure.
@@ -270,7 +270,7 @@ Partial Public Class Group4
 		'
 		' To know if a special sentence should be part of the summary or not.
 		'
-		If ReturnType = BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType = BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			' In sqlResultSet mode the control shows one of several resultsets, hence the
 			' different wording.
@@ -343,7 +343,7 @@ Partial Public Class Group4
 		Dim Parameter As SqlDbScan.Parameter
 		Dim ParameterProperName As String
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			' Parameter filtering rule. When the procedure is not in sqlResultSet mode, both
 			' @RETURN_VALUE and @ReturnXML are skipped; in sqlResultSet mode only @RETURN_VALUE is
@@ -743,7 +743,7 @@ Partial Public Class Group4
 			Response.WriteLine("			if (disposing) {")
 			Response.WriteLine("")
 
-			If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+			If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 				For Each Parameter In StoredProcedure.Parameters
 
@@ -807,7 +807,7 @@ Partial Public Class Group4
 			Response.WriteLine("		public override void Dispose() {")
 			Response.WriteLine("")
 
-			If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+			If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 				For Each Parameter In StoredProcedure.Parameters
 
@@ -928,7 +928,7 @@ Partial Public Class Group4
 		Response.WriteLine("		/// <param name=""displayMember"">name of the field to be used for the content display.</param>")
 		Response.WriteLine("		/// <param name=""tableName"">name of the table to use to populate the control.</param>")
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -985,7 +985,7 @@ Partial Public Class Group4
 			", string tableName" _
 		)
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1120,7 +1120,7 @@ Partial Public Class Group4
 		Response.WriteLine("			this.tableName = tableName;")
 		Response.WriteLine("")
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1183,7 +1183,7 @@ Partial Public Class Group4
 		Response.WriteLine("		/// <param name=""valueMember"">name of the field to be used as a primary key.</param>")
 		Response.WriteLine("		/// <param name=""displayMember"">name of the field to be used for the content display.</param>")
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1237,7 +1237,7 @@ Partial Public Class Group4
 				"		public void Initialize(string connectionString, string valueMember, string displayMember" _
 		)
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1366,7 +1366,7 @@ Partial Public Class Group4
 		Response.WriteLine("			this.tableName = """ + StoredProcedureProperName + """;")
 		Response.WriteLine("")
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1430,7 +1430,7 @@ Partial Public Class Group4
 		Response.WriteLine("		/// <param name=""displayMember"">name of the field to be used for the content display.</param>")
 		Response.WriteLine("		/// <param name=""tableName"">name of the table to use to populate the control.</param>")
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1485,7 +1485,7 @@ Partial Public Class Group4
 			", string tableName" _
 		)
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1594,7 +1594,7 @@ Partial Public Class Group4
 		Response.WriteLine("			this.tableName = tableName;")
 		Response.WriteLine("")
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1657,7 +1657,7 @@ Partial Public Class Group4
 		Response.WriteLine("		/// <param name=""valueMember"">name of the field to be used as a primary key.</param>")
 		Response.WriteLine("		/// <param name=""displayMember"">name of the field to be used for the content display.</param>")
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1709,7 +1709,7 @@ Partial Public Class Group4
 				"		public void Initialize(System.Data.SqlClient.SqlConnection sqlConnection, string valueMember, string displayMember" _
 		)
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -1818,7 +1818,7 @@ Partial Public Class Group4
 		Response.WriteLine("")
 
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 
@@ -2050,7 +2050,7 @@ Partial Public Class Group4
 		Response.WriteLine("			}")
 		Response.WriteLine("")
 
-		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.sqlResultSet Then
+		If ReturnType <> BuiltInGroupsExtension.CommonClass.SqlObjectType.SpNone Then
 
 			For Each Parameter In StoredProcedure.Parameters
 

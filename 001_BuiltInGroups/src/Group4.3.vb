@@ -39,7 +39,7 @@ Partial Public Class Group4
 
         ' Procedures of this kind are rejected with an error status and no output, because the
         ' Group #3 control already covers them.
-        If SqlObjectType = SqlObjectType.RecordsetWithBoundColumns_Related Then
+        If SqlObjectType = SqlObjectType.SpSelect Then
 
             'Resultset has bound columns and it is already supported by Group #3.
 
@@ -55,7 +55,7 @@ Partial Public Class Group4
 
         ' Third-party procedures with bound columns are rejected the same way, with an error
         ' status and no output.
-        If SqlObjectType = SqlObjectType.ThirdPartyStoredProcedureWithBoundColumns Then
+        If SqlObjectType = SqlObjectType.SpDisplay Then
 
             'Resultset from a third party stored procedure.
 
@@ -182,7 +182,7 @@ Partial Public Class Group4
         Dim Control_UsesDataKeys As Boolean = False
 
         If Context = "Web" And _
-            SqlObjectType = SqlObjectType.Other And _
+            SqlObjectType = SqlObjectType.SpNone And _
             (ClassName = "DataGrid" Or ClassName = "DataList") Then
 
             Control_UsesDataKeys = True
@@ -206,7 +206,7 @@ Partial Public Class Group4
         Response.WriteLine("	/// This class is based on a " & System_FrameworkNamespace_Part1 & "." & ClassName & " class and was built to display")
         ' With SqlObjectType Other, the procedure may return several resultsets. The control
         ' shows one of them, the table selected through tableName.
-        If SqlObjectType = SqlObjectType.Other Then
+        If SqlObjectType = SqlObjectType.SpNone Then
         Response.WriteLine("	/// one of the resultset returned back by the")
         Else
         Response.WriteLine("	/// the resultset returned back by the")
@@ -247,7 +247,7 @@ Partial Public Class Group4
         ' Dispose, every Initialize overload and RefreshData read and write. If any one loop
         ' uses a different filter, the generated C# refers to a field that was never declared,
         ' or it declares a field that is never set.
-        If SqlObjectType <> SqlObjectType.Other Then
+        If SqlObjectType <> SqlObjectType.SpNone Then
             For Each Param In StoredProcedure.Parameters
                 ' Substring(1) drops the leading "@" before GetProperName runs. For example,
                 ' "@CustomerId" becomes GetProperName("CustomerId", False), and the field is
@@ -444,7 +444,7 @@ Partial Public Class Group4
             Response.WriteLine("")
 
             ' This uses the same parameter filter as the field declarations.
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -488,7 +488,7 @@ Partial Public Class Group4
 
             Response.WriteLine("")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -590,7 +590,7 @@ Partial Public Class Group4
             Response.WriteLine("		/// <param name=""primaryKey"">The field that represents a primary key.</param>")
             Response.WriteLine("		/// <param name=""tableName"">name of the table to use to populate the control.</param>")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -616,7 +616,7 @@ Partial Public Class Group4
             ' piece. The WriteLine(") {") after the loops closes it.
             Response.Write("		public void Initialize(string connectionString, string primaryKey, string tableName")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -756,7 +756,7 @@ Partial Public Class Group4
             ' connection settings together with the parameter values from any earlier call.
             Response.WriteLine("")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -789,7 +789,7 @@ Partial Public Class Group4
             Response.WriteLine("		/// <param name=""connectionString"">A valid connection string to the database.</param>")
             Response.WriteLine("		/// <param name=""primaryKey"">The field that represents a primary key.</param>")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -813,7 +813,7 @@ Partial Public Class Group4
 
             Response.Write("		public void Initialize(string connectionString, string primaryKey")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -931,7 +931,7 @@ Partial Public Class Group4
 
             Response.WriteLine("")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -969,7 +969,7 @@ Partial Public Class Group4
             Response.WriteLine("		/// <param name=""connectionString"">A valid connection string to the database.</param>")
             Response.WriteLine("		/// <param name=""tableName"">name of the table to use to populate the control.</param>")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -993,7 +993,7 @@ Partial Public Class Group4
 
             Response.Write("		public void Initialize(string connectionString, string tableName")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
 
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
@@ -1107,7 +1107,7 @@ Partial Public Class Group4
 
             Response.WriteLine("")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1147,7 +1147,7 @@ Partial Public Class Group4
         Response.WriteLine("		/// </summary>")
         Response.WriteLine("		/// <param name=""connectionString"">A valid connection string to the database.</param>")
 
-        If SqlObjectType <> SqlObjectType.Other Then
+        If SqlObjectType <> SqlObjectType.SpNone Then
             For Each Param In StoredProcedure.Parameters
                 Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1172,7 +1172,7 @@ Partial Public Class Group4
         ' name.
         Response.Write("		public void Initialize(string connectionString")
 
-        If SqlObjectType <> SqlObjectType.Other Then
+        If SqlObjectType <> SqlObjectType.SpNone Then
             For Each Param In StoredProcedure.Parameters
                 Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1293,7 +1293,7 @@ Partial Public Class Group4
 
         Response.WriteLine("")
 
-        If SqlObjectType <> SqlObjectType.Other Then
+        If SqlObjectType <> SqlObjectType.SpNone Then
             For Each Param In StoredProcedure.Parameters
                 Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1336,7 +1336,7 @@ Partial Public Class Group4
             Response.WriteLine("		/// <param name=""primaryKey"">The field that represents a primary key.</param>")
             Response.WriteLine("		/// <param name=""tableName"">name of the table to use to populate the control.</param>")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
 
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
@@ -1362,7 +1362,7 @@ Partial Public Class Group4
             ' connection-string overloads, except for the first argument.
             Response.Write("		public void Initialize(System.Data.SqlClient.SqlConnection sqlConnection, string primaryKey, string tableName")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1455,7 +1455,7 @@ Partial Public Class Group4
 
             Response.WriteLine("")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
 
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
@@ -1488,7 +1488,7 @@ Partial Public Class Group4
             Response.WriteLine("		/// <param name=""sqlConnection"">A valid SqlConnection object. If it is not opened, it will be opened when used then closed again after the job is done.</param>")
             Response.WriteLine("		/// <param name=""primaryKey"">The field that represents a primary key.</param>")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1511,7 +1511,7 @@ Partial Public Class Group4
 
             Response.Write("		public void Initialize(System.Data.SqlClient.SqlConnection sqlConnection, string primaryKey")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1598,7 +1598,7 @@ Partial Public Class Group4
 
             Response.WriteLine("")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1633,7 +1633,7 @@ Partial Public Class Group4
             Response.WriteLine("		/// <param name=""sqlConnection"">A valid SqlConnection object. If it is not opened, it will be opened when used then closed again after the job is done.</param>")
             Response.WriteLine("		/// <param name=""tableName"">name of the table to use to populate the control.</param>")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1656,7 +1656,7 @@ Partial Public Class Group4
 
             Response.Write("		public void Initialize(System.Data.SqlClient.SqlConnection sqlConnection, string tableName")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
 
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
@@ -1741,7 +1741,7 @@ Partial Public Class Group4
 
             Response.WriteLine("")
 
-            If SqlObjectType <> SqlObjectType.Other Then
+            If SqlObjectType <> SqlObjectType.SpNone Then
                 For Each Param In StoredProcedure.Parameters
 
                     Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
@@ -1780,7 +1780,7 @@ Partial Public Class Group4
         Response.WriteLine("		/// </summary>")
         Response.WriteLine("		/// <param name=""sqlConnection"">A valid SqlConnection object. If it is not opened, it will be opened when used then closed again after the job is done.</param>")
 
-        If SqlObjectType <> SqlObjectType.Other Then
+        If SqlObjectType <> SqlObjectType.SpNone Then
             For Each Param In StoredProcedure.Parameters
                 Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1803,7 +1803,7 @@ Partial Public Class Group4
 
         Response.Write("		public void Initialize(System.Data.SqlClient.SqlConnection sqlConnection")
 
-        If SqlObjectType <> SqlObjectType.Other Then
+        If SqlObjectType <> SqlObjectType.SpNone Then
             For Each Param In StoredProcedure.Parameters
                 Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1894,7 +1894,7 @@ Partial Public Class Group4
 
         Response.WriteLine("")
 
-        If SqlObjectType <> SqlObjectType.Other Then
+        If SqlObjectType <> SqlObjectType.SpNone Then
             For Each Param In StoredProcedure.Parameters
                 Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
 
@@ -1979,7 +1979,7 @@ Partial Public Class Group4
 
         Response.WriteLine("")
 
-        If SqlObjectType <> SqlObjectType.Other Then
+        If SqlObjectType <> SqlObjectType.SpNone Then
             For Each Param In StoredProcedure.Parameters
 
                 Dim ParamName As String = GetProperName(Param.Name.Substring(1), False)
@@ -2073,7 +2073,7 @@ Partial Public Class Group4
                     ' type, the key is fixed at generation time from the first primary key of
                     ' the related Table. With a composite key only that first column is used,
                     ' and with no key no DataKeyField line is emitted.
-                    If SqlObjectType = SqlObjectType.Other Then
+                    If SqlObjectType = SqlObjectType.SpNone Then
                         Response.WriteLine("				if (this.primaryKey.Length != 0) {")
 
                         Response.WriteLine("")

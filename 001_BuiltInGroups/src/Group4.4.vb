@@ -51,7 +51,7 @@ Partial Public Class Group4
 
             ' Copy images needed to display the references.
 
-            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WindowsComboBox)
+            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WinComboBox)
 
             ' List-style controls go through CreateControls. The platform and control strings must
             ' match the CopyImages kind above and the folder in the GetName function.
@@ -135,7 +135,7 @@ Partial Public Class Group4
 
             ' Copy images needed to display the references.
 
-            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WindowsListBox)
+            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WinListBox)
 
             ' The control string "ListBox" must agree with the WindowsListBox image kind and the
             ' ListBoxes folder.
@@ -211,7 +211,7 @@ Partial Public Class Group4
 
             ' Copy images needed to display the references.
 
-            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WindowsCheckedListBox)
+            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WinCheckedListBox)
 
             Me.CreateControls(StoredProcedure, "Windows", "CheckedListBox")
 
@@ -285,7 +285,7 @@ Partial Public Class Group4
 
             ' Copy images needed to display the references.
 
-            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WindowsDataGrid)
+            CommonClass.CopyImages(Me.Source, CommonClass.WindowsWebObject.WinDataGrid)
 
             ' Grid-style controls, meaning the Windows DataGrid and the web DataGrid, Repeater and
             ' DataList, use CreateDataGridLike. List-style controls use CreateControls.

@@ -58,7 +58,7 @@ Partial Public Class Group7
         ' Was a return value call needed?
         AddParameters = False
 
-        ' For anything other than a table, @ReturnXML is also excluded from the sample variables,
+        ' For a procedure generated for a table, @ReturnXML is also excluded from the sample variables,
         ' so it raises the baseline to 2. This must stay in step with the filter in the loop
         ' below.
         If Not SqlType = CommonClass.SqlObjectType.SpNone And _
@@ -76,10 +76,10 @@ Partial Public Class Group7
             Response.WriteLine("						<br>")
             Separator = ""
             For Each Parameter In StoredProcedure.Parameters
-                ' Only non-output parameters get a variable, since the sample supplies input
-                ' values only. @ReturnXML is skipped unless the object is a table, matching the
+                ' The return value gets no variable, since the sample supplies input values
+                ' only. @ReturnXML is skipped unless the procedure is a user one, matching the
                 ' baseline count above.
-                If Not Parameter.Direction = SqlDbScan.ParameterDirection.Output AndAlso _
+                If Not Parameter.Direction = SqlDbScan.ParameterDirection.ReturnValue AndAlso _
                     (SqlType = CommonClass.SqlObjectType.SpNone Or _
                     Not Parameter.Name = "@ReturnXML") Then
 

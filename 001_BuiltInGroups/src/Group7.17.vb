@@ -199,7 +199,7 @@ Partial Public Class Group7
            Response.WriteLine("					[Visual Basic .NET]")
            Response.WriteLine("				</div>")
            Response.WriteLine("				<div class=""Code"">")
-           Response.WriteLine("					" & VBDeclaration.Replace(", ", ",<br>&nbsp;&nbsp;&nbsp;&nbsp;") & "<br>")
+           Response.WriteLine("					" & VBDeclaration.Replace(", ", ", _<br>&nbsp;&nbsp;&nbsp;&nbsp;") & "<br>")
            Response.WriteLine("				</div>")
            Response.WriteLine("						</td>")
            Response.WriteLine("					</tr>")

@@ -152,7 +152,7 @@ Partial Public Class Group7
             Response.WriteLine("						<a href=""#OtherException"">OtherException</a>")
             Response.WriteLine("					</li>")
 
-            ' Every parameter gets a member-list entry, while only non-Input parameters also get a
+            ' Every parameter gets a member-list entry, while all but the return value also get a
             ' _UseDefaultValue entry.
             For Each currentParameter As Parameter In storedProcedure.Parameters
                 parameterName = CommonClass.GetParameterName(currentParameter)
@@ -162,11 +162,11 @@ Partial Public Class Group7
                 Response.WriteLine("					</li>")
 
                 ' In Visual Basic the = comparison binds tighter than Not, so this reads Not
-                ' (Direction = Input). Every direction other than Input passes, including Output
-                ' and InputOutput. The same test appears in the two later parameter loops. All
+                ' (Direction = ReturnValue). Every parameter but the return value, which has its
+                ' own section, passes. The same test appears in the two later parameter loops. All
                 ' three must stay identical, or these _UseDefaultValue links stop matching the
                 ' anchors written further down.
-                If Not currentParameter.Direction = ParameterDirection.Input Then
+                If Not currentParameter.Direction = ParameterDirection.ReturnValue Then
                     Response.WriteLine("					<li>")
                     Response.WriteLine("						<a href=""#" & parameterName & "_UseDefaultValue"">" & parameterName & "_UseDefaultValue</a>")
                     Response.WriteLine("					</li>")
@@ -425,11 +425,11 @@ Partial Public Class Group7
             Response.WriteLine("			</blockquote>")
 
             ' Second of three loops that share the same direction filter. This one writes a
-            ' property section, with its anchor, for each non-Input parameter. The third loop
+            ' property section, with its anchor, for each parameter but the return value. The third loop
             ' writes the _UseDefaultValue anchors that the member list and the property text link
             ' to.
             For Each currentParameter As Parameter In storedProcedure.Parameters
-                If Not currentParameter.Direction = ParameterDirection.Input Then
+                If Not currentParameter.Direction = ParameterDirection.ReturnValue Then
 
                     parameterName = CommonClass.GetParameterName(currentParameter)
                     ' The same type string goes verbatim into both the Visual Basic and the C#
@@ -470,7 +470,7 @@ Partial Public Class Group7
                     Response.WriteLine("				<br>")
                     Response.WriteLine("				<div class=""MainBody"">")
 
-                    Response.WriteLine("					Gets or sets the value of the stored procedure " & IIf(currentParameter.Direction = ParameterDirection.Output, "Input", "Input/Output") & " parameter '<b>" & currentParameter.Name & "</b>'.<br>")
+                    Response.WriteLine("					Gets or sets the value of the stored procedure " & IIf(currentParameter.Direction = ParameterDirection.Input, "Input", "Input/Output") & " parameter '<b>" & currentParameter.Name & "</b>'.<br>")
                     Response.WriteLine("					<br>")
                     Response.WriteLine("						Description of this parameter: <b>" & CommonClass.GetExtendedProperty(Me.Application, currentParameter, CommonClass.ExtendedPropertyEnum.Olymars_Description) & "</b>.<br>")
                     Response.WriteLine("					<br>")
@@ -485,7 +485,7 @@ Partial Public Class Group7
                     Response.WriteLine("					<b>Warning</b>: if you have called the " & parameterName & "_UseDefaultValue() method, you will receive an <b>InvalidOperationException</b> exception if you try to read this parameter value.<br>")
 
                     ' This uses And, not AndAlso, so StoredProcedureReturnsData is called for
-                    ' every non-Input parameter, even Output ones where the Direction test is
+                    ' every parameter, even Input ones where the Direction test is
                     ' already False. Warning2 is written only when both hold: the procedure
                     ' returns data and the parameter is InputOutput.
                     If CommonClass.StoredProcedureReturnsData(storedProcedure) And currentParameter.Direction = ParameterDirection.InputOutput Then
@@ -1015,7 +1015,7 @@ Partial Public Class Group7
             ' USE DEFAULT VALUE
             '--------------------------------------
             For Each currentParameter As Parameter In storedProcedure.Parameters
-                If Not currentParameter.Direction = ParameterDirection.Input Then
+                If Not currentParameter.Direction = ParameterDirection.ReturnValue Then
 
                     parameterName = CommonClass.GetParameterName(currentParameter)
                     nullableParameterName = currentParameter.DotNetType.FullSqlTypesEquivalent

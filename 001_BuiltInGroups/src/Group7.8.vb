@@ -158,9 +158,9 @@ Partial Public Class Group7
             ' commented assignment.
             For Each par In StoredProcedure.Parameters
                 ' Three kinds of parameter get no sample block: all parameters when no related
-                ' object was found, the parameter named "@ReturnXML", and any parameter whose
-                ' Direction is 0.
-                If (relatedSqlObjectType <> 0) And (par.Name <> "@ReturnXML") And (par.Direction <> 0) Then
+                ' object was found, the parameter named "@ReturnXML", and the return value,
+                ' which can't be set.
+                If (relatedSqlObjectType <> 0) And (par.Name <> "@ReturnXML") And (par.Direction <> ParameterDirection.ReturnValue) Then
                     comment = ""
                     ' Column notes are looked up only for tables and views. For any other related
                     ' object type, comment stays empty and the block shows no note.

@@ -287,9 +287,9 @@ Public Sub StoredProcedureOverview(StoredProcedure As Olymars.SqlDbScan.StoredPr
 
 			Dim Parameter As Olymars.SqlDbScan.Parameter
 			For Each Parameter In StoredProcedure.Parameters
-				' Output parameters are skipped here and in the table loop below, so the two
+				' The return value is skipped here and in the table loop below, so the two
 				' lists always show the same parameters.
-				If Not Parameter.Direction = Olymars.SqlDbScan.ParameterDirection.Output Then
+				If Not Parameter.Direction = Olymars.SqlDbScan.ParameterDirection.ReturnValue Then
 					Response.WriteLine ("					<LI>")
 					Response.WriteLine ("						<b>" & Parameter.Name & "</b>:")
 					Response.WriteLine ("						<br>")
@@ -330,7 +330,7 @@ Public Sub StoredProcedureOverview(StoredProcedure As Olymars.SqlDbScan.StoredPr
 			' Write the contents of the table
 			Dim TextToWrite As String
 			For Each Parameter in StoredProcedure.Parameters
-				If Not Parameter.Direction = Olymars.SqlDbScan.ParameterDirection.Output Then
+				If Not Parameter.Direction = Olymars.SqlDbScan.ParameterDirection.ReturnValue Then
 					' nvarchar parameters are shown as SqlType with Precision in parentheses
 					' instead of SqlFullType. For example, a precision of 50 ends in " (50)".
 					If CommonClass.GetBaseType(Parameter) = "[nvarchar]" Then
@@ -352,7 +352,7 @@ Public Sub StoredProcedureOverview(StoredProcedure As Olymars.SqlDbScan.StoredPr
 					Response.WriteLine ("					</td>")
 					Response.WriteLine ("					<td width=""200px"">")
 					Response.WriteLine ("						<div class=""TableRow"">")
-					' Output parameters never reach this point, so "Unknown" covers any
+					' The return value never reaches this point, so "Unknown" covers any
 					' direction other than Input and InputOutput.
 					If Parameter.Direction = Olymars.SqlDbScan.ParameterDirection.InputOutput Then
 						Response.WriteLine ("							Input/Output")

@@ -93,6 +93,12 @@ namespace BuiltInGroupsExtension
 			Olymars_XmlWebServicesSecurityIncludeFile,
 			Olymars_XmlWebServicesFriendlyName,
 			Olymars_XmlWebServicesMethodName,
+			// Defaults Group1's TableExtendedPropertiesSetter creates on tables and columns.
+			Olymars_Alias,
+			Olymars_DefaultValue,
+			Olymars_IsReadOnly,
+			Olymars_HookupValue,
+			Olymars_HookupSuggestedTextField,
 		}
 
 		#endregion
@@ -492,6 +498,13 @@ namespace BuiltInGroupsExtension
 
 		static readonly string Olymars_BusinessComponentCollectionName_Value = "Olymars/BusinessComponentCollectionName";
 		static readonly string Olymars_BusinessComponentCollectionName_Default = "{0}_Collection";
+
+		static readonly string Olymars_Ignore_Default = "False";
+		static readonly string Olymars_Alias_Value = "Olymars/Alias";
+		static readonly string Olymars_DefaultValue_Value = "Olymars/DefaultValue";
+		static readonly string Olymars_IsReadOnly_Value = "Olymars/IsReadOnly";
+		static readonly string Olymars_HookupValue_Value = "Olymars/HookupValue";
+		static readonly string Olymars_HookupSuggestedTextField_Value = "Olymars/HookupSuggestedTextField";
 		#endregion
 
 		#region Get Extended Property Infrastructure
@@ -631,6 +644,10 @@ namespace BuiltInGroupsExtension
 					}
 					else
 						return table.ExtendedProperties[Olymars_BusinessComponentCollectionName_Value].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_Ignore:
+					return table.ExtendedProperties[Olymars_Ignore_Value, Olymars_Ignore_Default, true].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_Alias:
+					return table.ExtendedProperties[Olymars_Alias_Value, GetProperName(table.Name, false), true].Value.ToString();
 				default:
 					throw new System.Exception(string.Format("The {0} extended property is not supported for table objects.", extendedProperty.ToString()));
 			}
@@ -735,6 +752,19 @@ namespace BuiltInGroupsExtension
 					}
 					else
 						return column.ExtendedProperties[Olymars_BusinessComponentChildCollectionName_Value].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_Ignore:
+					return column.ExtendedProperties[Olymars_Ignore_Value, Olymars_Ignore_Default, true].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_DefaultValue:
+					return column.ExtendedProperties[Olymars_DefaultValue_Value, column.DefaultValue, true].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_IsReadOnly:
+					// The columns SQL Server fills itself, which the insert and update procedures leave out.
+					return column.ExtendedProperties[Olymars_IsReadOnly_Value, ((column.IsIdentity || column.IsComputed || column.IsTimeStamp) ? "True" : "False"), true].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_HookupValue:
+					return column.ExtendedProperties[Olymars_HookupValue_Value, column.ForeignPrimaryKey.Name, true].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_HookupSuggestedTextField:
+					// The referenced table's column its display function shows: its last key column, else its last column.
+					Columns displayColumns = column.ForeignTable.HasPrimaryKey ? column.ForeignTable.PrimaryKeys : column.ForeignTable.Columns;
+					return column.ExtendedProperties[Olymars_HookupSuggestedTextField_Value, displayColumns[displayColumns.Count - 1].Name, true].Value.ToString();
 				default:
 					throw new System.Exception(string.Format("The {0} extended property is not supported for columns objects.", extendedProperty.ToString()));
 			}
