@@ -1405,7 +1405,7 @@ Public Class Group1
 
             ' These names must match the [Column_ForeignColumn] aliases written by fnTableX.
             For Each Column In Table.Columns
-                If Column.IsForeignKey And Not Column.IsPrimaryKey Then
+                If Column.IsForeignKey Then
                     ObjTable = Column.ForeignTable
                     For Each Column2 In ObjTable.Columns
                         Response.WriteLine(Chr(9) + Chr(9) + Separator + "[" + Table.Name + "_Records].[" + Column.Name + "_" + Column2.Name + "]")
@@ -1446,7 +1446,7 @@ Public Class Group1
             Next
 
             For Each Column In Table.Columns
-                If Column.IsForeignKey And Not Column.IsPrimaryKey Then
+                If Column.IsForeignKey Then
                     ObjTable = Column.ForeignTable
                     For Each Column2 In ObjTable.Columns
                         Response.WriteLine(Chr(9) + Chr(9) + Separator + "[" + Table.Name + "_Records].[" + Column.Name + "_" + Column2.Name + "]")

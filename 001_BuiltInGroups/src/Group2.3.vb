@@ -650,7 +650,7 @@ Partial Public Class Group2
                         Response.WriteLine("			}")
                         Response.WriteLine("")
 
-                    Case ParameterDirection.Output
+                    Case ParameterDirection.InputOutput
 
                         ' Both branches assign through the public property setter, which also
                         ' clears the default-value flag.
@@ -661,7 +661,7 @@ Partial Public Class Group2
                         Response.WriteLine("					}")
                         Response.WriteLine("					catch (System.InvalidCastException) {")
                         Response.WriteLine("")
-                        Response.WriteLine("						this." & BuiltInGroupsExtension.CommonClass.GetParameterName(Parameter) & " = ( " & ParameterDotNetType & ")this.sqlCommand.Parameters[""@" & ParameterName & """].Value;")
+                        Response.WriteLine("						this." & BuiltInGroupsExtension.CommonClass.GetParameterName(Parameter) & " = ( " & ParameterReturnedDotNetType & ")this.sqlCommand.Parameters[""@" & ParameterName & """].Value;")
                         Response.WriteLine("					}")
                         Response.WriteLine("			}")
                         Response.WriteLine("			else {")
@@ -814,7 +814,7 @@ Partial Public Class Group2
                     Response.WriteLine("		}")
                     Response.WriteLine("")
 
-                Case ParameterDirection.Output
+                Case ParameterDirection.InputOutput
 
                     Response.WriteLine("		/// <summary>")
                     Response.WriteLine("		/// Sets or returns the value of the stored procedure OUTPUT parameter '@" & ParameterName & "'.")

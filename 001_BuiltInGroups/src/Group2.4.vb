@@ -121,7 +121,7 @@ Partial Public Class Group2
                ' result is used to build member names such as internal_Set_Total.
                parameterName = currentParameter.Name.Substring(1)                
                Select Case currentParameter.Direction
-                   Case Olymars.SqlDbScan.ParameterDirection.[Return]
+                   Case Olymars.SqlDbScan.ParameterDirection.ReturnValue
                        ' Resets the return value to its SqlTypes Null, so a failed run cannot
                        ' leave a previous return value in place.
                        Response.WriteLine("			parameters.internal_Set_"+parameterName+" ("+currentParameter.DotNetType.FullSqlTypesEquivalent+".Null);")
@@ -296,17 +296,17 @@ Partial Public Class Group2
                ' Here the full name, prefix included, is used as the parameter name. The declared
                ' length is passed as the size.
                Response.WriteLine("				sqlParameter = new System.Data.SqlClient.SqlParameter("""+currentParameter.Name+""", "+currentParameter.DotNetType.FullSqlDbTypeEquivalent+", "+currentParameter.Length.ToString+");")
-               If (currentParameter.Direction <> Olymars.SqlDbScan.ParameterDirection.[Return]) Then
+               If (currentParameter.Direction <> Olymars.SqlDbScan.ParameterDirection.ReturnValue) Then
                    ' SourceColumn is written only for non-return parameters that have a non-empty
                    ' SourceColumn extended property.
-                   ExtendedPropertyValue = GetExtendedProperty(Application, currentParameter, ExtendedPropertyEnum.SourceColumn, String.Empty, True)
+                   ExtendedPropertyValue = GetExtendedProperty(Application, currentParameter, ExtendedPropertyEnum.Olymars_SqlParameter_SourceColumn, String.Empty, True)
                    If (ExtendedPropertyValue <> String.Empty) Then
                        Response.WriteLine("				sqlParameter.SourceColumn = """+ExtendedPropertyValue+""";")
                    End If
                End If
 
                Select Case currentParameter.Direction
-                   Case Olymars.SqlDbScan.ParameterDirection.[Return]
+                   Case Olymars.SqlDbScan.ParameterDirection.ReturnValue
                        Response.WriteLine("				sqlParameter.Direction = System.Data.ParameterDirection.ReturnValue;")
                        Response.WriteLine("				sqlParameter.IsNullable = true;")
                        Response.WriteLine("				sqlParameter.Value = System.DBNull.Value;")
@@ -410,7 +410,7 @@ Partial Public Class Group2
                    
                End If
                Select Case currentParameter.Direction
-                   Case Olymars.SqlDbScan.ParameterDirection.[Return]
+                   Case Olymars.SqlDbScan.ParameterDirection.ReturnValue
                        ' The lookup key is rebuilt as "@" plus the stripped name, so it matches
                        ' only when the stripped character was "@".
                        Response.WriteLine("				if (sqlCommand.Parameters[""@"+parameterName+"""].Value != System.DBNull.Value) {")

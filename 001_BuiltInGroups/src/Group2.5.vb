@@ -21,7 +21,7 @@ Partial Public Class Group2
     Private Sub CSExecuteWithReturns(ByVal StoredProcedure As StoredProcedure)
 
         ' Table comes from FindRelatedTable. The caption cases below read Table.Columns, so it
-        ' must not be Nothing when SqlObjectType is TableFunction, View or SearchView.
+        ' must not be Nothing when SqlObjectType is SpSelect, SpFull or SpSelectDisplay.
         Dim Table As Table
         Dim Column As Column
         Dim ForeignColumn As Column
@@ -93,7 +93,7 @@ Partial Public Class Group2
         ' stored procedure. The assignment is emitted only when the related object is not a
         ' stored procedure and the procedure declares @ReturnXML. The reader and dataset
         ' overloads set it to false.
-        If SqlObjectType <> CommonClass.SqlObjectType.StoredProcedure And Not StoredProcedure.Parameters("@ReturnXML") Is Nothing Then
+        If SqlObjectType <> CommonClass.SqlObjectType.SpNone And Not StoredProcedure.Parameters("@ReturnXML") Is Nothing Then
             Response.WriteLine("				parameters.Param_ReturnXML = new System.Data.SqlTypes.SqlBoolean(false);")
             Response.WriteLine("")
         End If
@@ -298,7 +298,7 @@ Partial Public Class Group2
         Response.WriteLine("				}")
         Response.WriteLine("				ResetParameter(ref parameters);")
         Response.WriteLine("")
-        If SqlObjectType <> CommonClass.SqlObjectType.StoredProcedure And Not StoredProcedure.Parameters("@ReturnXML") Is Nothing Then
+        If SqlObjectType <> CommonClass.SqlObjectType.SpNone And Not StoredProcedure.Parameters("@ReturnXML") Is Nothing Then
             Response.WriteLine("				parameters.Param_ReturnXML = new System.Data.SqlTypes.SqlBoolean(false);")
             Response.WriteLine("")
         End If
@@ -339,20 +339,20 @@ Partial Public Class Group2
         ' and the emitted code then throws NullReferenceException, which the general catch
         ' turns into a false result with a null dataset.
         Select Case SqlObjectType
-            Case CommonClass.SqlObjectType.TableFunction
+            Case CommonClass.SqlObjectType.SpSelect
 
                 For Each Column In Table.Columns
                     ' Double quotes in the caption are escaped so the text stays a valid C#
                     ' string literal. For example, a caption of Say "hi" is written as "Say
                     ' \"hi\"".
-                    Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & """].Caption = """ & CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.GridCaption).Replace("""", "\""") & """;")
+                    Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & """].Caption = """ & CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.Olymars_ColumnLabel).Replace("""", "\""") & """;")
                 Next
                 Response.WriteLine("")
 
-            Case CommonClass.SqlObjectType.View
+            Case CommonClass.SqlObjectType.SpFull
 
                 For Each Column In Table.Columns
-                    Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & """].Caption = """ & CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.GridCaption).Replace("""", "\""") & """;")
+                    Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & """].Caption = """ & CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.Olymars_ColumnLabel).Replace("""", "\""") & """;")
                 Next
 
                 ' Only foreign keys that are not also primary keys get the extra captions. One
@@ -366,7 +366,7 @@ Partial Public Class Group2
                         ' *************************************
                         ' Code spécifique
                         For Each ForeignColumn In Column.ForeignTable.Columns
-                            Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & "_" & ForeignColumn.Name & """].Caption = """ & CommonClass.GetExtendedProperty(ForeignColumn, CommonClass.ExtendedPropertyEnum.GridCaption).Replace("""", "\""") & """;")
+                            Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & "_" & ForeignColumn.Name & """].Caption = """ & CommonClass.GetExtendedProperty(ForeignColumn, CommonClass.ExtendedPropertyEnum.Olymars_ColumnLabel).Replace("""", "\""") & """;")
                         Next
                         ' *************************************
 
@@ -374,15 +374,15 @@ Partial Public Class Group2
                 Next
                 Response.WriteLine("")
 
-            Case CommonClass.SqlObjectType.SearchView
+            Case CommonClass.SqlObjectType.SpSelectDisplay
                 For Each Column In Table.Columns
-                    Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & """].Caption = """ & CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.GridCaption).Replace("""", "\""") & """;")
+                    Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & """].Caption = """ & CommonClass.GetExtendedProperty(Column, CommonClass.ExtendedPropertyEnum.Olymars_ColumnLabel).Replace("""", "\""") & """;")
                     ' Every foreign key column, primary key or not, also gets a
                     ' "<column>_Display" caption. That caption comes from the foreign table's
                     ' Description property rather than a column's GridCaption. For example,
                     ' CustomerID gives "CustomerID_Display".
                     If Column.IsForeignKey Then
-                        Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & "_Display""].Caption = """ & CommonClass.GetExtendedProperty(Column.ForeignTable, CommonClass.ExtendedPropertyEnum.Description).Replace("""", "\""") & """;")
+                        Response.WriteLine("				dataset.Tables[tableName].Columns[""" & Column.Name & "_Display""].Caption = """ & CommonClass.GetExtendedProperty(Column.ForeignTable, CommonClass.ExtendedPropertyEnum.Olymars_Description).Replace("""", "\""") & """;")
                     End If
                 Next
                 Response.WriteLine("")
@@ -500,7 +500,7 @@ Partial Public Class Group2
             Response.WriteLine("				xml = String.Empty;")
             Response.WriteLine("				ResetParameter(ref parameters);")
             Response.WriteLine("")
-            If SqlObjectType <> CommonClass.SqlObjectType.StoredProcedure And Not StoredProcedure.Parameters("@ReturnXML") Is Nothing Then
+            If SqlObjectType <> CommonClass.SqlObjectType.SpNone And Not StoredProcedure.Parameters("@ReturnXML") Is Nothing Then
                 ' The XML overloads set @ReturnXML to true under the same condition. The
                 ' reader and dataset overloads set it to false.
                 Response.WriteLine("				parameters.Param_ReturnXML = new System.Data.SqlTypes.SqlBoolean(true);")
@@ -646,7 +646,7 @@ Partial Public Class Group2
             Response.WriteLine("")
             Response.WriteLine("				ResetParameter(ref parameters);")
             Response.WriteLine("")
-            If SqlObjectType <> CommonClass.SqlObjectType.StoredProcedure And Not StoredProcedure.Parameters("@ReturnXML") Is Nothing Then
+            If SqlObjectType <> CommonClass.SqlObjectType.SpNone And Not StoredProcedure.Parameters("@ReturnXML") Is Nothing Then
                 Response.WriteLine("				parameters.Param_ReturnXML = new System.Data.SqlTypes.SqlBoolean(true);")
                 Response.WriteLine("")
             End If

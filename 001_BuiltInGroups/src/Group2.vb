@@ -51,7 +51,7 @@ Partial Public Class Group2
                 ' And evaluates both operands, so the Ignore property is read for every procedure,
                 ' not only those in error. The property is compared as the string "False", which
                 ' is also the default.
-                If _StoredProcedure.IsInError And CommonClass.GetExtendedProperty(Application, _StoredProcedure, CommonClass.ExtendedPropertyEnum.Ignore, "False", False) = "False" Then
+                If _StoredProcedure.IsInError And CommonClass.GetExtendedProperty(Application, _StoredProcedure, CommonClass.ExtendedPropertyEnum.Olymars_IgnoreErrorState, "False", False) = "False" Then
                     CommonClass.IsStoredProcedureOK(Application, Source, _StoredProcedure)
                     ' Only the first failing procedure is checked here; the rest are checked when
                     ' their classes are generated.
@@ -121,8 +121,8 @@ Partial Public Class Group2
     End Sub
 
     ''' <summary>
-    ''' Extended properties are handled only when the related object is a table; any other related
-    ''' type leaves the procedure untouched.
+    ''' Extended properties are handled only for a user procedure (one FindRelatedTable does not
+    ''' relate to a table); a procedure generated for a table is left untouched.
     ''' </summary>
     Private Sub CreateParametersExtendedProperties(ByVal StoredProcedure As Olymars.SqlDbScan.StoredProcedure)
 
@@ -130,18 +130,18 @@ Partial Public Class Group2
         Dim RelatedTableType As CommonClass.SqlObjectType
         RelatedTable = CommonClass.FindRelatedTable(Application, StoredProcedure, RelatedTableType)
 
-        If RelatedTableType = CommonClass.SqlObjectType.Table Then
+        If RelatedTableType = CommonClass.SqlObjectType.SpNone Then
 
             ' The returned values are not used; the calls are made only for what
             ' GetExtendedProperty does with each property.
-            CommonClass.GetExtendedProperty(Application, StoredProcedure, CommonClass.ExtendedPropertyEnum.Ignore)
-            CommonClass.GetExtendedProperty(Application, StoredProcedure, CommonClass.ExtendedPropertyEnum.ParameterDefinition, "")
+            CommonClass.GetExtendedProperty(Application, StoredProcedure, CommonClass.ExtendedPropertyEnum.Olymars_Ignore)
+            CommonClass.GetExtendedProperty(Application, StoredProcedure, CommonClass.ExtendedPropertyEnum.Olymars_ParameterDefinition, "")
 
             Dim Parameter As Olymars.SqlDbScan.Parameter
             For Each Parameter In StoredProcedure.Parameters
                 ' The return value has no Ignore property of its own, so it is skipped.
                 If Parameter.Direction <> Olymars.SqlDbScan.ParameterDirection.ReturnValue Then
-                    CommonClass.GetExtendedProperty(Application, Parameter, CommonClass.ExtendedPropertyEnum.Ignore)
+                    CommonClass.GetExtendedProperty(Application, Parameter, CommonClass.ExtendedPropertyEnum.Olymars_Ignore)
                 End If
             Next
         End If

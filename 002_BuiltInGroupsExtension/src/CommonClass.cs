@@ -99,6 +99,8 @@ namespace BuiltInGroupsExtension
 			Olymars_IsReadOnly,
 			Olymars_HookupValue,
 			Olymars_HookupSuggestedTextField,
+			// Read by Group2's StoredProcedureExtendedPropertiesSetter on user procedures.
+			Olymars_ParameterDefinition,
 		}
 
 		#endregion
@@ -505,6 +507,7 @@ namespace BuiltInGroupsExtension
 		static readonly string Olymars_IsReadOnly_Value = "Olymars/IsReadOnly";
 		static readonly string Olymars_HookupValue_Value = "Olymars/HookupValue";
 		static readonly string Olymars_HookupSuggestedTextField_Value = "Olymars/HookupSuggestedTextField";
+		static readonly string Olymars_ParameterDefinition_Value = "Olymars/ParameterDefinition";
 		#endregion
 
 		#region Get Extended Property Infrastructure
@@ -901,6 +904,10 @@ namespace BuiltInGroupsExtension
 					}
 					else
 						return storedProcedure.ExtendedProperties[Olymars_ReturnCodeValues_Value].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_Ignore:
+					return storedProcedure.ExtendedProperties[Olymars_Ignore_Value, Olymars_Ignore_Default, true].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_ParameterDefinition:
+					return storedProcedure.ExtendedProperties[Olymars_ParameterDefinition_Value, defaultValue, createIfMissing].Value.ToString();
 				default:
 					throw new System.Exception(string.Format("The {0} extended property is not supported for stored procedures objects.", extendedProperty.ToString()));
 			}
@@ -1040,6 +1047,8 @@ namespace BuiltInGroupsExtension
                             return parameter.ExtendedProperties[Olymars_SqlParameter_SourceColumn_Value, defaultValue, createIfMissing].Value.ToString();
                     else
 						return parameter.ExtendedProperties[Olymars_SqlParameter_SourceColumn_Value].Value.ToString();
+				case ExtendedPropertyEnum.Olymars_Ignore:
+					return parameter.ExtendedProperties[Olymars_Ignore_Value, Olymars_Ignore_Default, true].Value.ToString();
 				default:
 					throw new System.Exception(string.Format("The {0} extended property is not supported for parameters objects.", extendedProperty.ToString()));
 			}

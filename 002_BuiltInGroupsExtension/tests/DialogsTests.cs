@@ -137,7 +137,7 @@ namespace BuiltInGroupsExtension.Tests
 				Click(form, "cmdSelectAll");
 				Assert.Equal(2, list.SelectedItems.Count);
 				Click(form, "cmdUnselectAll");
-				Assert.Equal(0, list.SelectedItems.Count);
+				Assert.Empty(list.SelectedItems);
 				list.SetSelected(1, true);
 				Click(form, "cmdReverse");
 				Assert.Equal(new[] { 0 }, list.SelectedIndices.Cast<int>());
