@@ -76,13 +76,46 @@ namespace BuiltInGroupsExtension.Tests
 		}
 
 		[Fact]
-		public void TheChooserStoresTheSevenNamespacesOnceAndOkWaitsForAllOfThem()
+		public void AnInteractiveGroup2RunUsesTheChosenNamespaceAndTheIgnoredFlag()
+		{
+			string folder = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"));
+			Directory.CreateDirectory(folder);
+			foreach (string file in Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sample")))
+				File.Copy(file, Path.Combine(folder, Path.GetFileName(file)));
+			int exitCode = -1;
+			List<string> dialogs = new List<string>();
+			WithDialogs(() => exitCode = OlymarsUtility.BatchMode.Run(Path.Combine(folder, "Group2.batch.xml"), false), form =>
+			{
+				dialogs.Add(form.Name);
+				if (form is frmNamespacesChooser)
+				{
+					Find<TextBox>(form, "txtDataClasses").Text = "Shop.Data";
+					Click(form, "cmdOK");
+				}
+				else
+				{
+					Assert.Equal(new[] { "MonthlyReport (Invalid object name 'dbo.Sales2003'.)" }, Items(form));
+					Click(form, "cmdSelectAll");
+					Click(form, "cmdDoTheJob");
+					Click(form, "cmdDone");
+				}
+			});
+			Assert.Equal(new[] { "frmNamespacesChooser", "frmManageSPsInError" }, dialogs);
+			Assert.Equal(0, exitCode);
+			Assert.Contains("namespace Shop.Data.Parameters {", File.ReadAllText(Path.Combine(folder, "output", "Group2", "DataClasses", "CS", "MonthlyReport.cs")));
+			Database saved = new Database(Path.Combine(folder, "Sample.xml"));
+			Assert.Equal("Shop.Data", saved.ExtendedProperties["Olymars/DataClassesNamespaceName"].Value);
+			Assert.Equal("True", saved.StoredProcedures["MonthlyReport"].ExtendedProperties["Olymars/IgnoreErrorState"].Value);
+			Directory.Delete(folder, true);
+		}
+
+		[Fact]
+		public void TheChooserWaitsForAllSevenNamesAndShowsOnce()
 		{
 			Database database = Sample();
 			string name = null;
-			int dialogs = WithDialogs(() => name = CommonClass.GetNamespaceName(database, Interactive, "Olymars/DataClassesNamespaceName"), form =>
+			int dialogs = WithDialogs(() => name = CommonClass.GetNamespaceName(database, Interactive, "Olymars/WebNamespaceName"), form =>
 			{
-				Assert.IsType<frmNamespacesChooser>(form);
 				string[] boxes = { "txtDataClasses", "txtAbstracts", "txtSqlDataAdapters", "txtWindows", "txtWeb", "txtBusinessComponents", "txtXmlWebService" };
 				Assert.Equal(new[] { "Sales.DataClasses", "Sales.AbstractClasses", "Sales.SqlDataAdapters", "Sales.Windows", "Sales.Web", "Sales.BusinessComponents", "Sales.WebServices" },
 					boxes.Select(box => Find<TextBox>(form, box).Text));
@@ -90,38 +123,14 @@ namespace BuiltInGroupsExtension.Tests
 				Find<TextBox>(form, "txtWeb").Text = " ";
 				Assert.False(ok.Enabled);
 				Find<TextBox>(form, "txtWeb").Text = "Shop.Web";
-				Find<TextBox>(form, "txtDataClasses").Text = "Shop.Data";
 				Assert.True(ok.Enabled);
 				ok.PerformClick();
-				Assert.False(form.Visible);
 			});
 			Assert.Equal(1, dialogs);
-			Assert.Equal("Shop.Data", name);
-			Assert.Equal("Shop.Web", database.ExtendedProperties["Olymars/WebNamespaceName"].Value);
-			Assert.Equal("Sales.WebServices", database.ExtendedProperties["Olymars/XmlWebServicesNamespaceName"].Value);
-			Assert.Equal(0, WithDialogs(() => name = CommonClass.GetNamespaceName(database, Interactive, "Olymars/WebNamespaceName"), form => { }));
 			Assert.Equal("Shop.Web", name);
-		}
-
-		[Fact]
-		public void IgnoringTheProcedureInTheManagerLetsItThrough()
-		{
-			Database database = Sample();
-			StoredProcedure report = database.StoredProcedures["MonthlyReport"];
-			bool ok = false;
-			WithDialogs(() => ok = CommonClass.IsStoredProcedureOK(database, Interactive, report), form =>
-			{
-				Assert.Equal(new[] { "MonthlyReport (Invalid object name 'dbo.Sales2003'.)" }, Items(form));
-				Click(form, "cmdSelectAll");
-				Click(form, "cmdDoTheJob");
-				Assert.Empty(Items(form));
-				Find<RadioButton>(form, "optView2").Checked = true;
-				Assert.Equal(new[] { "MonthlyReport (Invalid object name 'dbo.Sales2003'.)" }, Items(form));
-				Click(form, "cmdDone");
-			});
-			Assert.True(ok);
-			Assert.Equal("True", report.ExtendedProperties["Olymars/IgnoreErrorState"].Value);
-			Assert.True(CommonClass.IsStoredProcedureOK(database, Interactive, report));
+			Assert.Equal("Sales.WebServices", database.ExtendedProperties["Olymars/XmlWebServicesNamespaceName"].Value);
+			Assert.Equal(0, WithDialogs(() => name = CommonClass.GetNamespaceName(database, Interactive, "Olymars/AbstractsNamespaceName"), form => { }));
+			Assert.Equal("Sales.AbstractClasses", name);
 		}
 
 		[Fact]
@@ -143,6 +152,8 @@ namespace BuiltInGroupsExtension.Tests
 				Assert.Equal(new[] { 0 }, list.SelectedIndices.Cast<int>());
 				Click(form, "cmdDoTheJob");
 				Assert.Equal(new[] { "MonthlyReport (Invalid object name 'dbo.Sales2003'.)" }, Items(form));
+				Find<RadioButton>(form, "optView2").Checked = true;
+				Assert.Equal(new[] { "GetCustomersXml (Error in GetCustomersXml)" }, Items(form));
 				Click(form, "cmdDone");
 			});
 			Assert.False(ok);

@@ -427,8 +427,9 @@ namespace BuiltIn_Templates_AddIn
 				for (int index = 0; index < checkedListBoxColumns.Items.Count; index++)
 				{
 					Column column = checkedListBoxColumns.Items[index] as Column;
-					// A column with no Visible property defaults to "True", so it shows as
-					// checked. Only the exact string "True" counts as checked.
+					// A column with no Olymars/DisplayInForm property gets CommonClass's default
+					// ("False" for an identity or rowguid key, else "True"). Only the exact string
+					// "True" counts as checked.
 					checkedListBoxColumns.SetItemChecked(index, BuiltInGroupsExtension.CommonClass.GetExtendedProperty(column, BuiltInGroupsExtension.CommonClass.ExtendedPropertyEnum.Olymars_DisplayInForm, "True", true) == "True");
 				}
 				// Cleared first, because the column handler returns early while the flag is set.
