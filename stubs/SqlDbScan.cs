@@ -146,9 +146,21 @@ namespace Olymars.SqlDbScan
 	/// <summary>The SQL type of a column or a parameter, as the description gives it.</summary>
 	public abstract class TypedObject
 	{
-		protected Application application;
-		protected XmlElement element;
+		protected readonly Application application;
+		protected readonly XmlElement element;
+		readonly object parent;
 		public ExtendedProperties ExtendedProperties = new ExtendedProperties();
+
+		protected TypedObject(Application application, object parent, XmlElement element)
+		{
+			this.application = application;
+			this.parent = parent;
+			this.element = element;
+			ExtendedProperties.Read(element);
+		}
+
+		internal XmlElement Element { get { return element; } }
+		public object Parent { get { return parent; } }
 
 		public string Name { get { return element.GetAttribute("Name"); } }
 		public override string ToString() { return Name; }
@@ -241,18 +253,8 @@ namespace Olymars.SqlDbScan
 
 	public class Column : TypedObject
 	{
-		readonly Table parent;
+		internal Column(Application application, Table parent, XmlElement element) : base(application, parent, element) { }
 
-		internal Column(Application application, Table parent, XmlElement element)
-		{
-			this.application = application;
-			this.parent = parent;
-			this.element = element;
-			ExtendedProperties.Read(element);
-		}
-
-		internal XmlElement Element { get { return element; } }
-		public object Parent { get { return parent; } }
 		public bool IsPrimaryKey { get { return Flag("PrimaryKey"); } }
 		public bool IsIdentity { get { return Flag("Identity"); } }
 		public bool IsRowGuidCol { get { return Flag("RowGuidCol"); } }
@@ -354,18 +356,8 @@ namespace Olymars.SqlDbScan
 
 	public class Parameter : TypedObject
 	{
-		readonly StoredProcedure parent;
+		internal Parameter(Application application, StoredProcedure parent, XmlElement element) : base(application, parent, element) { }
 
-		internal Parameter(Application application, StoredProcedure parent, XmlElement element)
-		{
-			this.application = application;
-			this.parent = parent;
-			this.element = element;
-			ExtendedProperties.Read(element);
-		}
-
-		internal XmlElement Element { get { return element; } }
-		public object Parent { get { return parent; } }
 
 		public ParameterDirection Direction
 		{
