@@ -9,10 +9,7 @@ Public Class Group1Tests
     Shared ReadOnly Edited As New Lazy(Of SampleRun)(
         Function() New SampleRun("Group1",
             Sub(db)
-                Dim ignore = db.CreateElement("ExtendedProperty")
-                ignore.SetAttribute("Name", "Olymars/Ignore")
-                ignore.SetAttribute("Value", "True")
-                db.SelectSingleNode("//Table[@Name='Regions']").PrependChild(ignore)
+                SampleRun.AddProperty(db.SelectSingleNode("//Table[@Name='Regions']"), "Olymars/Ignore", "True")
                 For Each node As XmlNode In db.SelectNodes("//Function[@Name='fnOrders_Display'] | //StoredProcedure[@Name='spS_Orders_Display']")
                     node.ParentNode.RemoveChild(node)
                 Next

@@ -9,9 +9,9 @@ Public Class Group2Tests
     Shared ReadOnly Edited As New Lazy(Of SampleRun)(
         Function() New SampleRun("Group2",
             Sub(db)
-                AddProperty(db.DocumentElement, "Olymars/DataClassesNamespaceName", "Acme.Data")
-                AddProperty(db.SelectSingleNode("//StoredProcedure[@Name='MonthlyReport']"), "Olymars/IgnoreErrorState", "True")
-                AddProperty(db.SelectSingleNode("//StoredProcedure[@Name='spX_xRebuildIndexes']"), "Olymars/Ignore", "True")
+                SampleRun.AddProperty(db.DocumentElement, "Olymars/DataClassesNamespaceName", "Acme.Data")
+                SampleRun.AddProperty(db.SelectSingleNode("//StoredProcedure[@Name='MonthlyReport']"), "Olymars/IgnoreErrorState", "True")
+                SampleRun.AddProperty(db.SelectSingleNode("//StoredProcedure[@Name='spX_xRebuildIndexes']"), "Olymars/Ignore", "True")
                 Dim orders = db.SelectSingleNode("//StoredProcedure[@Name='GetCustomerOrders']")
                 For Each p In {"@ReturnXML bit Input", "@Total money InputOutput"}
                     Dim parameter = db.CreateElement("Parameter")
@@ -21,13 +21,6 @@ Public Class Group2Tests
                     orders.InsertBefore(parameter, orders.SelectSingleNode("Resultset"))
                 Next
             End Sub))
-
-    Shared Sub AddProperty(owner As XmlNode, name As String, value As String)
-        Dim element = owner.OwnerDocument.CreateElement("ExtendedProperty")
-        element.SetAttribute("Name", name)
-        element.SetAttribute("Value", value)
-        owner.PrependChild(element)
-    End Sub
 
     <Fact>
     Public Sub WritesADataClassForEachProcedureAndTheSharedFiles()

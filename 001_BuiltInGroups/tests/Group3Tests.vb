@@ -11,10 +11,7 @@ Public Class Group3Tests
             Sub(db)
                 Dim copy = CType(db.SelectSingleNode("//Table[@Name='Regions']").CloneNode(True), XmlElement)
                 copy.SetAttribute("Name", "Archive")
-                Dim ignore = db.CreateElement("ExtendedProperty")
-                ignore.SetAttribute("Name", "Olymars/Ignore")
-                ignore.SetAttribute("Value", "True")
-                copy.PrependChild(ignore)
+                SampleRun.AddProperty(copy, "Olymars/Ignore", "True")
                 db.DocumentElement.AppendChild(copy)
                 For Each name In {"spS_Regions_Display", "spU_Regions"}
                     Dim procedure = db.SelectSingleNode("//StoredProcedure[@Name='" & name & "']")

@@ -9,21 +9,14 @@ Public Class Group4Tests
         Function() New SampleRun("Group4",
             Sub(db)
                 Dim orders = db.SelectSingleNode("//StoredProcedure[@Name='GetCustomerOrders']")
-                orders.PrependChild(Prop(db, "Olymars/Ignore"))
+                SampleRun.AddProperty(orders, "Olymars/Ignore", "True")
                 Dim totals = db.SelectSingleNode("//StoredProcedure[@Name='GetCustomerTotals']")
-                totals.PrependChild(Prop(db, "Olymars/KnownToReturnResultset"))
+                SampleRun.AddProperty(totals, "Olymars/KnownToReturnResultset", "True")
                 Dim returnXml = db.CreateElement("Parameter")
                 returnXml.SetAttribute("Name", "@ReturnXML")
                 returnXml.SetAttribute("Type", "bit")
                 totals.InsertBefore(returnXml, totals.SelectSingleNode("Script"))
             End Sub))
-
-    Shared Function Prop(db As XmlDocument, name As String) As XmlElement
-        Dim e = db.CreateElement("ExtendedProperty")
-        e.SetAttribute("Name", name)
-        e.SetAttribute("Value", "True")
-        Return e
-    End Function
 
     ' Template, output path prefix, base class; the first six are list controls, the last four grid-like ones.
     Shared ReadOnly Controls As String()() = {

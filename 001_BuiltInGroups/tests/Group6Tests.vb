@@ -11,10 +11,7 @@ Public Class Group6Tests
                 Dim copy = CType(db.SelectSingleNode("//Table[@Name='Regions']").CloneNode(True), XmlElement)
                 copy.SetAttribute("Name", "Archive")
                 CType(copy.SelectSingleNode("Column[@Name='RegionID']"), XmlElement).SetAttribute("References", "Regions.RegionID")
-                Dim ignore = db.CreateElement("ExtendedProperty")
-                ignore.SetAttribute("Name", "Olymars/Ignore")
-                ignore.SetAttribute("Value", "True")
-                copy.PrependChild(ignore)
+                SampleRun.AddProperty(copy, "Olymars/Ignore", "True")
                 db.DocumentElement.AppendChild(copy)
             End Sub))
 

@@ -10,10 +10,7 @@ Public Class Group7Tests
             Sub(db)
                 For Each p In {"GetCustomerOrders|Olymars/ReturnCodeValues|0 when the orders were found", "GetCustomersXml|Olymars/Ignore|True"}
                     Dim v = p.Split("|"c)
-                    Dim e = db.CreateElement("ExtendedProperty")
-                    e.SetAttribute("Name", v(1))
-                    e.SetAttribute("Value", v(2))
-                    db.SelectSingleNode("//StoredProcedure[@Name='" & v(0) & "']").PrependChild(e)
+                    SampleRun.AddProperty(db.SelectSingleNode("//StoredProcedure[@Name='" & v(0) & "']"), v(1), v(2))
                 Next
             End Sub))
 

@@ -48,6 +48,14 @@ Public Class SampleRun
         document.Save(Path.Combine(Folder, fileName))
     End Sub
 
+    ''' <summary>Adds an extended property to an object of a database description.</summary>
+    Public Shared Sub AddProperty(owner As XmlNode, name As String, value As String)
+        Dim element = owner.OwnerDocument.CreateElement("ExtendedProperty")
+        element.SetAttribute("Name", name)
+        element.SetAttribute("Value", value)
+        owner.PrependChild(element)
+    End Sub
+
     ''' <summary>The text of an output file, by its relative path with "\" or "/".</summary>
     Public Function File(relativePath As String) As String
         Return IO.File.ReadAllText(Path.Combine(Folder, relativePath.Replace("\"c, "/"c)))
