@@ -59,8 +59,9 @@ Partial Public Class Group3
 
     ''' <summary>
     ''' Writes one sealed C# class per table that builds a System.Data.SqlClient.SqlDataAdapter on
-    ''' the table's select, insert, update and delete stored procedures and fills a DataSet with
-    ''' it. The Windows DataGrid control builds on this class.
+    ''' the table's select, insert, update (where the table has other columns than its keys) and
+    ''' delete stored procedures and fills a DataSet with it. The Windows DataGrid control builds on
+    ''' this class.
     ''' </summary>
     Public Sub CSSqlDataAdapter(ByVal Table As aspNetSqlDbScan.Table)
 
@@ -80,10 +81,14 @@ Partial Public Class Group3
                 Exit Sub
             End If
 
-            ' One adapter command per stored procedure; all four are mandatory.
+            ' One adapter command per stored procedure; all four are mandatory, but for the update
+            ' procedure of a table whose columns are all primary keys: Group1 writes none for it, and
+            ' its adapter then has no UpdateCommand.
             Dim Commands() As String = {"SelectCommand", "InsertCommand", "UpdateCommand", "DeleteCommand"}
             Dim Procedures() As CommonClass.SqlObjectType = {CommonClass.SqlObjectType.SpSelect, CommonClass.SqlObjectType.SpInsert, CommonClass.SqlObjectType.SpUpdate, CommonClass.SqlObjectType.SpDelete}
+            Dim KeysOnly As Boolean = Table.PrimaryKeys.Count = Table.Columns.Count
             For Each Procedure As CommonClass.SqlObjectType In Procedures
+                If KeysOnly And Procedure = CommonClass.SqlObjectType.SpUpdate Then Continue For
                 If Me.Application.StoredProcedures(CommonClass.GetSqlObjectName(Table, Procedure, False)) Is Nothing Then
                     Me.Source.CurrentTemplate.ExecutionStatusCode = Olymars.Executor.GenerationStatus.Error
                     Me.Source.CurrentTemplate.ExecutionStatusMessage = String.Format("The '{0}' stored procedure does not exist and is unfortunately mandatory for this template. As a consequence, no code has been generated.", CommonClass.GetSqlObjectName(Table, Procedure, False))
@@ -282,6 +287,7 @@ Partial Public Class Group3
             Me.Response.WriteLine("			System.Data.SqlClient.SqlParameter sqlParameter;")
             Me.Response.WriteLine("			this.sqlDataAdapter = new System.Data.SqlClient.SqlDataAdapter();")
             For i As Integer = 0 To 3
+                If KeysOnly And Procedures(i) = CommonClass.SqlObjectType.SpUpdate Then Continue For
                 Me.Response.WriteLine("")
                 Me.Response.WriteLine("			this.sqlDataAdapter." & Commands(i) & " = new System.Data.SqlClient.SqlCommand(""" & CommonClass.GetSqlObjectName(Table, Procedures(i), False) & """, connection);")
                 Me.Response.WriteLine("			this.sqlDataAdapter." & Commands(i) & ".CommandType = System.Data.CommandType.StoredProcedure;")

@@ -5,7 +5,8 @@ Imports Xunit
 ''' <summary>Group3: record classes, SqlDataAdapters, standard controls and scripts, from batch runs over the sample.</summary>
 Public Class Group3Tests
     Shared ReadOnly Plain As New Lazy(Of SampleRun)(Function() New SampleRun("Group3", Nothing))
-    ' The sample plus a copy of Regions named Archive flagged Olymars/Ignore, without spS_Regions_Display and spU_Regions.
+    ' The sample plus a copy of Regions named Archive flagged Olymars/Ignore, without spS_Regions_Display and spU_Regions,
+    ' and with OrderLines a link table: its keys alone, and no spU_OrderLines, as Group1 leaves it.
     Shared ReadOnly Edited As New Lazy(Of SampleRun)(
         Function() New SampleRun("Group3",
             Sub(db)
@@ -13,7 +14,10 @@ Public Class Group3Tests
                 copy.SetAttribute("Name", "Archive")
                 SampleRun.AddProperty(copy, "Olymars/Ignore", "True")
                 db.DocumentElement.AppendChild(copy)
-                For Each name In {"spS_Regions_Display", "spU_Regions"}
+                For Each column As XmlNode In db.SelectNodes("//Table[@Name='OrderLines']/Column[not(@PrimaryKey)]")
+                    column.ParentNode.RemoveChild(column)
+                Next
+                For Each name In {"spS_Regions_Display", "spU_Regions", "spU_OrderLines"}
                     Dim procedure = db.SelectSingleNode("//StoredProcedure[@Name='" & name & "']")
                     procedure.ParentNode.RemoveChild(procedure)
                 Next
@@ -115,6 +119,13 @@ Public Class Group3Tests
         NoListControls(r, "Regions", "Problem", "'spS_Regions_Display' stored procedure does not exist")
         Assert.Matches("Error +CSSqlDataAdapter\(Regions\) -> .*'spU_Regions' stored procedure does not exist", r.Log)
         Assert.False(r.Exists("SqlDataAdapters\CS\SqlDataAdapter_Regions.cs"))
+        ' A link table has no update procedure, and its adapter no UpdateCommand.
+        Assert.Matches("Success +CSSqlDataAdapter\(OrderLines\)", r.Log)
+        Dim adapter = r.File("SqlDataAdapters\CS\SqlDataAdapter_OrderLines.cs")
+        For Each procedure In {"spS_", "spI_", "spD_"}
+            Assert.Contains("SqlCommand(""" & procedure & "OrderLines"", connection)", adapter)
+        Next
+        Assert.DoesNotContain("UpdateCommand", adapter)
         For Each file In {"AbstractClasses\CS\Abstract_", "Windows\DataGrids\CS\WinDataGrid_", "Web\DataGrids\CS\WebDataGrid_", "Web\Repeaters\CS\WebRepeater_"}
             Assert.True(r.Exists(file & "Regions.cs"), file)
         Next
