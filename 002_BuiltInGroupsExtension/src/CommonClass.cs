@@ -162,6 +162,7 @@ namespace BuiltInGroupsExtension
             if (storedProcedure.ReturnsData == false)
             {
                 xmlWebServiceResultsets = new XmlWebServiceResultset[0];
+                originalOlymars_XmlWebServicesResultsets = string.Empty;
                 return;
             }
 
@@ -170,7 +171,7 @@ namespace BuiltInGroupsExtension
 			// called once per index without reparsing each time.
 			if(xmlWebServiceResultsets != null)
 			{
-				tmpString = storedProcedure.ExtendedProperties[Olymars_XmlWebServicesResultsets_Value, string.Empty, true].Value.ToString();
+				tmpString = (storedProcedure.ExtendedProperties[Olymars_XmlWebServicesResultsets_Value] == null) ? null : storedProcedure.ExtendedProperties[Olymars_XmlWebServicesResultsets_Value].Value.ToString();
 				//Check current value with the stored one
 				if(tmpString == originalOlymars_XmlWebServicesResultsets)
 				{
@@ -207,6 +208,7 @@ namespace BuiltInGroupsExtension
 			if(tmpString.Length == 0)
 			{
 				xmlWebServiceResultsets = new XmlWebServiceResultset[0];
+				originalOlymars_XmlWebServicesResultsets = tmpString;
 				return;
 			}
 
@@ -214,8 +216,8 @@ namespace BuiltInGroupsExtension
 			// still current.
 			originalOlymars_XmlWebServicesResultsets = tmpString;
 			// The array is sized by the live resultset count, not by the number of stored entries.
-			// Stored entries beyond that count are ignored, and missing ones stay null in the
-			// array.
+			// Stored entries beyond that count are ignored, and missing ones get the default
+			// entry for their index.
 			xmlWebServiceResultsets = new XmlWebServiceResultset[storedProcedure.Resultsets.Count];
 
             //We loop each resultsets
@@ -249,6 +251,13 @@ namespace BuiltInGroupsExtension
                         xmlWebServiceResultsets[i].ArrayMethodName = resultsetFields[2];
                     }
                 }
+			}
+			for (int i = resultsetStrings.Length; i < storedProcedure.Resultsets.Count; i++)
+			{
+				xmlWebServiceResultsets[i] = new XmlWebServiceResultset();
+				xmlWebServiceResultsets[i].Enabled = false;
+				xmlWebServiceResultsets[i].RecordName = string.Format("Record{0}", i);
+				xmlWebServiceResultsets[i].ArrayMethodName = string.Format("Execute{0}", i);
 			}
 		}
 
