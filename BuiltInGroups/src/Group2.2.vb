@@ -380,7 +380,7 @@ Partial Public Class Group2
       Response.WriteLine("				Microsoft.Win32.RegistryKey RK = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(""SOFTWARE\\ConnectionStrings\\" & GetProperName(Application.Database, False) & """, false);")
       Response.WriteLine("				if (RK != null) {")
       Response.WriteLine("")
-      Response.WriteLine("					ConnectionString = RK.GetValue(""ConnectionString"").ToString();")
+      Response.WriteLine("					ConnectionString = Convert.ToString(RK.GetValue(""ConnectionString""));")
       ' The key is closed only on the path where OpenSubKey returned a key. When the subkey is
       ' absent, nothing is opened and the cache stays as it was.
       Response.WriteLine("					RK.Close();")
