@@ -69,8 +69,8 @@ Partial Public Class Group3
 						Response.WriteLine("	public sealed class " & GetAbstractClassName(Application, Source, Table, False) & " {")
 						Response.WriteLine("")
 						Response.WriteLine("		Params." & DataClassStoredProcedureName & " Param;")
-						' Only the SqlConnection constructor changes this. The
-						' connection-string and transaction constructors leave it true.
+						' The SqlConnection and transaction constructors change this. The
+						' connection-string constructor leaves it true.
 						Response.WriteLine("		private bool CloseConnectionAfterUse = true;")
 						Response.WriteLine("")
 						Response.WriteLine("		/// <summary>")
@@ -108,7 +108,9 @@ Partial Public Class Group3
 						Response.WriteLine("				if (DebugConnectionString.Length != 0) {")
 						Response.WriteLine("")
 						Response.WriteLine("					System.Data.SqlClient.SqlConnection sqlConnection = new System.Data.SqlClient.SqlConnection(DebugConnectionString);")
+						Response.WriteLine("					int CurrentRevision;")
 						Response.WriteLine("")
+						Response.WriteLine("					try {")
 						Response.WriteLine("					sqlConnection.Open();")
 						Response.WriteLine("")
 						Response.WriteLine("					System.Data.SqlClient.SqlCommand sqlCommand = sqlConnection.CreateCommand();")
@@ -116,9 +118,12 @@ Partial Public Class Group3
 						Response.WriteLine("					sqlCommand.CommandType = System.Data.CommandType.Text;")
 						Response.WriteLine("					sqlCommand.CommandText = ""Select sysobjects.schema_ver from sysobjects where sysobjects.name = '" & Table.Name & "'"";")
 						Response.WriteLine("")
-						Response.WriteLine("					int CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+						Response.WriteLine("					CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+						Response.WriteLine("					}")
+						Response.WriteLine("					finally {")
 						Response.WriteLine("")
 						Response.WriteLine("					sqlConnection.Close();")
+						Response.WriteLine("					}")
 						Response.WriteLine("")
 						' This block compiles only under OLYMARS_DEBUG, which also switches on
 						' the OlymarsInformation attribute above the class. So
@@ -238,6 +243,7 @@ Partial Public Class Group3
 						Response.WriteLine("")
 						Response.WriteLine("			this.Param = new Params." & DataClassStoredProcedureName & "(true);")
 						Response.WriteLine("			this.Param.SetUpConnection(sqlTransaction);")
+						Response.WriteLine("			CloseConnectionAfterUse = false;")
 						Response.WriteLine("		}")
 						Response.WriteLine("")
 
