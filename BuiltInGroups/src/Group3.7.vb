@@ -416,6 +416,9 @@ Partial Public Class Group3
         Me.Response.WriteLine("")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "System.Data.SqlClient.SqlConnection sqlConnection = new System.Data.SqlClient.SqlConnection(DebugConnectionString);")
         Me.Response.WriteLine("")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "int CurrentRevision;")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "try {")
+        Me.Response.WriteLine("")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "sqlConnection.Open();")
         Me.Response.WriteLine("")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "System.Data.SqlClient.SqlCommand sqlCommand = sqlConnection.CreateCommand();")
@@ -427,9 +430,12 @@ Partial Public Class Group3
         Me.Response.WriteLine("")
         ' If no sysobjects row has this name, ExecuteScalar returns null and the cast to int
         ' throws, so the check also fails when the table is missing or renamed.
-        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "int CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "finally {")
         Me.Response.WriteLine("")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "sqlConnection.Close();")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
         Me.Response.WriteLine("")
         ' The lookup depends on this class carrying OlymarsInformation, which the #if around the
         ' attribute guarantees under OLYMARS_DEBUG.
@@ -520,16 +526,22 @@ Partial Public Class Group3
         Me.Response.WriteLine("")
         ' This is the same schema_ver comparison as in the connection-string overload, but it runs
         ' on the caller's connection.
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "int CurrentRevision;")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "try {")
+        Me.Response.WriteLine("")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "System.Data.SqlClient.SqlCommand sqlCommand = sqlConnection.CreateCommand();")
         Me.Response.WriteLine("")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "sqlCommand.CommandType = System.Data.CommandType.Text;")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "sqlCommand.CommandText = ""Select sysobjects.schema_ver from sysobjects where sysobjects.name = '" & Table.Name.Replace("'", "''") & "'"";")
         Me.Response.WriteLine("")
-        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "int CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "finally {")
         Me.Response.WriteLine("")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (NotAlreadyOpened) {")
         Me.Response.WriteLine("")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "sqlConnection.Close();")
+        Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         Me.Response.WriteLine("")
         Me.Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "int OriginalRevision = ((" & CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/DataClassesNamespaceName") & ".OlymarsInformationAttribute)System.Attribute.GetCustomAttribute(this.GetType(), typeof(" & CommonClass.GetNamespaceName(Me.Application, Me.Source, "Olymars/DataClassesNamespaceName") & ".OlymarsInformationAttribute), false)).SqlObjectDependancyRevision;")
