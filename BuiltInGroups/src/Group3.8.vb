@@ -257,7 +257,7 @@ Partial Public Class Group3
 		' If all three sources are empty, the revision check is skipped without any error.
 		Response.WriteLine("				if (DebugConnectionString.Length != 0) {")
 		Response.WriteLine("")
-		Response.WriteLine("					System.Data.SqlClient.SqlConnection sqlConnection = new System.Data.SqlClient.SqlConnection(DebugConnectionString);")
+		Response.WriteLine("					using (System.Data.SqlClient.SqlConnection sqlConnection = new System.Data.SqlClient.SqlConnection(DebugConnectionString)) {")
 		Response.WriteLine("")
 		Response.WriteLine("					sqlConnection.Open();")
 		Response.WriteLine("")
@@ -275,6 +275,7 @@ Partial Public Class Group3
 		Response.WriteLine("					if (CurrentRevision != OriginalRevision) {")
 		Response.WriteLine("")
 		Response.WriteLine("						throw new System.InvalidOperationException(" & CommonClass.Get_OlyMarsDebug_ErrorMessage(Table) & ");")
+		Response.WriteLine("					}")
 		Response.WriteLine("					}")
 		Response.WriteLine("				}")
 		Response.WriteLine("			}")
@@ -392,7 +393,7 @@ Partial Public Class Group3
 		Dim ConstructorParam As String = String.Empty
 		For Each columns In Table.Columns
 			If columns.IsForeignKey Then
-				properName = CommonClass.GetProperName(columns.Name, True)
+				properName = CommonClass.GetProperName(columns.Name, False)
 				ConstructorParam = ConstructorParam & ", this.FK_" & properName
 			End If
 		Next
