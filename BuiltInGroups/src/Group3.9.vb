@@ -80,7 +80,7 @@ Partial Public Class Group3
 
             Else
 
-                Throw ex
+                Throw
 
             End If
 
