@@ -709,28 +709,36 @@ Partial Public Class Group4
 
             Response.WriteLine("")
 
-            Response.WriteLine("					sqlConnection.Open();")
+            Response.WriteLine("					int CurrentRevision;")
+            Response.WriteLine("					try {")
 
             Response.WriteLine("")
 
-            Response.WriteLine("					System.Data.SqlClient.SqlCommand sqlCommand = sqlConnection.CreateCommand();")
+            Response.WriteLine("						sqlConnection.Open();")
 
             Response.WriteLine("")
 
-            Response.WriteLine("					sqlCommand.CommandType = System.Data.CommandType.Text;")
+            Response.WriteLine("						System.Data.SqlClient.SqlCommand sqlCommand = sqlConnection.CreateCommand();")
+
+            Response.WriteLine("")
+
+            Response.WriteLine("						sqlCommand.CommandType = System.Data.CommandType.Text;")
             ' The procedure name is embedded as a T-SQL literal with each single quote
             ' doubled, so a name such as a'b is written as 'a''b' and the query stays well
             ' formed. The lookup needs a sysobjects row with exactly this name. When there is
             ' none, ExecuteScalar returns null and the (int) unboxing throws.
-            Response.WriteLine("					sqlCommand.CommandText = ""Select sysobjects.schema_ver from sysobjects where sysobjects.name = '" & StoredProcedure.Name.Replace("'", "''") & "'"";")
+            Response.WriteLine("						sqlCommand.CommandText = ""Select sysobjects.schema_ver from sysobjects where sysobjects.name = '" & StoredProcedure.Name.Replace("'", "''") & "'"";")
 
             Response.WriteLine("")
 
-            Response.WriteLine("					int CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+            Response.WriteLine("						CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+            Response.WriteLine("					}")
+            Response.WriteLine("					finally {")
 
             Response.WriteLine("")
 
-            Response.WriteLine("					sqlConnection.Close();")
+            Response.WriteLine("						sqlConnection.Close();")
+            Response.WriteLine("					}")
 
             Response.WriteLine("")
 
@@ -893,6 +901,8 @@ Partial Public Class Group4
             Response.WriteLine("")
 
             Response.WriteLine("					System.Data.SqlClient.SqlConnection sqlConnection = new System.Data.SqlClient.SqlConnection(DebugConnectionString);")
+            Response.WriteLine("					int CurrentRevision;")
+            Response.WriteLine("					try {")
 
             Response.WriteLine("")
 
@@ -909,11 +919,14 @@ Partial Public Class Group4
 
             Response.WriteLine("")
 
-            Response.WriteLine("					int CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+            Response.WriteLine("					CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+            Response.WriteLine("					}")
+            Response.WriteLine("					finally {")
 
             Response.WriteLine("")
 
             Response.WriteLine("					sqlConnection.Close();")
+            Response.WriteLine("					}")
 
             Response.WriteLine("")
 
@@ -1069,6 +1082,8 @@ Partial Public Class Group4
             Response.WriteLine("")
 
             Response.WriteLine("					System.Data.SqlClient.SqlConnection sqlConnection = new System.Data.SqlClient.SqlConnection(DebugConnectionString);")
+            Response.WriteLine("					int CurrentRevision;")
+            Response.WriteLine("					try {")
 
             Response.WriteLine("")
 
@@ -1085,11 +1100,14 @@ Partial Public Class Group4
 
             Response.WriteLine("")
 
-            Response.WriteLine("					int CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+            Response.WriteLine("					CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+            Response.WriteLine("					}")
+            Response.WriteLine("					finally {")
 
             Response.WriteLine("")
 
             Response.WriteLine("					sqlConnection.Close();")
+            Response.WriteLine("					}")
 
             Response.WriteLine("")
 
@@ -1255,6 +1273,8 @@ Partial Public Class Group4
         Response.WriteLine("")
 
         Response.WriteLine("					System.Data.SqlClient.SqlConnection sqlConnection = new System.Data.SqlClient.SqlConnection(DebugConnectionString);")
+        Response.WriteLine("					int CurrentRevision;")
+        Response.WriteLine("					try {")
 
         Response.WriteLine("")
 
@@ -1271,11 +1291,14 @@ Partial Public Class Group4
 
         Response.WriteLine("")
 
-        Response.WriteLine("					int CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+        Response.WriteLine("					CurrentRevision = (int)sqlCommand.ExecuteScalar();")
+        Response.WriteLine("					}")
+        Response.WriteLine("					finally {")
 
         Response.WriteLine("")
 
         Response.WriteLine("					sqlConnection.Close();")
+        Response.WriteLine("					}")
 
         Response.WriteLine("")
 
@@ -2059,6 +2082,7 @@ Partial Public Class Group4
 
             ' The flag drops back to false once the DataSource assignment has completed.
             Response.WriteLine("				this.bindingInProgress = false;")
+            Response.WriteLine("				SP.Dispose();")
 
         Else
             ' The Context is tested again for "Web" inside this Else. A Context that is
