@@ -127,5 +127,13 @@ Public Class Group6Tests
         Dim adapters = Page("SqlDataAdapters.htm")
         Assert.Contains("HowTo_SqlDataAdapterClass_OrderLines.htm", adapters)
         Assert.DoesNotContain("AuditLog", adapters)
+
+        ' The in-page links of a form's members page and of the connection dialog's page reach their anchors.
+        For Each path In {"Windows_Objects\Forms\Orders_Members.htm", "Windows_Objects\Forms\WinForm_DBConnection.htm"}
+            Dim text = Page(path)
+            For Each m As Match In Regex.Matches(text, "href=""#([^""]+)""")
+                Assert.Contains("<a name=""" & m.Groups(1).Value & """>", text)
+            Next
+        Next
     End Sub
 End Class
