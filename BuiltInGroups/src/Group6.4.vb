@@ -230,6 +230,11 @@ Partial Public Class Group6
             If Table.MustBeIgnored Then Return
             ' A table that nothing depends on gets no page at all.
             If Table.TablesDependingOnThisTable.Count = 0 Then Return
+            ' Only the depending tables that are not ignored are counted for the wording.
+            Dim countDepending As Integer = 0
+            For Each DependingTable As Table In Table.TablesDependingOnThisTable
+                If Not DependingTable.MustBeIgnored Then countDepending = countDepending + 1
+            Next
 
             '** HTML Page Header
             HTMLHeader(Table.Name, "Depending Tables", "../../")
@@ -237,7 +242,7 @@ Partial Public Class Group6
             Response.WriteLine(vbTab & vbTab & vbTab & "<div class=""MainBody"">")
             ' The table name is written inside square brackets as part of the sentence, for
             ' example "depending on [Orders]:".
-            Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "The following table" & IIf(Table.TablesDependingOnThisTable.Count > 1, "s are", " is") & " depending on [" & Table.Name & "]:")
+            Response.WriteLine(vbTab & vbTab & vbTab & vbTab & "The following table" & IIf(countDepending > 1, "s are", " is") & " depending on [" & Table.Name & "]:")
             Response.WriteLine(vbTab & vbTab & vbTab & "</div>")
             Response.WriteLine(vbTab & vbTab & vbTab & "<br>")
 
@@ -246,8 +251,8 @@ Partial Public Class Group6
             ' A depending table is linked by its name, so the target page must have been generated
             ' under the same name.
             For Each DependingTable As Table In Table.TablesDependingOnThisTable
-                ' Ignored tables get no list item, but they still count toward the earlier check
-                ' and the singular or plural wording.
+                ' Ignored tables get no list item and are not counted in the singular or plural
+                ' wording, but they still count toward the earlier check.
                 If DependingTable.MustBeIgnored Then Continue For
                 ' For depending tables, the description is read from the depending table itself,
                 ' not from any column.

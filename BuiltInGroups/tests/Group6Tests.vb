@@ -71,6 +71,8 @@ Public Class Group6Tests
         Assert.Contains("CustomerID", foreignKeys)
         Assert.DoesNotContain("OrderDate", foreignKeys)
         Assert.Contains("Orders", Page("Tables\DependingTables\Customers.htm"))
+        ' Regions has Customers and the ignored Archive depending on it: one table is named.
+        Assert.Contains("The following table is depending on [Regions]", Page("Tables\DependingTables\Regions.htm"))
         Assert.Contains("trOrders_Insert", Page("Tables\Triggers\Orders.htm"))
         Assert.False(Run.Value.Exists("Documentation\Documentation\Tables\Triggers\Customers.htm"))
     End Sub
