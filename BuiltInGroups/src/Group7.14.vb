@@ -147,10 +147,12 @@ Partial Public Class Group7
 
             ' if the primary key is a foreign key
             If Table.Columns(Table.PrimaryKeys(0).Name).IsForeignKey Then
-               Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "_" & commonClass.GetProperName(Table.PrimaryKeys(0).Name, False) & " = null<br>")
+               Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "_" & commonClass.GetProperName(Table.PrimaryKeys(0).Name, False) & " = Nothing<br>")
+               Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<br>")
+               Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "" & ControlVariableName & ".RefreshData(_" & commonClass.GetProperName(Table.PrimaryKeys(0).Name, False) & ")<br>")
                ' element is a normal column
             Else
-               Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "object _" & commonClass.GetProperName(Table.PrimaryKeys(0).Name, False) & " = null<br>")
+               Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "Dim _" & commonClass.GetProperName(Table.PrimaryKeys(0).Name, False) & " As Object = Nothing<br>")
                Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<br>")
                Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "" & ControlVariableName & ".RefreshData(_" & commonClass.GetProperName(Table.PrimaryKeys(0).Name, False) & ")<br>")
             End If
@@ -191,6 +193,9 @@ Partial Public Class Group7
 
          Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "End If<br>")
       End If
+
+      ' Closes the "Code" div opened at the start of this method.
+      Response.WriteLine("" & vbTab & vbTab & vbTab & vbTab & vbTab & "</div>")
 
       ' No blockquote is opened in this method. These close the two levels that are already open
       ' when it is called.

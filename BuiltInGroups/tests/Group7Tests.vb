@@ -86,6 +86,11 @@ Public Class Group7Tests
         Assert.Contains("public void RefreshData(System.Collections.ArrayList ArrayOf_PK_CustomerID);", Page("Web_Objects\CheckBoxLists\WebCheckBoxList_spS_Customers_Display_Members.htm"))
         Assert.Contains("<b>Sales.Web.DataLists.WebDataList_Orders</b>", Page("Web_Objects\DataLists\WebDataList_spS_Orders_Members.htm"))
 
+        ' The Visual Basic sample is Visual Basic and closes every div it opens.
+        Dim sample = Page("Windows_Objects\ListBoxes\WinListBox_spS_Regions_Display_VB.htm")
+        Assert.Contains("Dim _RegionID As Object = Nothing<br>", sample)
+        Assert.Equal(Regex.Matches(sample, "<div").Count, Regex.Matches(sample, "</div>").Count)
+
         ' A grid gets no page for the display procedure, a list control none for a composite key.
         Assert.False(Run.Value.Exists("Documentation\Documentation\Windows_Objects\DataGrids\WinDataGrid_spS_Orders_Display_Members.htm"))
         Assert.False(Run.Value.Exists("Documentation\Documentation\Web_Objects\Repeaters\WebRepeater_spS_Orders_Display_Members.htm"))
