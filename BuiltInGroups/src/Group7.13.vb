@@ -491,6 +491,9 @@ Partial Public Class Group7
             Me.Response.WriteLine("						}<br>")
         End If
 
+        ' Closes the "Code" div opened at the start of this method.
+        Me.Response.WriteLine("					</div>")
+
         ' This method does not open these two blockquote levels.
         Me.Response.WriteLine("				</blockquote>")
         Me.Response.WriteLine("			</blockquote>")

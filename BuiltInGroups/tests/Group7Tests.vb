@@ -86,10 +86,12 @@ Public Class Group7Tests
         Assert.Contains("public void RefreshData(System.Collections.ArrayList ArrayOf_PK_CustomerID);", Page("Web_Objects\CheckBoxLists\WebCheckBoxList_spS_Customers_Display_Members.htm"))
         Assert.Contains("<b>Sales.Web.DataLists.WebDataList_Orders</b>", Page("Web_Objects\DataLists\WebDataList_spS_Orders_Members.htm"))
 
-        ' The Visual Basic sample is Visual Basic and closes every div it opens.
+        ' The Visual Basic sample is Visual Basic; both samples close every div they open.
         Dim sample = Page("Windows_Objects\ListBoxes\WinListBox_spS_Regions_Display_VB.htm")
         Assert.Contains("Dim _RegionID As Object = Nothing<br>", sample)
-        Assert.Equal(Regex.Matches(sample, "<div").Count, Regex.Matches(sample, "</div>").Count)
+        For Each code In {sample, Page("Windows_Objects\ListBoxes\WinListBox_spS_Regions_Display_CS.htm")}
+            Assert.Equal(Regex.Matches(code, "<div").Count, Regex.Matches(code, "</div>").Count)
+        Next
 
         ' A grid gets no page for the display procedure, a list control none for a composite key.
         Assert.False(Run.Value.Exists("Documentation\Documentation\Windows_Objects\DataGrids\WinDataGrid_spS_Orders_Display_Members.htm"))
