@@ -561,6 +561,8 @@ Public Class Group1
             Response.WriteLine("")
             Response.WriteLine("Set NoCount On")
             Response.WriteLine("")
+            Response.WriteLine("Declare @RowCount int")
+            Response.WriteLine("")
 
             Response.WriteLine("Delete From " + LinkedServerNameIfAny + "[" + Table.Owner + "].[" + Table.Name + "]")
             Response.WriteLine("")
@@ -581,9 +583,12 @@ Public Class Group1
             Next
 
             Response.WriteLine("")
+            ' Set NoCount Off resets @@RowCount, so the number of deleted rows is kept before it.
+            Response.WriteLine("Set @RowCount = @@RowCount")
+            Response.WriteLine("")
             Response.WriteLine("Set NoCount Off")
             Response.WriteLine("")
-            Response.WriteLine("Return(@@RowCount)")
+            Response.WriteLine("Return(@RowCount)")
         Catch ex As Exception
             Source.CurrentTemplate.ExecutionStatusCode = Olymars.Executor.GenerationStatus.Problem
             Source.CurrentTemplate.ExecutionStatusMessage = ex.Message
@@ -1893,11 +1898,14 @@ Public Class Group1
             Response.WriteLine("")
             Response.WriteLine("Set NoCount On")
             Response.WriteLine("")
+            Response.WriteLine("Declare @RowCount int")
+            Response.WriteLine("Set @RowCount = 0")
+            Response.WriteLine("")
             DeleteAll()
             Response.WriteLine("")
             Response.WriteLine("Set NoCount Off")
             Response.WriteLine("")
-            Response.WriteLine("Return(@@RowCount)")
+            Response.WriteLine("Return(@RowCount)")
             Response.WriteLine("")
         Catch ex As Exception
             Source.CurrentTemplate.ExecutionStatusCode = Olymars.Executor.GenerationStatus.Problem
@@ -1954,6 +1962,8 @@ Public Class Group1
         For i = 0 To Items.GetUpperBound(0) - 1
             If Items(i).Trim <> "" Then
                 Response.WriteLine("Delete From " + Items(i))
+                ' Adds up the rows deleted from every table, since @@RowCount holds the last Delete's only.
+                Response.WriteLine("Set @RowCount = @RowCount + @@RowCount")
             End If
         Next
     End Sub

@@ -239,8 +239,7 @@ Partial Public Class Group7
 
       Dim PrecoGeneratedCode As String
 
-      ' Nothing when no related table exists. This decides both StartIndex and whether
-      ' return-value parameters are listed.
+      ' Nothing when no related table exists. This decides StartIndex.
       Dim ParentTable As SqlDbScan.Table = commonClass.FindRelatedTable(Application, StoredProcedure, commonClass.SqlObjectType.SpNone)
 
       ' ControlVariableName and RenderBeforeChildControlRendering are used below without being set
@@ -292,9 +291,8 @@ Partial Public Class Group7
          PrecoGeneratedCode = ""
 
          For Each Parameter In StoredProcedure.Parameters
-            ' Not applies to the comparison before Or. A return-value parameter is therefore
-            ' skipped only when a parent table exists, and listed otherwise.
-            If Not Parameter.Direction = SqlDbScan.ParameterDirection.ReturnValue Or ParentTable Is Nothing Then
+            ' The return value gets no variable, since Initialize takes input values only.
+            If Not Parameter.Direction = SqlDbScan.ParameterDirection.ReturnValue Then
                ' @ReturnXML never becomes a sample variable or an Initialize argument.
                If Not Parameter.Name = "@ReturnXML" Then
                   ' Drops the leading "@". For example, "@CustomerID" becomes "CustomerID" before

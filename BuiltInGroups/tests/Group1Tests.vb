@@ -49,7 +49,12 @@ Public Class Group1Tests
         For Each name In {"spU_AuditLog", "spD_AuditLog", "fnRegions_Full", "spS_Regions_SelectDisplay"}
             Assert.False(r.Exists(name), name)
         Next
-        Assert.Contains("Delete From [dbo].[OrderLines]" & vbLf & "Delete From [dbo].[Orders]" & vbLf & "Delete From [dbo].[Customers]" & vbLf & "Delete From [dbo].[Regions]", Text(r, "spD_xDeleteDatabase"))
+        ' The delete procedures return the number of deleted rows, kept before Set NoCount Off resets it.
+        Dim sum = vbLf & "Set @RowCount = @RowCount + @@RowCount" & vbLf
+        Assert.Contains("Delete From [dbo].[OrderLines]" & sum & "Delete From [dbo].[Orders]" & sum & "Delete From [dbo].[Customers]" & sum & "Delete From [dbo].[Regions]" & sum, Text(r, "spD_xDeleteDatabase"))
+        For Each name In {"spD_xDeleteDatabase", "spD_Orders"}
+            Assert.Matches("Set @RowCount = [^\n]*@@RowCount\n\nSet NoCount Off\n\nReturn\(@RowCount\)", Text(r, name))
+        Next
         Assert.Contains("DBCC DBREINDEX ('[dbo].[AuditLog]', '', 70)", Text(r, "spX_xRebuildIndexes"))
 
         Dim db = r.Database()

@@ -40,6 +40,9 @@ Public Class Group7Tests
             Assert.Contains("Fields." & field & ".ColumnIndex", Page("Stored_Procedures\GetCustomerOrders_CS.htm"))
         Next
         Assert.Contains("Public Property Param_CustomerID As System.Data.SqlTypes.SqlInt32", Page("Stored_Procedures\GetCustomerOrders_Param_Members.htm"))
+        Dim totals = Page("Stored_Procedures\GetCustomerTotals_Param_Members.htm")
+        Assert.Contains("stored procedure Input parameter '<b>@CustomerID</b>'", totals)
+        Assert.Contains("stored procedure Input/Output parameter '<b>@OrderCount</b>'", totals)
 
         ' Every control gets its four pages; the members page lists the custom control's members.
         For Each control In {"Windows_Objects\ComboBoxes\WinComboBox", "Windows_Objects\ListBoxes\WinListBox", "Windows_Objects\CheckedListBoxes\WinCheckedListBox", "Windows_Objects\DataGrids\WinDataGrid",
@@ -52,6 +55,12 @@ Public Class Group7Tests
                 Assert.Contains("<a name=""" & anchor & """></a>", members)
             Next
             Assert.Contains("System.Data.SqlTypes.SqlInt32 param_CustomerID);", members)
+            ' The samples pass the procedure's parameters but its return value, as Initialize takes them.
+            For Each language In {"CS", "VB"}
+                Dim code = Page(control & "_GetCustomerOrders_" & language & ".htm")
+                Assert.Contains(", _CustomerID", code)
+                Assert.DoesNotContain("RETURN_VALUE", code)
+            Next
             Assert.True(r.Exists("Documentation\Documentation\" & control & "_GetCustomerOrders_CS.htm"))
             Assert.True(r.Exists("Documentation\Documentation\" & control & "_GetCustomerOrders_VB.htm"))
         Next
